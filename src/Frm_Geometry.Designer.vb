@@ -1,0 +1,51 @@
+Partial Class Frm_Geometry
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents grp_InplaneGeometryLongitudinal As System.Windows.Forms.GroupBox
+    Friend WithEvents txt_nbPortalFrames As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_nbFrames As System.Windows.Forms.Label
+    Friend WithEvents lbl_TotalLength As System.Windows.Forms.Label
+    Friend WithEvents txt_TotalLength As System.Windows.Forms.TextBox
+    Friend WithEvents grp_CladdingGable As System.Windows.Forms.GroupBox
+    Friend WithEvents txt_ThicknessGable As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_ThicknessGable As System.Windows.Forms.Label
+    Friend WithEvents txt_MassGable As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_MassGable As System.Windows.Forms.Label
+    Friend WithEvents grp_Roof As System.Windows.Forms.GroupBox
+    Friend WithEvents txt_ThicknessRoof As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_ThicknessRoof As System.Windows.Forms.Label
+    Friend WithEvents txt_MassRoof As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_MassRoof As System.Windows.Forms.Label
+    Friend WithEvents grp_Column As System.Windows.Forms.GroupBox
+    Friend WithEvents chk_Parapet As System.Windows.Forms.CheckBox
+    Friend WithEvents grid_Spans As System.Windows.Forms.DataGridView
+    Friend WithEvents btn_OK As System.Windows.Forms.Button
+    Friend WithEvents btn_Cancel As System.Windows.Forms.Button
+    Friend WithEvents lbl_SurfacicMassGableUnit As System.Windows.Forms.Label
+    Friend WithEvents lbl_SurfacicMassRoofUnit As System.Windows.Forms.Label
+    Friend WithEvents grp_DimensionsType As System.Windows.Forms.GroupBox
+    Friend WithEvents rbtn_Engineer As System.Windows.Forms.RadioButton
+    Friend WithEvents rbtn_Architect As System.Windows.Forms.RadioButton
+    Friend WithEvents txt_ParapetHeight As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_ParapetHeight As System.Windows.Forms.Label
+    Friend WithEvents grp_Parapet As System.Windows.Forms.GroupBox
+    Friend WithEvents txt_ColumnHeight As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_ColumnHeight As System.Windows.Forms.Label
+    Friend WithEvents err_Geometry As System.Windows.Forms.ErrorProvider
+    Friend WithEvents tab_Geometry As System.Windows.Forms.TabControl
+    Friend WithEvents tab_LongitudinalDirection As System.Windows.Forms.TabPage
+    Friend WithEvents tab_TransversalDirection As System.Windows.Forms.TabPage
+    Friend WithEvents grp_InplaneGeometryTransversal As System.Windows.Forms.GroupBox
+    Friend WithEvents txt_TotalWidth As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_TotalWidth As System.Windows.Forms.Label
+    Friend WithEvents txt_nbSpans As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_nbSpans As System.Windows.Forms.Label
+    Friend WithEvents grp_CladdingLongpan As System.Windows.Forms.GroupBox
+    Friend WithEvents txt_ThicknessLongpan As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_ThicknessLongpan As System.Windows.Forms.Label
+    Friend WithEvents txt_MassLongpan As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_MassLongpan As System.Windows.Forms.Label
+    Friend WithEvents lbl_SurfacicMassLongpanUnit As System.Windows.Forms.Label
+    Friend WithEvents pic_Transversal As System.Windows.Forms.PictureBox
+    Friend WithEvents grid_PortalFrames As System.Windows.Forms.DataGridView
+End Class

@@ -1,0 +1,57 @@
+Partial Class Frm_MeteoVentNewGeneral
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btn_OK As System.Windows.Forms.Button
+    Friend WithEvents btn_Cancel As System.Windows.Forms.Button
+    Friend WithEvents Pan_Main As System.Windows.Forms.Panel
+    Friend WithEvents Pan_General As System.Windows.Forms.Panel
+    Friend WithEvents Pan_Facade As System.Windows.Forms.Panel
+    Friend WithEvents Btn_GeneralN As System.Windows.Forms.Button
+    Friend WithEvents Btn_PignonA As System.Windows.Forms.Button
+    Friend WithEvents Btn_NdC As System.Windows.Forms.Button
+    Friend WithEvents Pan_OrientationFrenchNA As System.Windows.Forms.Panel
+    Friend WithEvents etq_UnitOrientation As System.Windows.Forms.Label
+    Friend WithEvents cmb_ZoneCoefDir As System.Windows.Forms.ComboBox
+    Friend WithEvents etq_ZoneCoefDir As System.Windows.Forms.Label
+    Friend WithEvents txt_Orientation As System.Windows.Forms.TextBox
+    Friend WithEvents etq_Orientation As System.Windows.Forms.Label
+    Friend WithEvents Pan_CoefSaison As System.Windows.Forms.Panel
+    Friend WithEvents txt_CoefSaison As System.Windows.Forms.TextBox
+    Friend WithEvents etq_CoefSaison As System.Windows.Forms.Label
+    Friend WithEvents Pan_RegionVent As System.Windows.Forms.Panel
+    Friend WithEvents cmb_RegionVent As System.Windows.Forms.ComboBox
+    Friend WithEvents etq_RegionVent As System.Windows.Forms.Label
+    Friend WithEvents Pan_VitesseBase As System.Windows.Forms.Panel
+    Friend WithEvents txt_BaseVitesseVent As System.Windows.Forms.TextBox
+    Friend WithEvents etq_UnitBaseVitesseVent As System.Windows.Forms.Label
+    Friend WithEvents etq_BaseVitesseVent As System.Windows.Forms.Label
+    Friend WithEvents opt_ReductionCorrelation As System.Windows.Forms.CheckBox
+    Friend WithEvents txt_CDirPignonA As System.Windows.Forms.TextBox
+    Friend WithEvents etq_CoefDirection As System.Windows.Forms.Label
+    Friend WithEvents etq_Orography As System.Windows.Forms.Label
+    Friend WithEvents txt_OrographyPignonA As System.Windows.Forms.TextBox
+    Friend WithEvents cmb_CategoriePignonA As System.Windows.Forms.ComboBox
+    Friend WithEvents etq_CategorieTerrain As System.Windows.Forms.Label
+    Friend WithEvents txt_kRPignonA As System.Windows.Forms.TextBox
+    Friend WithEvents txt_ZMinPignonA As System.Windows.Forms.TextBox
+    Friend WithEvents txt_Z0PignonA As System.Windows.Forms.TextBox
+    Friend WithEvents img_SymbOrography As System.Windows.Forms.PictureBox
+    Friend WithEvents img_SymbDirection As System.Windows.Forms.PictureBox
+    Friend WithEvents img_SymbVitesseBase As System.Windows.Forms.PictureBox
+    Friend WithEvents img_SymbOrientation As System.Windows.Forms.PictureBox
+    Friend WithEvents img_SymbCSeason As System.Windows.Forms.PictureBox
+    Friend WithEvents img_SymbZ0 As System.Windows.Forms.PictureBox
+    Friend WithEvents img_SymbKr As System.Windows.Forms.PictureBox
+    Friend WithEvents img_SymbZMin As System.Windows.Forms.PictureBox
+    Friend WithEvents etq_Turbulence As System.Windows.Forms.Label
+    Friend WithEvents txt_CoefTurbulencePignonA As System.Windows.Forms.TextBox
+    Friend WithEvents pan_GableA As System.Windows.Forms.Panel
+    Friend WithEvents etq_GableA As System.Windows.Forms.Label
+    Friend WithEvents Pan_Labels As System.Windows.Forms.Panel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Pan_GableX As System.Windows.Forms.Panel
+    Friend WithEvents etq_GableX As System.Windows.Forms.Label
+    Friend WithEvents txt_CDirPignonX As System.Windows.Forms.TextBox
+    Friend WithEvents txt_OrographyPignonX As System.Windows.Forms.TextBox
+    Friend WithEvents txt_CoefTurbulencePignonX As System.Windows.Forms.TextBox
+End Class

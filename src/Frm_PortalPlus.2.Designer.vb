@@ -1,0 +1,65 @@
+Partial Class Frm_PortalPlus
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BarreMenuMain As System.Windows.Forms.MenuStrip
+    Friend WithEvents mnu_File As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_New As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_Open As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_Save As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_SaveAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_SeparateurOpen As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_File_RecentFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_SeparateurRecentFiles As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_File_Exit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Options As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Options_SeparateurLimitations As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Options_Configuration As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Help As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Help_Help As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Help_About As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMain As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolsMain_References As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_SeparateurBatiment As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolsMain_Loads As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_Parameters As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_Combinations As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_SeparateurCombinaisons As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolsMain_CalculationSheet As System.Windows.Forms.ToolStripButton
+    Friend WithEvents img_Main As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolsMain_Wind As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_Snow As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_New As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_Open As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_SeparateurSave As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolsMain_Save As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_Geometry As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_SeparateurParameters As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolsMain_Supports As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_Calculation As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Toolsmain_SeparateurCalculation As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_File_SeparateurNew As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_File_SeparateurClose As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Building As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Frame As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Building_Geometry As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Building_SeparateurPortalFrames As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Building_Wind As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Building_Snow As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Frame_Sections As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Frame_SupportsandConnections As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Frame_SeparateurSections As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Frame_SeparateurSupports As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Frame_Loads As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Frame_Combinations As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Frame_SeparateurCombinations As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Frame_Calculation As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Frame_SeparateurCalculattion As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Frame_CalculationSheet As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Help_SeparateurHelp As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_View As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View_Toolbars As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View_Toolbars_Standard As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View_Toolbars_Status As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View_Zoom As System.Windows.Forms.ToolStripMenuItem
+
+End Class

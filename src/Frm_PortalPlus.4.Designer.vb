@@ -1,0 +1,56 @@
+Partial Class Frm_PortalPlus
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnu_Frame_SeparateurFloorBeam As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolsMain_LateralRestraints As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnu_Frame_LateralRestraints As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View_Display_LateralRestraints As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMain_SeparateurFloorBeam As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolsMain_SeparateurSections As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolsMain_SeparateurLateralRestraints As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Options_Catalog As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View_Display_Sections As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Frame_Hauches As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolsMain_Haunches As System.Windows.Forms.ToolStripButton
+    Friend WithEvents StatusBar_lbl_Unit As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents mnu_View_Display_SteelGrade As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_DefaultFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View_Display_FE As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lstupdown_RestraintSize As System.Windows.Forms.NumericUpDown
+    Friend WithEvents PrintDocument_Main As System.Drawing.Printing.PrintDocument
+    Friend WithEvents PrintDialog_Main As System.Windows.Forms.PrintDialog
+    Friend WithEvents PrintPreviewDialog_Main As System.Windows.Forms.PrintPreviewDialog
+    Friend WithEvents mnu_File_Print As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_SeparateurPrint As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_File_PrintPreview As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_PageSetup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PageSetupDialog_Main As System.Windows.Forms.PageSetupDialog
+    Friend WithEvents mnu_File_CopyImage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Toolbar_Graphique As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Toolbar_Graphique_Layers As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Toolbar_Graphique_References As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Toolbar_Graphique_LateralRestraints As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Toolbar_Graphique_FE As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Toolbar_Graphique_Supports As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Toolbar_Graphique_Loads As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Toolbar_Graphique_Dimensions As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Toolbar_Graphique_SteelGrade As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Toolbar_Graphique_Sections As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolsMain_Opennings As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_DisplayAllFrames As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsMain_LoadCases As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Toolbar_Graphique_Expert As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents StatusBar_RestraintSize As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents cmb_LoadCase As System.Windows.Forms.ComboBox
+    Friend WithEvents mnu_Frame_LoadCases As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Toolbar_Graphique_NodesID As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Toolbar_Graphique_ElementsID As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents mnu_View_Display_ElementsID As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View_Display_NodesID As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Building_AllFrames As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Split_Niveau3 As System.Windows.Forms.SplitContainer
+    Friend WithEvents panel_Layers As System.Windows.Forms.Panel
+    Friend WithEvents split_panelLayers As System.Windows.Forms.SplitContainer
+    Friend WithEvents Frm_Layers_btn_Close As System.Windows.Forms.Button
+End Class

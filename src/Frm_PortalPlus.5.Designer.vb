@@ -1,0 +1,57 @@
+Partial Class Frm_PortalPlus
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lbl_Frm_Layers_Title As System.Windows.Forms.Label
+    Friend WithEvents grp_Layers As System.Windows.Forms.GroupBox
+    Friend WithEvents tab_PortalPlus_btn_Close As System.Windows.Forms.Button
+    Friend WithEvents panel_Results As System.Windows.Forms.Panel
+    Friend WithEvents split_panelResults As System.Windows.Forms.SplitContainer
+    Friend WithEvents panelResults_btn_Close As System.Windows.Forms.Button
+    Friend WithEvents lbl_panelResults As System.Windows.Forms.Label
+    Friend WithEvents grp_panelResults_Case As System.Windows.Forms.GroupBox
+    Friend WithEvents cmb_panelResults_Case As System.Windows.Forms.ComboBox
+    Friend WithEvents grp_panelResults_Type As System.Windows.Forms.GroupBox
+    Friend WithEvents cmb_panelResults_Type As System.Windows.Forms.ComboBox
+    Friend WithEvents Toolbar_Graphique_Results As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents mnu_View_Display_Results As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chk_panelResults_N As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_panelResults_M As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_panelResults_V As System.Windows.Forms.CheckBox
+    Friend WithEvents mnu_Results_Type As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Results_Case As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Results_DeformedShape As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Results_Case_Case As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents split_Niveau4 As System.Windows.Forms.SplitContainer
+    Friend WithEvents txt_Tag As System.Windows.Forms.TextBox
+    Friend WithEvents grp_panelResults_Amplify As System.Windows.Forms.GroupBox
+    Friend WithEvents lstupdown_panelResults_Amplify As System.Windows.Forms.NumericUpDown
+    Friend WithEvents chk_panelResults_u As System.Windows.Forms.CheckBox
+    Friend WithEvents mnu_Results_N As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Results_V As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Results_M As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chk_panelResults_ShowValues As System.Windows.Forms.CheckBox
+    Friend WithEvents grp_panelResults_Values As System.Windows.Forms.GroupBox
+    Friend WithEvents mnu_Results_ShowValues As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Options_SheetPerso As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_ExportPEP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_SeparateurExport As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents txt_Fortran_VB As System.Windows.Forms.TextBox
+    Friend WithEvents txt_TagLTB As System.Windows.Forms.TextBox
+    Friend WithEvents grp_panelResults_Analysis As System.Windows.Forms.GroupBox
+    Friend WithEvents grp_panelResults_Imperfection As System.Windows.Forms.GroupBox
+    Friend WithEvents cmb_panelResults_Imperfection As System.Windows.Forms.ComboBox
+    Friend WithEvents mnu_Results_Analysis As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Results_Imperfection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Results_Analysis_Analysis As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents mnu_Results_Imperfection_Imperfection As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents cmb_panelResults_Analysis As System.Windows.Forms.ComboBox
+    Friend WithEvents mnu_Options_Parameters As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Options_SeparateurParameters As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents chk_NewMeteo As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_NewOuvertures As System.Windows.Forms.CheckBox
+    Friend WithEvents mnu_File_ExportNDC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_View_Display_Criteria As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Toolbar_Graphique_Critere As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents split_panelCriteria As System.Windows.Forms.SplitContainer
+    Friend WithEvents panelCriteria_btn_Close As System.Windows.Forms.Button
+End Class

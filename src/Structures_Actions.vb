@@ -1,0 +1,6 @@
+#Region "STRUCTURES"
+#End Region
+
+
+#Region "ENUMERATIONS"
+#End Region

@@ -1,0 +1,6 @@
+#Region "ENUMERATIONS"
+
+#End Region
+#Region "STRUCTURES"
+
+#End Region
