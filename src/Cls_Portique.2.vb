@@ -1,8 +1,6 @@
 Option Strict Off
 Option Explicit On
 Partial Public Class Cls_Portique
-    Private PERTURBATION As Double = 0.0001               ' valeur de perturbation destinée à casser la structure symétrique d'une portique bi-encastré se déplaçant latéralement (alpcr)
-    Public ContinuityFactor As Double = 1 'coefficient de rigidité lié à la transmission des réactions hyperstatiques. 
 
     'Déclaration des éléments structuraux
 

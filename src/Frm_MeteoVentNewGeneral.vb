@@ -45,6 +45,23 @@ Partial Public Class Frm_MeteoVentNewGeneral
 
     Const DECICONERROR As Single = 15.0
 
+    Private Enum Enu_Affichage
+        General
+        Sides
+        NdCalcul
+    End Enum
+
+    Private Enum Enu_LigneParam
+        Vide
+        CoefDirection
+        CoefOrography
+        CategorieTerrain
+        CoefTurbulence
+        ParamZ0
+        ParamZMin
+        ParamKR
+    End Enum
+
     Private AffType As Enu_Affichage
 
     ''' <summary>

@@ -2,8 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Partial Module Mod_NoteCalcul
-    Const HLIGNETABLE As Single = 1.4 'hauteur des lignes d'un tableau standard
-    Const HLIGNEENTETETABLE As Single = 1.8
 
 #Region "CAS DE CHARGES"
     'Description des cas de charges (en codes #NDCLOADCASES de Language_PortlaPlus.lng) du portique et de ses repères

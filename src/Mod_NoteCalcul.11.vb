@@ -2,8 +2,6 @@ Imports Cticm_Analys2D_PTP.Mod_Declarations
 Imports Cticm_Modal2D_NET.Mod_Declarations
 Imports Cticm_LTBN_PTP.Mod_Declarations
 Partial Module Mod_NoteCalcul
-    Private Const HLIGNETABLE As Single = 1.4!
-    Private Const HLIGNEENTETETABLE As Single = 1.8!
 
     Private Sub EditeCombinaisonsELS(ByVal iPortique As Integer, ByVal Langue As String)
         Dim Note As cls_LinesOfFile

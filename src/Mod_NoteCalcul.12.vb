@@ -16,7 +16,6 @@ Partial Module Mod_NoteCalcul
 
 	'Objets globaux pour le fichier des textes
 
-    Const HLIGNETABLE As Single = 1.4
 
 
 #End Region

@@ -9,8 +9,6 @@ Partial Module Mod_NoteCalcul
     'Constantes propres à ce module
     '-----------------
 
-    Private Const HLIGNETABLE As Single = 1.4
-    Private Const HLIGNEENTETETABLE As Single = 1.8
 
     ' Constante
 

@@ -6,7 +6,6 @@ Imports System.Math
 
 Partial Module Mod_NoteCalcul 
 
-    Const HLIGNETABLE As Single = 1.4
 
 #Region "EditeDeplacements_Element"
     Private Sub EditeDeplacements_Element(ByVal iPortique As Integer, ByVal iCasEF As Integer, ByVal wTab2() As Integer, _

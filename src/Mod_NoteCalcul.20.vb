@@ -7,7 +7,6 @@ Partial Module Mod_NoteCalcul
 #Region "Déclaration de variables, constantes..."
 
     ' ----- Mise en page -----
-    Private Const HLIGNETABLE As Single = 1.4 ' pas vertical entre 2 lignes dans les tableaux des NdC
 
     ' ----- Mise en page -----
 #End Region

@@ -14,7 +14,6 @@ Partial Module Mod_NoteCalcul
     ''' Used here only as the metre-to-centimetre factor for the printed abscissa: xElem = 2.35
     ''' prints as "235.0 cm".
     ''' </summary>
-    Private Const ALPHACRLIM As Double = 100.0#
 
 #End Region
 

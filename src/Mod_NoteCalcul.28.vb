@@ -7,7 +7,6 @@ Partial Module Mod_NoteCalcul
     ''' <summary>
     ''' Hauteur de ligne dans le tableau de résultats
     ''' </summary>
-    Const HLIGNETABLE As Single = 1.4
 
 #End Region
 

@@ -5,7 +5,6 @@ Partial Module Mod_NoteCalcul
     ''' <summary>
     ''' This is the row height passed to every InitLigneTableauNdC call in the continuity table.
     ''' </summary>
-    Private Const HLIGNETABLE As Single = 1.4
 
 #Region "Paramètres et Caractéristiques Globales"
 

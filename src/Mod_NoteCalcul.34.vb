@@ -493,8 +493,6 @@ Module Mod_NoteCalculGeo
     '---------------------------------------------------------------------------------------------------
     '                  1  -  CONSTANTES
     '---------------------------------------------------------------------------------------------------
-    Private Const HLIGNETABLE As Single = 1.4
-    Private Const HLIGNEENTETETABLE As Single = 1.8
 
     Private Const TABW1 As String = "\TW1"
     Private Const TABW2 As String = "\TW2"

@@ -9,11 +9,9 @@ Partial Module Mod_NoteCalcul
     ''' <summary>
     ''' This is the height of every table row, header rows included.
     ''' </summary>
-    Private Const HLIGNETABLE As Single = 1.4 'En cm
     ''' <summary>
     ''' This is the factor of 100 that turns Longueur into the cm shown in the unit row below.
     ''' </summary>
-    Private Const ALPHACRLIM As Double = 100.0
 
 #End Region
 

@@ -8,8 +8,6 @@ Imports System.Math
 
 Partial Module Mod_NoteCalcul
 
-    Const HLIGNETABLE As Single = 1.4
-    Const ALPHACRLIM As Double = 100.0#
     ''' <summary>
     ''' Writes the lateral-restraints section for portal iPortique, with labels taken from the
     ''' language file for Langue.

@@ -10,11 +10,9 @@ Partial Module Mod_NoteCalculVent
     ''' <summary>
     ''' Row height of ordinary table rows, in note lines.
     ''' </summary>
-    Private Const HLIGNETABLE As Single = 1.4!
     ''' <summary>
     ''' Row height used for table headers. It is also counted in the roof page-break test.
     ''' </summary>
-    Private Const HLIGNEENTETETABLE As Single = 1.8!
     'Bloc en lecture seule sur les tabulations
     Private Const TABW2 As String = "\TW2"
     ''' <summary>

@@ -3,8 +3,6 @@ Partial Module Mod_NoteCalculVent
     ''' <summary>
     ''' Row heights in note line units. Page-fit checks compare them against the 56-unit page limit.
     ''' </summary>
-    Private Const HLIGNETABLE As Single = 1.4F
-    Private Const HLIGNEENTETETABLE As Single = 1.8F
 
     Private Const TABW3 As String = "\TW3"
 

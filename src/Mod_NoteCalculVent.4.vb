@@ -4,8 +4,6 @@ Option Explicit On
 Imports System.Math
 Partial Module Mod_NoteCalculVent
 
-    Private Const HLIGNETABLE As Single = 1.4
-    Private Const HLIGNEENTETETABLE As Single = 1.8
 
 #Region "Bilan des Pressions et Dépressions"
 

@@ -4,8 +4,6 @@ Partial Module Mod_NoteCalculVent
     ''' Row heights are in report lines. They are added to MyNote.nbLignes and compared against the
     ''' 56-line page limit.
     ''' </summary>
-    Private Const HLIGNETABLE As Single = 1.4
-    Private Const HLIGNEENTETETABLE As Single = 1.8
 
 #Region "Calcul vent et notes de calcul"
 

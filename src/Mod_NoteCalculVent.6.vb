@@ -14,8 +14,6 @@ Partial Module Mod_NoteCalculVent
     ''' Row heights in the same line units as MyNote.nbLignes. Every page check compares that count
     ''' against 56.
     ''' </summary>
-    Private Const HLIGNETABLE As Single = 1.4F
-    Private Const HLIGNEENTETETABLE As Single = 1.8F
 
     ''' <summary>
     ''' Edition des résultats
