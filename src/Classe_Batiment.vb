@@ -63,10 +63,6 @@ Partial Public Class Cls_Batiment
         Dim hbat As Double  'Hauteur maximale du bâtiment
         Dim b As Double  'Largeur du bâtiment (m)  (perpendiculaire à la façade sous le vent), dépend de la direction du vent
         Dim InitListeCOMP As Boolean
-        Dim CompChargesVentLongLat As Cls_CmpChargesVent
-        Dim CompChargesVentCroisLat As Cls_CmpChargesVent
-        Dim CompChargesVentLongCrois As Cls_CmpChargesVent
-        Dim CompChargesVentCroisCrois As Cls_CmpChargesVent
         Dim slLongNombreConfigLocale As Integer
         Dim slCroisNombreConfigLocale As Integer
         Dim cpe As String
@@ -359,13 +355,13 @@ Partial Public Class Cls_Batiment
         Dim i As Integer, j As Integer
 
         'Pour chaque cas d'altitude, on ajoute un cas de charges par coefficient de forme Mi
-        For i = 0 To Get_NombreCasNeigeAvecAccumulation(True)
+        For i = 0 To NombreCasNeigeAvecAccumulation(True)
             'Deux conditions: 
             '- inférieur à 1000 m
             '- supérieur à 1000 m
             If Neige.Altitude <= 1000.0 Then
                 ' The loop bound is inclusive, so a count of 2 from
-                ' Get_NombreCasNeigeAvecAccumulation gives three cases, S1 to S3. An altitude of
+                ' NombreCasNeigeAvecAccumulation gives three cases, S1 to S3. An altitude of
                 ' exactly 1000 m still uses the _inf1000 coefficients.
                 Portiques(iPortique).CasCharges.Add( _
                                     New Cls_CasDeCharges(Enu_TypeCasCharges.Neige, _
@@ -439,7 +435,7 @@ Partial Public Class Cls_Batiment
         End If
 
         'Pour chaque cas, on ajoute un cas de charges par coefficient de forme Mi
-        For i = 0 To Get_NombreCasNeigeAvecAccumulation(False)
+        For i = 0 To NombreCasNeigeAvecAccumulation(False)
             'Cas accidentels de la neige
             'Si 1er cas de neige accidentelle ou si Eurocode
             If i = 0 OrElse Parameters.Standard = enu_Reglements.Eurocode Then

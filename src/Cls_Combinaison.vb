@@ -126,7 +126,7 @@ Public Class Cls_Combinaison
         End Get
     End Property
 
-    ReadOnly Property lResultatNonCombinable(ByVal TypeImperfection As Enu_TypeImperfections) As Boolean
+    Default Public ReadOnly Property lResultatNonCombinable(ByVal TypeImperfection As Enu_TypeImperfections) As Boolean
         Get
             ' True only for an active second-order combination whose imperfection flag matches the
             ' requested type: any type but Sans with lImperfection set, or Sans with it cleared.

@@ -1094,7 +1094,7 @@ Public Class Cls_Element
                 ' Internal lengths are divided by the cm unit factor, raised to the power 4 or 6
                 ' for inertia and warping constants. The solver works in cm and daN, the units
                 ' SaveModelLTB writes.
-                .BARRES.LONGPROJ(i) = CSng((lst_Nodes(i).x - lst_Nodes(i - 1).x) / kUnitLongueur(enu_TypeLongueur.cm))
+                .BARRES.LONGPROJ(i) = CSng((lst_Nodes(i).x - lst_Nodes(i - 1).x) / kUnitLongueur(enu_UnitLongueur.cm))
                 If lst_Nodes.Item(i).Jarret.lJarret OrElse lst_Nodes.Item(i - 1).Jarret.lJarret Then
                     If lst_Nodes.Item(i).Jarret.lJarret Then
                         leftJarret = lst_Nodes.Item(i).Jarret.Dh
@@ -1111,19 +1111,19 @@ Public Class Cls_Element
                     ' leftJarret and rightJarret are reused as scratch depths.
                     MyJarret.Dh = (leftJarret + rightJarret) / 2
                     MyJarret.lJarret = True
-                    .BARRES.RYZ(i) = CSng(Section.Hi0(MyJarret) / kUnitLongueur(enu_TypeLongueur.cm))
-                    .BARRES.IT(i) = CSng(Section.HIt(MyJarret) / kUnitLongueur(enu_TypeLongueur.cm) ^ 4)
-                    .BARRES.IZ(i) = CSng(Section.HIzz(MyJarret) / kUnitLongueur(enu_TypeLongueur.cm) ^ 4)
-                    .BARRES.IW(i) = CSng(Section.HIw(MyJarret) / kUnitLongueur(enu_TypeLongueur.cm) ^ 6)
-                    .BARRES.BETAZ(i) = CSng(Section.Hbetaz(MyJarret) / kUnitLongueur(enu_TypeLongueur.cm))
-                    .BARRES.ZCG(i) = CSng(Section.HzS(MyJarret) / kUnitLongueur(enu_TypeLongueur.cm))
+                    .BARRES.RYZ(i) = CSng(Section.Hi0(MyJarret) / kUnitLongueur(enu_UnitLongueur.cm))
+                    .BARRES.IT(i) = CSng(Section.HIt(MyJarret) / kUnitLongueur(enu_UnitLongueur.cm) ^ 4)
+                    .BARRES.IZ(i) = CSng(Section.HIzz(MyJarret) / kUnitLongueur(enu_UnitLongueur.cm) ^ 4)
+                    .BARRES.IW(i) = CSng(Section.HIw(MyJarret) / kUnitLongueur(enu_UnitLongueur.cm) ^ 6)
+                    .BARRES.BETAZ(i) = CSng(Section.Hbetaz(MyJarret) / kUnitLongueur(enu_UnitLongueur.cm))
+                    .BARRES.ZCG(i) = CSng(Section.HzS(MyJarret) / kUnitLongueur(enu_UnitLongueur.cm))
                 Else
-                    .BARRES.RYZ(i) = CSng(Section.i0 / kUnitLongueur(enu_TypeLongueur.cm))
-                    .BARRES.IT(i) = CSng(Section.It / kUnitLongueur(enu_TypeLongueur.cm) ^ 4)
-                    .BARRES.IZ(i) = CSng(Section.Izz / kUnitLongueur(enu_TypeLongueur.cm) ^ 4)
-                    .BARRES.IW(i) = CSng(Section.Iw / kUnitLongueur(enu_TypeLongueur.cm) ^ 6)
-                    .BARRES.BETAZ(i) = CSng(Section.betaz / kUnitLongueur(enu_TypeLongueur.cm))
-                    .BARRES.ZCG(i) = CSng(Section.zS / kUnitLongueur(enu_TypeLongueur.cm))
+                    .BARRES.RYZ(i) = CSng(Section.i0 / kUnitLongueur(enu_UnitLongueur.cm))
+                    .BARRES.IT(i) = CSng(Section.It / kUnitLongueur(enu_UnitLongueur.cm) ^ 4)
+                    .BARRES.IZ(i) = CSng(Section.Izz / kUnitLongueur(enu_UnitLongueur.cm) ^ 4)
+                    .BARRES.IW(i) = CSng(Section.Iw / kUnitLongueur(enu_UnitLongueur.cm) ^ 6)
+                    .BARRES.BETAZ(i) = CSng(Section.betaz / kUnitLongueur(enu_UnitLongueur.cm))
+                    .BARRES.ZCG(i) = CSng(Section.zS / kUnitLongueur(enu_UnitLongueur.cm))
                 End If
                 '--------------------------------------------------------------------------------------------
                 'ANALYSE ENTIEREMENT ELASTIQUE
@@ -1138,9 +1138,9 @@ Public Class Cls_Element
                 ' stay 0 from ReDim.
                 .BARRES.TAPEREFFECT(i) = IIf(lst_Nodes(i - 1).Jarret.lJarret OrElse lst_Nodes(i).Jarret.lJarret, True, False)
                 If .BARRES.TAPEREFFECT(i) Then
-                    .BARRES.IPSI(i) = CSng(IpsiElem(i) / kUnitLongueur(enu_TypeLongueur.cm) ^ 4)
-                    .BARRES.IWPSI(i) = CSng(IwpsiElem(i) / kUnitLongueur(enu_TypeLongueur.cm) ^ 5)
-                    .BARRES.IPSIY(i) = CSng(IpsiyElem(i) / kUnitLongueur(enu_TypeLongueur.cm) ^ 4)
+                    .BARRES.IPSI(i) = CSng(IpsiElem(i) / kUnitLongueur(enu_UnitLongueur.cm) ^ 4)
+                    .BARRES.IWPSI(i) = CSng(IwpsiElem(i) / kUnitLongueur(enu_UnitLongueur.cm) ^ 5)
+                    .BARRES.IPSIY(i) = CSng(IpsiyElem(i) / kUnitLongueur(enu_UnitLongueur.cm) ^ 4)
                 End If
 
                 'SI EFFET DE SEMELLE FILANTE alors on étend la valeur de IPSI jusqu'au Jarret
@@ -1205,7 +1205,7 @@ Public Class Cls_Element
                 For i = 1 To nbNodes + 1
                     ' ZN is the negated distance from the shear centre to the top fibre (see
                     ' zSTop), using the node's own depth on a haunch.
-                    .ZN(i) = CSng(-zSTop(lst_Nodes(i - 1)) / kUnitLongueur(enu_TypeLongueur.cm))
+                    .ZN(i) = CSng(-zSTop(lst_Nodes(i - 1)) / kUnitLongueur(enu_UnitLongueur.cm))
                     .RV(i) = 0 : .RT(i) = 0 : .RVP(i) = 0 : .RTP(i) = 0
                     If lst_Nodes(i - 1).lMaintien Then
                         Select Case lst_Nodes(i - 1).Maintien.Type
@@ -1218,15 +1218,15 @@ Public Class Cls_Element
                                     ' A top-flange restraint sits at the node's zSTop distance and
                                     ' a bottom-flange restraint at its zSBottom value, which is
                                     ' negative.
-                                    .ZRC(i) = CSng((lst_Nodes(i - 1).Jarret.Dh - (Section.HzS(lst_Nodes(i - 1).Jarret) + Section.HzG(lst_Nodes(i - 1).Jarret))) / kUnitLongueur(enu_TypeLongueur.cm))
+                                    .ZRC(i) = CSng((lst_Nodes(i - 1).Jarret.Dh - (Section.HzS(lst_Nodes(i - 1).Jarret) + Section.HzG(lst_Nodes(i - 1).Jarret))) / kUnitLongueur(enu_UnitLongueur.cm))
                                 Else
-                                    .ZRC(i) = CSng((Section.H - (Section.zS + Section.zG)) / kUnitLongueur(enu_TypeLongueur.cm))
+                                    .ZRC(i) = CSng((Section.H - (Section.zS + Section.zG)) / kUnitLongueur(enu_UnitLongueur.cm))
                                 End If
                             Case enu_TypeMaintien.SemelleInf
                                 If lst_Nodes(i - 1).Jarret.lJarret Then
-                                    .ZRC(i) = CSng(-(Section.HzS(lst_Nodes(i - 1).Jarret) + Section.HzG(lst_Nodes(i - 1).Jarret)) / kUnitLongueur(enu_TypeLongueur.cm))
+                                    .ZRC(i) = CSng(-(Section.HzS(lst_Nodes(i - 1).Jarret) + Section.HzG(lst_Nodes(i - 1).Jarret)) / kUnitLongueur(enu_UnitLongueur.cm))
                                 Else
-                                    .ZRC(i) = CSng(-(Section.zS + Section.zG) / kUnitLongueur(enu_TypeLongueur.cm))
+                                    .ZRC(i) = CSng(-(Section.zS + Section.zG) / kUnitLongueur(enu_UnitLongueur.cm))
                                 End If
                         End Select
                         .RV(i) = -1   'CONTRAINTE INFINIE EN TRANSLATION HORIZONTALE
@@ -1364,15 +1364,15 @@ Public Class Cls_Element
                 MyPortique.SollicitationsEnX(ElementsEFAll.Item(IDebCalc), lst_Nodes.Item(i).x - RepereXSENS, Wxzero, NormaleWx, Mz3zero, Mb2zero, Mz3xzero, Mb2xzero, NormaleZx)
                 ' MY1 is the moment at the element's left node, in daN·cm after dividing by the cm
                 ' and daN factors. FN is negated, and the right-node value is added further down.
-                ModeleLTBeamN.SOLLICITATIONS.MY1(i + 1) = CSng(Mb2zero(0) / kUnitLongueur(enu_TypeLongueur.cm) / kUnitForce(enu_TypeForce.Dan))
-                ModeleLTBeamN.SOLLICITATIONS.FN(i + 1) = CSng(-1 * NormaleWx(0) / kUnitForce(enu_TypeForce.Dan))
+                ModeleLTBeamN.SOLLICITATIONS.MY1(i + 1) = CSng(Mb2zero(0) / kUnitLongueur(enu_UnitLongueur.cm) / kUnitForce(enu_UnitForce.daN))
+                ModeleLTBeamN.SOLLICITATIONS.FN(i + 1) = CSng(-1 * NormaleWx(0) / kUnitForce(enu_UnitForce.daN))
                 WzeroJarret1(i + 1) = Mz3zero(0)
             Else
                 '----------PROPAGATION DES SOLLICITATIONS POUR LES ELEMENTS LTB APPARTENANT AU DERNIER ELEMENT FE--------------
-                ModeleLTBeamN.SOLLICITATIONS.MY1(i + 1) = CSng(Mb2zero(Mb2zero.GetUpperBound(0)) / kUnitLongueur(enu_TypeLongueur.cm) / kUnitForce(enu_TypeForce.Dan))
+                ModeleLTBeamN.SOLLICITATIONS.MY1(i + 1) = CSng(Mb2zero(Mb2zero.GetUpperBound(0)) / kUnitLongueur(enu_UnitLongueur.cm) / kUnitForce(enu_UnitForce.daN))
                 ' Beyond the last FE bar, the last station of its arrays is used for every
                 ' remaining LTB element.
-                ModeleLTBeamN.SOLLICITATIONS.FN(i + 1) = CSng(-1 * NormaleWx(NormaleWx.GetUpperBound(0)) / kUnitForce(enu_TypeForce.Dan))
+                ModeleLTBeamN.SOLLICITATIONS.FN(i + 1) = CSng(-1 * NormaleWx(NormaleWx.GetUpperBound(0)) / kUnitForce(enu_UnitForce.daN))
                 WzeroJarret1(i + 1) = Mz3zero(Mz3zero.GetUpperBound(0))
             End If
 
@@ -1394,12 +1394,12 @@ Public Class Cls_Element
 
                 '----------VALEURS AU DEUXIEME NOEUD--------------
                 MyPortique.SollicitationsEnX(ElementsEFAll.Item(IDebCalc), lst_Nodes.Item(i + 1).x - RepereXSENS, Wxzero, NormaleWx, Mz3zero, Mb2zero, Mz3xzero, Mb2xzero, NormaleZx)
-                ModeleLTBeamN.SOLLICITATIONS.MY2(i + 1) = CSng(Mb2zero(0) / kUnitLongueur(enu_TypeLongueur.cm) / kUnitForce(enu_TypeForce.Dan))
-                ModeleLTBeamN.SOLLICITATIONS.FN(i + 1) += CSng(-1 * NormaleWx(0) / kUnitForce(enu_TypeForce.Dan))
+                ModeleLTBeamN.SOLLICITATIONS.MY2(i + 1) = CSng(Mb2zero(0) / kUnitLongueur(enu_UnitLongueur.cm) / kUnitForce(enu_UnitForce.daN))
+                ModeleLTBeamN.SOLLICITATIONS.FN(i + 1) += CSng(-1 * NormaleWx(0) / kUnitForce(enu_UnitForce.daN))
                 WzeroJarret2(i + 1) = Mz3zero(0)
             Else
-                ModeleLTBeamN.SOLLICITATIONS.MY2(i + 1) = CSng(Mb2zero(Mb2zero.GetUpperBound(0)) / kUnitLongueur(enu_TypeLongueur.cm) / kUnitForce(enu_TypeForce.Dan))
-                ModeleLTBeamN.SOLLICITATIONS.FN(i + 1) += CSng(-1 * NormaleWx(NormaleWx.GetUpperBound(0)) / kUnitForce(enu_TypeForce.Dan))
+                ModeleLTBeamN.SOLLICITATIONS.MY2(i + 1) = CSng(Mb2zero(Mb2zero.GetUpperBound(0)) / kUnitLongueur(enu_UnitLongueur.cm) / kUnitForce(enu_UnitForce.daN))
+                ModeleLTBeamN.SOLLICITATIONS.FN(i + 1) += CSng(-1 * NormaleWx(NormaleWx.GetUpperBound(0)) / kUnitForce(enu_UnitForce.daN))
                 WzeroJarret2(i + 1) = Mz3zero(Mz3zero.GetUpperBound(0))
             End If
 
@@ -1468,18 +1468,18 @@ Public Class Cls_Element
                             ReDim Preserve .XLFZ(.NFZ)      'X / Fv(Xmoment1=X si moment +, else 0) / ZC 
                             ReDim Preserve .FZ(.NFZ)
                             ReDim Preserve .ZFZC(.NFZ)
-                            .XLFZ(.NFZ) = CSng(ChargesConcentreesELU(j).x / kUnitLongueur(enu_TypeLongueur.cm))
+                            .XLFZ(.NFZ) = CSng(ChargesConcentreesELU(j).x / kUnitLongueur(enu_UnitLongueur.cm))
                             If ChargesConcentreesELU(j).Repere <> Enu_Reperes.Local Then
 
                                 ' Global components are projected onto the member normal with
                                 ' |Angle|. Fv = 10, Fh = 0 and Angle = 0.1 rad give about 9.95
                                 ' before unit conversion.
-                                .FZ(.NFZ) = CSng((ChargesConcentreesELU(j).Fv * Math.Cos(Math.Abs(Angle)) - ChargesConcentreesELU(j).Fh * Math.Sin(Math.Abs(Angle))) / kUnitForce(enu_TypeForce.Dan))
+                                .FZ(.NFZ) = CSng((ChargesConcentreesELU(j).Fv * Math.Cos(Math.Abs(Angle)) - ChargesConcentreesELU(j).Fh * Math.Sin(Math.Abs(Angle))) / kUnitForce(enu_UnitForce.daN))
 
                             Else
-                                .FZ(.NFZ) = CSng(ChargesConcentreesELU(j).Fv / kUnitForce(enu_TypeForce.Dan))
+                                .FZ(.NFZ) = CSng(ChargesConcentreesELU(j).Fv / kUnitForce(enu_UnitForce.daN))
                             End If
-                            .ZFZC(.NFZ) = CSng(zSNL / kUnitLongueur(enu_TypeLongueur.cm))
+                            .ZFZC(.NFZ) = CSng(zSNL / kUnitLongueur(enu_UnitLongueur.cm))
                         End If
                     End If
                 Next
@@ -1583,14 +1583,14 @@ Public Class Cls_Element
                                         ReDim Preserve .XLQZ2(.NQZ)     'X2 = X1 + LongeurImpacte,
                                         ReDim Preserve .QZ2(.NQZ)       'QVx2,
                                         ReDim Preserve .ZQZC(.NQZ)      'ZC
-                                        .XLQZ1(.NQZ) = CSng((MyCharge.x1 + (MyCharge.x2 - MyCharge.x1) * (iCount - 1) / contLTB) / kUnitLongueur(enu_TypeLongueur.cm))
-                                        .QZ1(.NQZ) = CSng((MyCharge.qv1 + (MyCharge.qv2 - MyCharge.qv1) * (iCount - 1) / contLTB) / kUnitForce(enu_TypeForce.Dan) * kUnitLongueur(enu_TypeLongueur.cm))
-                                        .XLQZ2(.NQZ) = CSng((MyCharge.x1 + (MyCharge.x2 - MyCharge.x1) * iCount / contLTB) / kUnitLongueur(enu_TypeLongueur.cm))
-                                        .QZ2(.NQZ) = CSng((MyCharge.qv1 + (MyCharge.qv2 - MyCharge.qv1) * iCount / contLTB) / kUnitForce(enu_TypeForce.Dan) * kUnitLongueur(enu_TypeLongueur.cm))
+                                        .XLQZ1(.NQZ) = CSng((MyCharge.x1 + (MyCharge.x2 - MyCharge.x1) * (iCount - 1) / contLTB) / kUnitLongueur(enu_UnitLongueur.cm))
+                                        .QZ1(.NQZ) = CSng((MyCharge.qv1 + (MyCharge.qv2 - MyCharge.qv1) * (iCount - 1) / contLTB) / kUnitForce(enu_UnitForce.daN) * kUnitLongueur(enu_UnitLongueur.cm))
+                                        .XLQZ2(.NQZ) = CSng((MyCharge.x1 + (MyCharge.x2 - MyCharge.x1) * iCount / contLTB) / kUnitLongueur(enu_UnitLongueur.cm))
+                                        .QZ2(.NQZ) = CSng((MyCharge.qv1 + (MyCharge.qv2 - MyCharge.qv1) * iCount / contLTB) / kUnitForce(enu_UnitForce.daN) * kUnitLongueur(enu_UnitLongueur.cm))
                                         ' Each segment's load height is taken at its midpoint, so
                                         ' the height steps from zSNL1 towards zSNL2 along the
                                         ' load.
-                                        .ZQZC(.NQZ) = CSng((zSNL1 + (zSNL2 - zSNL1) * (iCount - 0.5) / contLTB) / kUnitLongueur(enu_TypeLongueur.cm))
+                                        .ZQZC(.NQZ) = CSng((zSNL1 + (zSNL2 - zSNL1) * (iCount - 0.5) / contLTB) / kUnitLongueur(enu_UnitLongueur.cm))
                                     Next
                                 Else
                                     '----------CHARGE PONCTUELLE--------------
@@ -1600,9 +1600,9 @@ Public Class Cls_Element
                                     ReDim Preserve .ZFZC(.NFZ)
                                     ' A short load becomes one point load at the middle of its
                                     ' span, at the mean height.
-                                    .XLFZ(.NFZ) = CSng((MyCharge.x1 + MyCharge.x2) / 2 / kUnitLongueur(enu_TypeLongueur.cm))
-                                    .FZ(.NFZ) = CSng((MyCharge.qv1 + MyCharge.qv2) / 2 / kUnitForce(enu_TypeForce.Dan))
-                                    .ZFZC(.NFZ) = CSng((zSNL1 + zSNL2) / 2 / kUnitLongueur(enu_TypeLongueur.cm))
+                                    .XLFZ(.NFZ) = CSng((MyCharge.x1 + MyCharge.x2) / 2 / kUnitLongueur(enu_UnitLongueur.cm))
+                                    .FZ(.NFZ) = CSng((MyCharge.qv1 + MyCharge.qv2) / 2 / kUnitForce(enu_UnitForce.daN))
+                                    .ZFZC(.NFZ) = CSng((zSNL1 + zSNL2) / 2 / kUnitLongueur(enu_UnitLongueur.cm))
                                 End If
                             End If
                         End If

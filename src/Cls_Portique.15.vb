@@ -349,9 +349,7 @@ Partial Public Class Cls_Portique
 
 		nbCombinaisonsELUACalculer = 0
 		For iCombi = 0 To CombinaisonsELU.Count - 1
-			' lActive is not checked here, so inactive combinations with computed imperfections
-			' are counted too.
-			If CombinaisonsELU.Item(iCombi).bImperfectionsCalculees(TypeImperfection) Then nbCombinaisonsELUACalculer = nbCombinaisonsELUACalculer + 1
+			If CombinaisonsELU.Item(iCombi).lResultatNonCombinable(TypeImperfection) Then nbCombinaisonsELUACalculer = nbCombinaisonsELUACalculer + 1
 		Next iCombi
 
 	End Function

@@ -338,7 +338,7 @@ Partial Public Class Cls_Portique
                                         ' PoteauxFaitage(k \ 2) is read for every active load of
                                         ' this combination on this rafter, whatever
                                         ' ElementEnTravee says for the span.
-                                        If IsGreaterOrEqual(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) AndAlso IsSmallerOrEqual(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
+                                        If IsGreaterOrEqual(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) AndAlso IsSmallerOrEqual(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
                                             'Si la charge est comprise entre pied de poteau et nœud milieu de la poutre ou du poteau de faitage
                                             minc = New Cls_MasseConcentree(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Poutres.Item(k).ChargesConcentreesELU.Item(m).Fv)
 
@@ -351,7 +351,7 @@ Partial Public Class Cls_Portique
                                             ' The position is rescaled to 0..1 between the
                                             ' element's nodes, measured from the ridge post's key
                                             ' node 1.
-                                            minc.x = (minc.x - Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) / (Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) - Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1)))
+                                            minc.x = (minc.x - Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) / (Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) - Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1)))
 
                                             'appliquer la charge concentrée :
                                             If IsGreater(minc.M, 0) Then .AppliquerMasseConcentreeSurBarre(indice, NumOrdreElement, minc)
@@ -369,15 +369,15 @@ Partial Public Class Cls_Portique
                                         ' The comparison uses the same horizontal projections as
                                         ' for the first rafters, but from the ridge post's key
                                         ' node 1.
-                                        If (Poutres.Item(k).ChargesRepartiesELU.Item(m).x1 * Cos(Poutres.Item(k).Angle) < Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) * Cos(ModeleModal.AngleBarre(NumOrdreElement))) AndAlso (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 * Cos(Poutres.Item(k).Angle) > Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1)) * Cos(ModeleModal.AngleBarre(NumOrdreElement))) Then
+                                        If (Poutres.Item(k).ChargesRepartiesELU.Item(m).x1 * Cos(Poutres.Item(k).Angle) < Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) * Cos(ModeleModal.AngleBarre(NumOrdreElement))) AndAlso (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 * Cos(Poutres.Item(k).Angle) > Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1)) * Cos(ModeleModal.AngleBarre(NumOrdreElement))) Then
                                             mrep = New Cls_MasseRepartie(Poutres.Item(k).ChargesRepartiesELU.Item(m).x1, Poutres.Item(k).ChargesRepartiesELU.Item(m).x2, 0, 0)
 
-                                            If mrep.x1 * Cos(Poutres.Item(k).Angle) <= Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1)) * Cos(ModeleModal.AngleBarre(NumOrdreElement)) Then
+                                            If mrep.x1 * Cos(Poutres.Item(k).Angle) <= Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1)) * Cos(ModeleModal.AngleBarre(NumOrdreElement)) Then
                                                 mrep.x1 = 0
                                                 ' The distance to node 1 is carried back onto the
                                                 ' rafter's abscissa before interpolating, as for the
                                                 ' first rafters.
-                                                c = (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 - ((Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1)) * Cos(ModeleModal.AngleBarre(NumOrdreElement))) / Cos(Poutres.Item(k).Angle))) / (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(k).ChargesRepartiesELU.Item(m).x1)
+                                                c = (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 - ((Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1)) * Cos(ModeleModal.AngleBarre(NumOrdreElement))) / Cos(Poutres.Item(k).Angle))) / (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(k).ChargesRepartiesELU.Item(m).x1)
 
                                                 If Poutres.Item(k).ChargesRepartiesELU.Item(m).Repere <> Enu_Reperes.Globale Then
                                                     mrep.m1 = (c * (Poutres.Item(k).ChargesRepartiesELU.Item(m).qv1 - Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2) * Cos(Poutres.Item(k).Angle) + (c * (Poutres.Item(k).ChargesRepartiesELU.Item(m).qh1 - Poutres.Item(k).ChargesRepartiesELU.Item(m).qh2) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qh2) * Sin(-Poutres.Item(k).Angle)
@@ -388,7 +388,7 @@ Partial Public Class Cls_Portique
                                                 ' The start is carried onto the element's slope by
                                                 ' cos(Angle) / cos(AngleBarre) and then rescaled to
                                                 ' 0..1.
-                                                mrep.x1 = ((((Poutres.Item(k).ChargesRepartiesELU.Item(m).x1 * Cos(Poutres.Item(k).Angle)) / Cos(ModeleModal.AngleBarre(NumOrdreElement))) - Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) / (Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) - Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))))
+                                                mrep.x1 = ((((Poutres.Item(k).ChargesRepartiesELU.Item(m).x1 * Cos(Poutres.Item(k).Angle)) / Cos(ModeleModal.AngleBarre(NumOrdreElement))) - Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) / (Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) - Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))))
 
                                                 If (Poutres.Item(k).ChargesRepartiesELU.Item(m).Repere <> Enu_Reperes.Globale) Then
                                                     mrep.m1 = Poutres.Item(k).ChargesRepartiesELU.Item(m).qv1 * Cos(Poutres.Item(k).Angle) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qh1 * Sin(-Poutres.Item(k).Angle)
@@ -399,11 +399,11 @@ Partial Public Class Cls_Portique
 
                                             mrep.m1 = -(mrep.m1) / 9.81
 
-                                            If mrep.x2 * Cos(Poutres.Item(k).Angle) > Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) * Cos(ModeleModal.AngleBarre(NumOrdreElement)) Then
+                                            If mrep.x2 * Cos(Poutres.Item(k).Angle) > Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) * Cos(ModeleModal.AngleBarre(NumOrdreElement)) Then
                                                 mrep.x2 = 1
                                                 ' This is the node 2 counterpart, with the same
                                                 ' carry-back through the two cosines.
-                                                c = (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 - ((Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) * Cos(ModeleModal.AngleBarre(NumOrdreElement))) / Cos(Poutres.Item(k).Angle))) / (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(k).ChargesRepartiesELU.Item(m).x1)
+                                                c = (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 - ((Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) * Cos(ModeleModal.AngleBarre(NumOrdreElement))) / Cos(Poutres.Item(k).Angle))) / (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(k).ChargesRepartiesELU.Item(m).x1)
 
                                                 If Poutres.Item(k).ChargesRepartiesELU.Item(m).Repere <> Enu_Reperes.Globale Then
                                                     mrep.m2 = (c * (Poutres.Item(k).ChargesRepartiesELU.Item(m).qv1 - Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2) * Cos(Poutres.Item(k).Angle) + (c * (Poutres.Item(k).ChargesRepartiesELU.Item(m).qh1 - Poutres.Item(k).ChargesRepartiesELU.Item(m).qh2) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qh2) * Sin(-Poutres.Item(k).Angle)
@@ -411,7 +411,7 @@ Partial Public Class Cls_Portique
                                                     mrep.m2 = c * (Poutres.Item(k).ChargesRepartiesELU.Item(m).qv1 - Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2
                                                 End If
                                             Else
-                                                mrep.x2 = ((((Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 * Cos(Poutres.Item(k).Angle)) / Cos(ModeleModal.AngleBarre(NumOrdreElement))) - Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) / (Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) - Distance2NoeudsModal(PoteauxFaitage.Item(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))))
+                                                mrep.x2 = ((((Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 * Cos(Poutres.Item(k).Angle)) / Cos(ModeleModal.AngleBarre(NumOrdreElement))) - Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) / (Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2)) - Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))))
 
                                                 If (Poutres.Item(k).ChargesRepartiesELU.Item(m).Repere <> Enu_Reperes.Globale) Then
                                                     mrep.m2 = Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2 * Cos(Poutres.Item(k).Angle) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qh2 * Sin(-Poutres.Item(k).Angle)
@@ -444,14 +444,14 @@ Partial Public Class Cls_Portique
                                         If PoutresPlancher(k).ChargesConcentreesELU.Item(m).iCasDeCharges = j Then
                                             ' For floor beams Repere and Fh are never read, so the
                                             ' frame of the load has no effect.
-                                            If IsGreaterOrEqual(PoutresPlancher(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoutresPlancher.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) AndAlso IsSmallerOrEqual(PoutresPlancher(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoutresPlancher.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
+                                            If IsGreaterOrEqual(PoutresPlancher(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoutresPlancher(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) AndAlso IsSmallerOrEqual(PoutresPlancher(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoutresPlancher(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
                                                 'Si la charge est comprise entre pied de poteau et nœud milieu de la poutre ou du poteau de faitage
                                                 minc = New Cls_MasseConcentree(PoutresPlancher(k).ChargesConcentreesELU.Item(m).x, PoutresPlancher(k).ChargesConcentreesELU.Item(m).Fv)
                                                 ' As elsewhere, dividing by 9.81 turns a negative
                                                 ' load into a positive mass.
                                                 minc.M = -(minc.M) / 9.81
                                                 'appliquer la charge concentrée :
-                                                minc.x = (minc.x - Distance2NoeudsModal(PoutresPlancher.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) / (Distance2NoeudsModal(PoutresPlancher.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2)) - Distance2NoeudsModal(PoutresPlancher.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1)))
+                                                minc.x = (minc.x - Distance2NoeudsModal(PoutresPlancher(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) / (Distance2NoeudsModal(PoutresPlancher(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2)) - Distance2NoeudsModal(PoutresPlancher(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1)))
                                                 If IsGreater(minc.M, 0) Then .AppliquerMasseConcentreeSurBarre(indice, NumOrdreElement, minc)
                                             End If
                                         End If

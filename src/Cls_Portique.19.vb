@@ -89,7 +89,7 @@ Partial Public Class Cls_Portique
 
                                             'Repérage de la position des charges concentrées appliquées par rapport aux éléments
                                             'Cas d'un neolu
-                                            If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
+                                            If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
 
                                                 'Conditions de flèche sur appuis
                                                 If MaCCl.Repere <> Enu_Reperes.Globale Then
@@ -106,9 +106,9 @@ Partial Public Class Cls_Portique
                                                 End If
                                                 'Conditions de flèche sur appuis
                                                 .AppliquerChargesAuNoeud(NbComb, ModeleEF.ConnecElem(n, 1), MaCCl)
-                                            ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) OrElse k = Poteaux(j).ElementsEFAll.Count - 1 Then
+                                            ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) OrElse k = Poteaux(j).ElementsEFAll.Count - 1 Then
                                                 'Appliquer la charge dans le noeud extrémité de l'élément 
-                                                If MaCCl.x > ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                                If MaCCl.x > ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                                     ' The node turn is repeated because only one of the
                                                     ' two node branches runs for a given load and
                                                     ' element.
@@ -125,7 +125,7 @@ Partial Public Class Cls_Portique
                                                 End If
                                             End If
                                             'Cas d'un element de barre
-                                            If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                            If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                                 If MaCCl.Repere <> Enu_Reperes.Local Then
                                                     ' Elements take local components. Every frame but
                                                     ' Local, Projete included, is taken as global and
@@ -141,7 +141,7 @@ Partial Public Class Cls_Portique
                                                 ' d1). Example: d1 = 2.0, d2 = 3.5, x = 2.6 gives
                                                 ' 0.4. The bar case keeps the result strictly inside
                                                 ' 0..1, at least ZERO in length from either node.
-                                                MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                                MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                                 .AppliquerChargesConcentreesSurBarre(NbComb, n, MaCCl)
                                                 ' Fv_loc is written only when the load falls on an
                                                 ' element. A load applied at a node keeps whatever
@@ -161,7 +161,7 @@ SautAuChargeRepartie:   Next
                                         If Poteaux(j).ChargesRepartiesELU.Item(m).iCasDeCharges = i Then
 
                                             'Extraction des parties activés et mise à l'echelle par rapport à l'elements (0 à 1)
-                                            If Poteaux(j).ChargesRepartiesELU.Item(m).x1 < ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) AndAlso Poteaux(j).ChargesRepartiesELU.Item(m).x2 > ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) Then
+                                            If Poteaux(j).ChargesRepartiesELU.Item(m).x1 < ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) AndAlso Poteaux(j).ChargesRepartiesELU.Item(m).x2 > ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) Then
 
                                                 ' Reached only when the load range overlaps the
                                                 ' element with positive length (x1 < d2 and x2 > d1,
@@ -173,7 +173,7 @@ SautAuChargeRepartie:   Next
 
                                                 'Charges réparties sur l'ame (on change les coordonnées sur élément ama)
 
-                                                If MaCrep.x1 <= ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) Then
+                                                If MaCrep.x1 <= ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) Then
                                                     MaCrep.x1 = 0.0#
                                                     ' Lambda is the share of the load length lying
                                                     ' between d1 and x2, and Lambda * (q1 - q2) + q2 is
@@ -182,7 +182,7 @@ SautAuChargeRepartie:   Next
                                                     ' = 3. Reaching here needs x1 <= d1 < x2, so x2 - x1
                                                     ' > 0. A load with x1 = x2 never reaches either
                                                     ' Lambda line.
-                                                    Lambda = (Poteaux(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (Poteaux(j).ChargesRepartiesELU.Item(m).x2 - Poteaux(j).ChargesRepartiesELU.Item(m).x1)
+                                                    Lambda = (Poteaux(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (Poteaux(j).ChargesRepartiesELU.Item(m).x2 - Poteaux(j).ChargesRepartiesELU.Item(m).x1)
                                                     ' Any frame but Local is turned as for point loads
                                                     ' on elements: local qh = global qv and local qv =
                                                     ' -global qh. Interpolating before or after the turn
@@ -204,7 +204,7 @@ SautAuChargeRepartie:   Next
                                                     ' The load starts inside the element, so only x1 is
                                                     ' rescaled and the start intensities are the stored
                                                     ' ones, turned for non-Local frames.
-                                                    MaCrep.x1 = (Poteaux(j).ChargesRepartiesELU.Item(m).x1 - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                                    MaCrep.x1 = (Poteaux(j).ChargesRepartiesELU.Item(m).x1 - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                                     Select Case MaCrep.Repere
                                                         Case Enu_Reperes.Local
                                                             MaCrep.qh1 = Poteaux(j).ChargesRepartiesELU.Item(m).qh1 'x_local = x_globale car angle = 0 (angle de l'ame = angle des semelles)
@@ -222,11 +222,11 @@ SautAuChargeRepartie:   Next
 
                                                 ' This test still reads the stored x2, since only x1
                                                 ' has been changed on MaCrep so far.
-                                                If MaCrep.x2 > ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) Then
+                                                If MaCrep.x2 > ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) Then
                                                     MaCrep.x2 = 1.0#
                                                     ' Same interpolation at d2. Example: with the load
                                                     ' above and d2 = 4, Lambda = 2/6 and q = 4.
-                                                    Lambda = (Poteaux(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2))) / (Poteaux(j).ChargesRepartiesELU.Item(m).x2 - Poteaux(j).ChargesRepartiesELU.Item(m).x1)
+                                                    Lambda = (Poteaux(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2))) / (Poteaux(j).ChargesRepartiesELU.Item(m).x2 - Poteaux(j).ChargesRepartiesELU.Item(m).x1)
                                                     Select Case MaCrep.Repere
                                                         Case Enu_Reperes.Local
                                                             MaCrep.qh2 = Lambda * (Poteaux(j).ChargesRepartiesELU.Item(m).qh1 - Poteaux(j).ChargesRepartiesELU.Item(m).qh2) + Poteaux(j).ChargesRepartiesELU.Item(m).qh2
@@ -242,7 +242,7 @@ SautAuChargeRepartie:   Next
                                                 Else
                                                     ' x2 is rescaled with d1 as origin, like x1.
                                                     ' Example: d1 = 2, d2 = 4, x2 = 3 gives 0.5.
-                                                    MaCrep.x2 = (Poteaux(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                                    MaCrep.x2 = (Poteaux(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                                     Select Case MaCrep.Repere
                                                         Case Enu_Reperes.Local
                                                             MaCrep.qh2 = Poteaux(j).ChargesRepartiesELU.Item(m).qh2
@@ -294,7 +294,7 @@ SautAuChargeRepartie:   Next
 
                                         'Repérage de la position des charges concentrées appliquées par rapport aux éléments
                                         'Cas d'un neolu
-                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
+                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
 
                                             'Conditions de flèche sur appuis
                                             If MaCCl.Repere <> Enu_Reperes.Globale Then
@@ -308,9 +308,9 @@ SautAuChargeRepartie:   Next
                                             End If
                                             'Conditions de flèche sur appuis
                                             .AppliquerChargesAuNoeud(NbComb, ModeleEF.ConnecElem(n, 1), MaCCl)
-                                        ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) OrElse k = Poutres.Item(2 * j).ElementsEFAll.Count - 1 Then
+                                        ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) OrElse k = Poutres.Item(2 * j).ElementsEFAll.Count - 1 Then
                                             'Appliquer la charge dans le noeud extrémité de l'élément 
-                                            If MaCCl.x > ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                            If MaCCl.x > ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                                 If MaCCl.Repere <> Enu_Reperes.Globale Then
                                                     MaCCl.Fh = Poutres.Item(2 * j).ChargesConcentreesELU.Item(m).Fh * Math.Cos(Poutres.Item(2 * j).Angle) + Poutres.Item(2 * j).ChargesConcentreesELU.Item(m).Fv * Math.Sin(-Poutres.Item(2 * j).Angle)
                                                     MaCCl.Fv = Poutres.Item(2 * j).ChargesConcentreesELU.Item(m).Fv * Math.Cos(Poutres.Item(2 * j).Angle) + Poutres.Item(2 * j).ChargesConcentreesELU.Item(m).Fh * Math.Sin(Poutres.Item(2 * j).Angle)
@@ -323,7 +323,7 @@ SautAuChargeRepartie:   Next
                                             End If
                                         End If
                                         'Cas d'un element de barre
-                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                             If MaCCl.Repere <> Enu_Reperes.Local Then
                                                 ' Global to local, the inverse of the node rotation:
                                                 ' Fh = Fh cos a + Fv sin a and Fv = Fv cos a - Fh
@@ -333,7 +333,7 @@ SautAuChargeRepartie:   Next
                                                 MaCCl.Fv = Poutres.Item(2 * j).ChargesConcentreesELU.Item(m).Fv * Math.Cos(Poutres.Item(2 * j).Angle) + Poutres.Item(2 * j).ChargesConcentreesELU.Item(m).Fh * Math.Sin(-Poutres.Item(2 * j).Angle)
                                             End If
 
-                                            MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                            MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                             .AppliquerChargesConcentreesSurBarre(NbComb, n, MaCCl)
                                             Poutres.Item(2 * j).ChargesConcentreesELU.Item(m).Fv_loc = MaCCl.Fv
                                         End If
@@ -348,7 +348,7 @@ SautAuChargeReparti:                Next
                                     If Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).lActive AndAlso Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).iCasDeCharges = i Then
 
                                         'Extraction des parties activés et mise à l'echelle par rapport à l'elements (0 à 1)
-                                        If Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x1 * Math.Cos(Poutres.Item(2 * j).Angle) < ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) AndAlso Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 * Math.Cos(Poutres.Item(2 * j).Angle) > ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
+                                        If Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x1 * Math.Cos(Poutres.Item(2 * j).Angle) < ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) AndAlso Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 * Math.Cos(Poutres.Item(2 * j).Angle) > ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
 
                                             ' For rafters the overlap is tested on horizontal
                                             ' projections. Load positions are multiplied by
@@ -357,13 +357,13 @@ SautAuChargeReparti:                Next
                                             ' from the rafter is matched by plan position.
                                             MaCrep = New Cls_ChargesReparties(Poutres.Item(2 * j).ChargesRepartiesELU.Item(m))
 
-                                            If MaCrep.x1 * Math.Cos(Poutres.Item(2 * j).Angle) <= ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
+                                            If MaCrep.x1 * Math.Cos(Poutres.Item(2 * j).Angle) <= ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
                                                 MaCrep.x1 = 0.0#
                                                 ' d1 is carried into the load's own coordinate by
                                                 ' cos(AngleBarre(n)) / cos(Angle) before
                                                 ' interpolating. When both angles are equal the
                                                 ' factor is 1 and this is the column formula.
-                                                Lambda = (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) / Math.Cos(Poutres.Item(2 * j).Angle)) / (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x1)
+                                                Lambda = (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) / Math.Cos(Poutres.Item(2 * j).Angle)) / (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x1)
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh1 = Lambda * (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh1 - Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh2) + Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh2
@@ -393,7 +393,7 @@ SautAuChargeReparti:                Next
                                                 ' cos(AngleBarre(n)) before rescaling. Example:
                                                 ' cos(Angle) = 0.99, cos(AngleBarre) = 0.98, x1 = 5
                                                 ' gives 5.051 before d1 is subtracted.
-                                                MaCrep.x1 = (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x1 * Math.Cos(Poutres.Item(2 * j).Angle) / Math.Cos(ModeleEF.AngleBarre(n)) - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                                MaCrep.x1 = (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x1 * Math.Cos(Poutres.Item(2 * j).Angle) / Math.Cos(ModeleEF.AngleBarre(n)) - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh1 = Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh1 'x_local = x_globale car angle = 0 (angle de l'ame = angle des semelles)
@@ -413,11 +413,11 @@ SautAuChargeReparti:                Next
                                             End If
                                             ' The end test uses the same horizontal projection as
                                             ' the overlap test above.
-                                            If MaCrep.x2 * Math.Cos(Poutres.Item(2 * j).Angle) > ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
+                                            If MaCrep.x2 * Math.Cos(Poutres.Item(2 * j).Angle) > ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
                                                 MaCrep.x2 = 1.0#
                                                 ' Interpolation at d2, with d2 carried into load
                                                 ' coordinates by the same cosine ratio as at d1.
-                                                Lambda = (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) / Math.Cos(Poutres.Item(2 * j).Angle)) / (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x1)
+                                                Lambda = (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) / Math.Cos(Poutres.Item(2 * j).Angle)) / (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x1)
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh2 = Lambda * (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh1 - Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh2) + Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh2
@@ -440,7 +440,7 @@ SautAuChargeReparti:                Next
                                             Else
                                                 ' Same cosine mapping as x1, so both ends of the
                                                 ' piece are measured along the element.
-                                                MaCrep.x2 = (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 * Math.Cos(Poutres.Item(2 * j).Angle) / Math.Cos(ModeleEF.AngleBarre(n)) - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                                MaCrep.x2 = (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).x2 * Math.Cos(Poutres.Item(2 * j).Angle) / Math.Cos(ModeleEF.AngleBarre(n)) - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poutres.Item(2 * j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh2 = Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh2
@@ -491,7 +491,7 @@ SautAuChargeReparti:                Next
 
                                         'Repérage de la position des charges concentrées appliquées par rapport aux éléments
                                         'Cas d'un neolu
-                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
+                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
 
                                             'Conditions de flèche sur appuis
                                             If MaCCl.Repere <> Enu_Reperes.Globale Then
@@ -503,9 +503,9 @@ SautAuChargeReparti:                Next
                                             End If
                                             'Conditions de flèche sur appuis
                                             .AppliquerChargesAuNoeud(NbComb, ModeleEF.ConnecElem(n, 1), MaCCl)
-                                        ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) OrElse k = Poutres.Item(2 * j + 1).ElementsEFAll.Count - 1 Then
+                                        ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) OrElse k = Poutres.Item(2 * j + 1).ElementsEFAll.Count - 1 Then
                                             'Appliquer la charge dans le noeud extrémité de l'élément 
-                                            If MaCCl.x > ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                            If MaCCl.x > ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                                 If MaCCl.Repere <> Enu_Reperes.Globale Then
                                                     MaCCl.Fh = Poutres.Item(2 * j + 1).ChargesConcentreesELU.Item(m).Fh * Math.Cos(Poutres.Item(2 * j + 1).Angle) + Poutres.Item(2 * j + 1).ChargesConcentreesELU.Item(m).Fv * Math.Sin(-Poutres.Item(2 * j + 1).Angle)
                                                     MaCCl.Fv = Poutres.Item(2 * j + 1).ChargesConcentreesELU.Item(m).Fv * Math.Cos(Poutres.Item(2 * j + 1).Angle) + Poutres.Item(2 * j + 1).ChargesConcentreesELU.Item(m).Fh * Math.Sin(Poutres.Item(2 * j + 1).Angle)
@@ -518,7 +518,7 @@ SautAuChargeReparti:                Next
                                             End If
                                         End If
                                         'Cas d'un element de barre
-                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                             If MaCCl.Repere <> Enu_Reperes.Local Then
                                                 ' Global to local, the inverse of the node rotation,
                                                 ' using this rafter's Angle.
@@ -529,7 +529,7 @@ SautAuChargeReparti:                Next
                                             ' Scaled position is in 0..1 of the element, with d1
                                             ' and d2 measured from
                                             ' PoteauxFaitage(j).NoeudsClef(1).
-                                            MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)))
+                                            MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)))
                                             .AppliquerChargesConcentreesSurBarre(NbComb, n, MaCCl)
                                             Poutres.Item(2 * j + 1).ChargesConcentreesELU.Item(m).Fv_loc = MaCCl.Fv
                                         End If
@@ -544,17 +544,17 @@ SautAuChargeReparti1:               Next
                                     If Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).lActive AndAlso Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).iCasDeCharges = i Then
 
                                         'Extraction des parties activés et mise à l'echelle par rapport à l'elements (0 à 1)
-                                        If Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x1 * Math.Cos(Poutres.Item(2 * j + 1).Angle) < ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) AndAlso Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 * Math.Cos(Poutres.Item(2 * j + 1).Angle) > ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
+                                        If Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x1 * Math.Cos(Poutres.Item(2 * j + 1).Angle) < ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) AndAlso Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 * Math.Cos(Poutres.Item(2 * j + 1).Angle) > ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
 
                                             ' The overlap test above uses the same horizontal
                                             ' projection as for the eave-side rafter.
                                             MaCrep = New Cls_ChargesReparties(Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m))
 
-                                            If MaCrep.x1 * Math.Cos(Poutres.Item(2 * j + 1).Angle) <= ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
+                                            If MaCrep.x1 * Math.Cos(Poutres.Item(2 * j + 1).Angle) <= ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
                                                 MaCrep.x1 = 0.0#
                                                 ' Linear intensity at d1, with d1 carried into load
                                                 ' coordinates by cos(AngleBarre(n)) / cos(Angle).
-                                                Lambda = (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) / Math.Cos(Poutres.Item(2 * j + 1).Angle)) / (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x1)
+                                                Lambda = (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) * Math.Cos(ModeleEF.AngleBarre(n)) / Math.Cos(Poutres.Item(2 * j + 1).Angle)) / (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x1)
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh1 = Lambda * (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh1 - Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh2) + Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh2
@@ -576,7 +576,7 @@ SautAuChargeReparti1:               Next
                                             Else
                                                 ' x1 is mapped by cos(Angle) / cos(AngleBarre(n))
                                                 ' and rescaled from the ridge-side origin.
-                                                MaCrep.x1 = (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x1 * Math.Cos(Poutres.Item(2 * j + 1).Angle) / Math.Cos(ModeleEF.AngleBarre(n)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)))
+                                                MaCrep.x1 = (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x1 * Math.Cos(Poutres.Item(2 * j + 1).Angle) / Math.Cos(ModeleEF.AngleBarre(n)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)))
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh1 = Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh1 'x_local = x_globale car angle = 0 (angle de l'ame = angle des semelles)
@@ -594,11 +594,11 @@ SautAuChargeReparti1:               Next
                                                         MaCrep.qv1 = (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qv1 * Math.Cos(Poutres.Item(2 * j + 1).Angle) + Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh1 * Math.Sin(-Poutres.Item(2 * j + 1).Angle)) * Math.Cos(Poutres.Item(2 * j + 1).Angle)
                                                 End Select
                                             End If
-                                            If MaCrep.x2 * Math.Cos(Poutres.Item(2 * j + 1).Angle) > ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
+                                            If MaCrep.x2 * Math.Cos(Poutres.Item(2 * j + 1).Angle) > ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) Then
                                                 MaCrep.x2 = 1.0#
                                                 ' Interpolation at d2 for the ridge-side rafter; the
                                                 ' divisor x2 - x1 is positive here, as at d1.
-                                                Lambda = (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) / Math.Cos(Poutres.Item(2 * j + 1).Angle)) / (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x1)
+                                                Lambda = (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) * Math.Cos(ModeleEF.AngleBarre(n)) / Math.Cos(Poutres.Item(2 * j + 1).Angle)) / (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x1)
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh2 = Lambda * (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh1 - Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh2) + Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh2
@@ -618,7 +618,7 @@ SautAuChargeReparti1:               Next
                                             Else
                                                 ' x2 is mapped and rescaled like x1, from the same
                                                 ' origin.
-                                                MaCrep.x2 = (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 * Math.Cos(Poutres.Item(2 * j + 1).Angle) / Math.Cos(ModeleEF.AngleBarre(n)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)))
+                                                MaCrep.x2 = (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).x2 * Math.Cos(Poutres.Item(2 * j + 1).Angle) / Math.Cos(ModeleEF.AngleBarre(n)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)))
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh2 = Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh2
@@ -655,29 +655,29 @@ SautAuChargeReparti1:               Next
                             Select Case ElementEnTravee(j)
                                 Case enu_ElementEnTravee.PoutrePlancher
 
-                                    For k = 0 To PoutresPlancher.Item(j).ElementsEFAll.Count - 1
+                                    For k = 0 To PoutresPlancher(j).ElementsEFAll.Count - 1
 
-                                        n = PoutresPlancher.Item(j).ElementsEFAll.Item(k)
+                                        n = PoutresPlancher(j).ElementsEFAll.Item(k)
 
                                         'Charges concentrées
-                                        For m = 0 To PoutresPlancher.Item(j).ChargesConcentreesELU.Count - 1
+                                        For m = 0 To PoutresPlancher(j).ChargesConcentreesELU.Count - 1
 
-                                            If PoutresPlancher.Item(j).ChargesConcentreesELU.Item(m).lActive AndAlso PoutresPlancher.Item(j).ChargesConcentreesELU.Item(m).iCasDeCharges = i Then
+                                            If PoutresPlancher(j).ChargesConcentreesELU.Item(m).lActive AndAlso PoutresPlancher(j).ChargesConcentreesELU.Item(m).iCasDeCharges = i Then
 
                                                 ' Floor beams get no frame conversion. Point loads
                                                 ' reach nodes and elements with their stored Fh and
                                                 ' Fv, whatever Repere holds.
-                                                MaCCl = New Cls_ChargesConcentrees(PoutresPlancher.Item(j).ChargesConcentreesELU.Item(m))
+                                                MaCCl = New Cls_ChargesConcentrees(PoutresPlancher(j).ChargesConcentreesELU.Item(m))
 
                                                 'Repérage de la position des charges concentrées appliquées par rapport aux éléments
                                                 'Cas d'un neolu
-                                                If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
+                                                If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
 
                                                     'Conditions de flèche sur appuis
                                                     .AppliquerChargesAuNoeud(NbComb, ModeleEF.ConnecElem(n, 1), MaCCl)
-                                                ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) OrElse k = PoutresPlancher.Item(j).ElementsEFAll.Count - 1 Then
+                                                ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) OrElse k = PoutresPlancher(j).ElementsEFAll.Count - 1 Then
                                                     'Appliquer la charge dans le noeud extrémité de l'élément 
-                                                    If MaCCl.x > ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                                    If MaCCl.x > ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                                         'Conditions de flèche sur appuis
                                                         .AppliquerChargesAuNoeud(NbComb, ModeleEF.ConnecElem(n, 2), MaCCl)
                                                         ' Jumps to the End If of this load, which leaves
@@ -687,10 +687,10 @@ SautAuChargeReparti1:               Next
                                                     End If
                                                 End If
                                                 'Cas d'un element de barre
-                                                If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
-                                                    MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                                If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                                    MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                                     .AppliquerChargesConcentreesSurBarre(NbComb, n, MaCCl)
-                                                    PoutresPlancher.Item(j).ChargesConcentreesELU.Item(m).Fv_loc = MaCCl.Fv
+                                                    PoutresPlancher(j).ChargesConcentreesELU.Item(m).Fv_loc = MaCCl.Fv
                                                 End If
 ' Label on the End If; jumping here ends the current load only, not the element loop.
 SautAuChargeReparti3:                       End If
@@ -699,39 +699,39 @@ SautAuChargeReparti3:                       End If
 
 
                                         'Charges réparties
-                                        For m = 0 To PoutresPlancher.Item(j).ChargesRepartiesELU.Count - 1
+                                        For m = 0 To PoutresPlancher(j).ChargesRepartiesELU.Count - 1
 
-                                            If PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).lActive AndAlso PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).iCasDeCharges = i Then
+                                            If PoutresPlancher(j).ChargesRepartiesELU.Item(m).lActive AndAlso PoutresPlancher(j).ChargesRepartiesELU.Item(m).iCasDeCharges = i Then
 
                                                 'Extraction des parties activés et mise à l'echelle par rapport à l'elements (0 à 1)
-                                                If PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).x1 < ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) AndAlso PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).x2 > ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) Then
+                                                If PoutresPlancher(j).ChargesRepartiesELU.Item(m).x1 < ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) AndAlso PoutresPlancher(j).ChargesRepartiesELU.Item(m).x2 > ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) Then
 
-                                                    MaCrep = New Cls_ChargesReparties(PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m))
+                                                    MaCrep = New Cls_ChargesReparties(PoutresPlancher(j).ChargesRepartiesELU.Item(m))
 
-                                                    If MaCrep.x1 <= ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) Then
+                                                    If MaCrep.x1 <= ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) Then
                                                         MaCrep.x1 = 0.0#
                                                         ' Floor beam intensities are only interpolated at
                                                         ' the clip point; unlike columns and rafters, no
                                                         ' component is turned.
-                                                        Lambda = (PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).x2 - PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).x1)
-                                                        MaCrep.qh1 = Lambda * (PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qh1 - PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qh2) + PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qh2
-                                                        MaCrep.qv1 = Lambda * (PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qv1 - PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qv2) + PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qv2
+                                                        Lambda = (PoutresPlancher(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (PoutresPlancher(j).ChargesRepartiesELU.Item(m).x2 - PoutresPlancher(j).ChargesRepartiesELU.Item(m).x1)
+                                                        MaCrep.qh1 = Lambda * (PoutresPlancher(j).ChargesRepartiesELU.Item(m).qh1 - PoutresPlancher(j).ChargesRepartiesELU.Item(m).qh2) + PoutresPlancher(j).ChargesRepartiesELU.Item(m).qh2
+                                                        MaCrep.qv1 = Lambda * (PoutresPlancher(j).ChargesRepartiesELU.Item(m).qv1 - PoutresPlancher(j).ChargesRepartiesELU.Item(m).qv2) + PoutresPlancher(j).ChargesRepartiesELU.Item(m).qv2
                                                     Else
-                                                        MaCrep.x1 = (PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).x1 - ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                                        MaCrep.x1 = (PoutresPlancher(j).ChargesRepartiesELU.Item(m).x1 - ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                                     End If
 
-                                                    If MaCrep.x2 > ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) Then
+                                                    If MaCrep.x2 > ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) Then
                                                         MaCrep.x2 = 1.0#
-                                                        Lambda = (PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2))) / (PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).x2 - PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).x1)
-                                                        MaCrep.qh2 = Lambda * (PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qh1 - PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qh2) + PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qh2
-                                                        MaCrep.qv2 = Lambda * (PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qv1 - PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qv2) + PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qv2
+                                                        Lambda = (PoutresPlancher(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2))) / (PoutresPlancher(j).ChargesRepartiesELU.Item(m).x2 - PoutresPlancher(j).ChargesRepartiesELU.Item(m).x1)
+                                                        MaCrep.qh2 = Lambda * (PoutresPlancher(j).ChargesRepartiesELU.Item(m).qh1 - PoutresPlancher(j).ChargesRepartiesELU.Item(m).qh2) + PoutresPlancher(j).ChargesRepartiesELU.Item(m).qh2
+                                                        MaCrep.qv2 = Lambda * (PoutresPlancher(j).ChargesRepartiesELU.Item(m).qv1 - PoutresPlancher(j).ChargesRepartiesELU.Item(m).qv2) + PoutresPlancher(j).ChargesRepartiesELU.Item(m).qv2
                                                     Else
-                                                        MaCrep.x2 = (PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoutresPlancher.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                                        MaCrep.x2 = (PoutresPlancher(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoutresPlancher(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                                     End If
 
                                                     .AppliquerChargesRepartiesSurBarre(NbComb, n, MaCrep)
-                                                    PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qv1_loc = MaCrep.qv1
-                                                    PoutresPlancher.Item(j).ChargesRepartiesELU.Item(m).qv2_loc = MaCrep.qv2
+                                                    PoutresPlancher(j).ChargesRepartiesELU.Item(m).qv1_loc = MaCrep.qv1
+                                                    PoutresPlancher(j).ChargesRepartiesELU.Item(m).qv2_loc = MaCrep.qv2
 
                                                 End If
                                             End If
@@ -743,36 +743,36 @@ SautAuChargeReparti3:                       End If
 
                                     ' Ridge post positions are measured from its NoeudsClef(0),
                                     ' and its frames are turned as for columns.
-                                    For k = 0 To PoteauxFaitage.Item(j).ElementsEFAll.Count - 1
+                                    For k = 0 To PoteauxFaitage(j).ElementsEFAll.Count - 1
 
-                                        n = PoteauxFaitage.Item(j).ElementsEFAll.Item(k)
+                                        n = PoteauxFaitage(j).ElementsEFAll.Item(k)
 
                                         'Charges concentrées
-                                        For m = 0 To PoteauxFaitage.Item(j).ChargesConcentreesELU.Count - 1
+                                        For m = 0 To PoteauxFaitage(j).ChargesConcentreesELU.Count - 1
 
-                                            If PoteauxFaitage.Item(j).ChargesConcentreesELU.Item(m).lActive AndAlso PoteauxFaitage.Item(j).ChargesConcentreesELU.Item(m).iCasDeCharges = i Then
+                                            If PoteauxFaitage(j).ChargesConcentreesELU.Item(m).lActive AndAlso PoteauxFaitage(j).ChargesConcentreesELU.Item(m).iCasDeCharges = i Then
 
-                                                MaCCl = New Cls_ChargesConcentrees(PoteauxFaitage.Item(j).ChargesConcentreesELU.Item(m))
+                                                MaCCl = New Cls_ChargesConcentrees(PoteauxFaitage(j).ChargesConcentreesELU.Item(m))
 
                                                 'Repérage de la position des charges concentrées appliquées par rapport aux éléments
                                                 'Cas d'un neolu
-                                                If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
+                                                If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
 
                                                     'Conditions de flèche sur appuis
                                                     If MaCCl.Repere <> Enu_Reperes.Globale Then
                                                         ' Quarter turn to global at the node for every frame
                                                         ' but Globale, as for columns.
-                                                        MaCCl.Fh = -PoteauxFaitage.Item(j).ChargesConcentreesELU.Item(m).Fv
-                                                        MaCCl.Fv = PoteauxFaitage.Item(j).ChargesConcentreesELU.Item(m).Fh
+                                                        MaCCl.Fh = -PoteauxFaitage(j).ChargesConcentreesELU.Item(m).Fv
+                                                        MaCCl.Fv = PoteauxFaitage(j).ChargesConcentreesELU.Item(m).Fh
                                                     End If
                                                     'Conditions de flèche sur appuis
                                                     .AppliquerChargesAuNoeud(NbComb, ModeleEF.ConnecElem(n, 1), MaCCl)
-                                                ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) OrElse k = PoteauxFaitage.Item(j).ElementsEFAll.Count - 1 Then
+                                                ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) OrElse k = PoteauxFaitage(j).ElementsEFAll.Count - 1 Then
                                                     'Appliquer la charge dans le noeud extrémité de l'élément 
-                                                    If MaCCl.x > ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                                    If MaCCl.x > ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                                         If MaCCl.Repere <> Enu_Reperes.Globale Then
-                                                            MaCCl.Fh = -PoteauxFaitage.Item(j).ChargesConcentreesELU.Item(m).Fv
-                                                            MaCCl.Fv = PoteauxFaitage.Item(j).ChargesConcentreesELU.Item(m).Fh
+                                                            MaCCl.Fh = -PoteauxFaitage(j).ChargesConcentreesELU.Item(m).Fv
+                                                            MaCCl.Fv = PoteauxFaitage(j).ChargesConcentreesELU.Item(m).Fh
                                                         End If
                                                         'Conditions de flèche sur appuis
                                                         .AppliquerChargesAuNoeud(NbComb, ModeleEF.ConnecElem(n, 2), MaCCl)
@@ -782,19 +782,19 @@ SautAuChargeReparti3:                       End If
                                                     End If
                                                 End If
                                                 'Cas d'un element de barre
-                                                If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                                If MaCCl.x >= ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                                     If MaCCl.Repere <> Enu_Reperes.Local Then
                                                         ' Quarter turn to local on the element for every
                                                         ' frame but Local, the inverse of the node turn.
-                                                        MaCCl.Fh = PoteauxFaitage.Item(j).ChargesConcentreesELU.Item(m).Fv
-                                                        MaCCl.Fv = -PoteauxFaitage.Item(j).ChargesConcentreesELU.Item(m).Fh
+                                                        MaCCl.Fh = PoteauxFaitage(j).ChargesConcentreesELU.Item(m).Fv
+                                                        MaCCl.Fv = -PoteauxFaitage(j).ChargesConcentreesELU.Item(m).Fh
                                                     End If
 
                                                     ' Scaled position is in 0..1 of the ridge post
                                                     ' element.
-                                                    MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                                    MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                                     .AppliquerChargesConcentreesSurBarre(NbComb, n, MaCCl)
-                                                    PoteauxFaitage.Item(j).ChargesConcentreesELU.Item(m).Fv_loc = MaCCl.Fv
+                                                    PoteauxFaitage(j).ChargesConcentreesELU.Item(m).Fv_loc = MaCCl.Fv
                                                 End If
 
 ' Label on the End If; jumping here ends the current load only.
@@ -802,87 +802,87 @@ SautAuChargeRepartie4:      End If
                                         Next
 
                                         'Charges réparties
-                                        For m = 0 To PoteauxFaitage.Item(j).ChargesRepartiesELU.Count - 1
+                                        For m = 0 To PoteauxFaitage(j).ChargesRepartiesELU.Count - 1
 
-                                            If PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).lActive AndAlso PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).iCasDeCharges = i Then
+                                            If PoteauxFaitage(j).ChargesRepartiesELU.Item(m).lActive AndAlso PoteauxFaitage(j).ChargesRepartiesELU.Item(m).iCasDeCharges = i Then
 
                                                 'Extraction des parties activés et mise à l'echelle par rapport à l'elements (0 à 1)
-                                                If PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).x1 < ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) AndAlso PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).x2 > ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) Then
+                                                If PoteauxFaitage(j).ChargesRepartiesELU.Item(m).x1 < ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) AndAlso PoteauxFaitage(j).ChargesRepartiesELU.Item(m).x2 > ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) Then
 
-                                                    MaCrep = New Cls_ChargesReparties(PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m))
+                                                    MaCrep = New Cls_ChargesReparties(PoteauxFaitage(j).ChargesRepartiesELU.Item(m))
 
-                                                    If MaCrep.x1 <= ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)) Then
+                                                    If MaCrep.x1 <= ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)) Then
                                                         MaCrep.x1 = 0.0#
                                                         ' Linear intensity at d1; x2 - x1 is positive here
                                                         ' for the same reason as on columns.
-                                                        Lambda = (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).x2 - PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).x1)
+                                                        Lambda = (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).x2 - PoteauxFaitage(j).ChargesRepartiesELU.Item(m).x1)
                                                         Select Case MaCrep.Repere
                                                             Case Enu_Reperes.Local
-                                                                MaCrep.qh1 = Lambda * (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh1 - PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh2) + PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh2
+                                                                MaCrep.qh1 = Lambda * (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh1 - PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh2) + PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh2
                                                             Case Else
                                                                 ' For frames other than Local, the interpolated qv
                                                                 ' becomes the local qh, as on columns.
-                                                                MaCrep.qh1 = Lambda * (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv1 - PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv2) + PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv2
+                                                                MaCrep.qh1 = Lambda * (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv1 - PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv2) + PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv2
                                                         End Select
                                                         Select Case MaCrep.Repere
                                                             Case Enu_Reperes.Local
-                                                                MaCrep.qv1 = Lambda * (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv1 - PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv2) + PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv2
+                                                                MaCrep.qv1 = Lambda * (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv1 - PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv2) + PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv2
                                                             Case Else
-                                                                MaCrep.qv1 = -(Lambda * (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh1 - PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh2) + PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh2)
+                                                                MaCrep.qv1 = -(Lambda * (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh1 - PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh2) + PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh2)
                                                         End Select
                                                     Else
-                                                        MaCrep.x1 = (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).x1 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                                        MaCrep.x1 = (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).x1 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                                         Select Case MaCrep.Repere
                                                             Case Enu_Reperes.Local
-                                                                MaCrep.qh1 = PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh1 'x_local = x_globale car angle = 0 (angle de l'ame = angle des semelles)
+                                                                MaCrep.qh1 = PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh1 'x_local = x_globale car angle = 0 (angle de l'ame = angle des semelles)
                                                             Case Else
-                                                                MaCrep.qh1 = PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv1
+                                                                MaCrep.qh1 = PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv1
                                                         End Select
                                                         Select Case MaCrep.Repere
                                                             Case Enu_Reperes.Local
-                                                                MaCrep.qv1 = PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv1 'x_local = x_globale car angle = 0 (angle de l'ame = angle des semelles)
+                                                                MaCrep.qv1 = PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv1 'x_local = x_globale car angle = 0 (angle de l'ame = angle des semelles)
                                                             Case Else
-                                                                MaCrep.qv1 = -PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh1
+                                                                MaCrep.qv1 = -PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh1
                                                         End Select
 
                                                     End If
 
-                                                    If MaCrep.x2 > ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) Then
+                                                    If MaCrep.x2 > ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) Then
                                                         MaCrep.x2 = 1.0#
-                                                        Lambda = (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2))) / (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).x2 - PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).x1)
+                                                        Lambda = (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2))) / (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).x2 - PoteauxFaitage(j).ChargesRepartiesELU.Item(m).x1)
                                                         Select Case MaCrep.Repere
                                                             Case Enu_Reperes.Local
-                                                                MaCrep.qh2 = Lambda * (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh1 - PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh2) + PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh2
+                                                                MaCrep.qh2 = Lambda * (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh1 - PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh2) + PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh2
                                                             Case Else
-                                                                MaCrep.qh2 = Lambda * (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv1 - PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv2) + PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv2
+                                                                MaCrep.qh2 = Lambda * (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv1 - PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv2) + PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv2
                                                         End Select
                                                         Select Case MaCrep.Repere
                                                             Case Enu_Reperes.Local
-                                                                MaCrep.qv2 = Lambda * (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv1 - PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv2) + PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv2
+                                                                MaCrep.qv2 = Lambda * (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv1 - PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv2) + PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv2
                                                             Case Else
-                                                                MaCrep.qv2 = -(Lambda * (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh1 - PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh2) + PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh2)
+                                                                MaCrep.qv2 = -(Lambda * (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh1 - PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh2) + PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh2)
                                                         End Select
                                                     Else
-                                                        MaCrep.x2 = (PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage.Item(j).NoeudsClef.Item(0), ModeleEF.ConnecElem(n, 1)))
+                                                        MaCrep.x2 = (PoteauxFaitage(j).ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(PoteauxFaitage(j).NoeudsClef(0), ModeleEF.ConnecElem(n, 1)))
                                                         Select Case MaCrep.Repere
                                                             Case Enu_Reperes.Local
-                                                                MaCrep.qh2 = PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh2
+                                                                MaCrep.qh2 = PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh2
                                                             Case Else
-                                                                MaCrep.qh2 = PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv2
+                                                                MaCrep.qh2 = PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv2
                                                         End Select
                                                         Select Case MaCrep.Repere
                                                             Case Enu_Reperes.Local
-                                                                MaCrep.qv2 = PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv2
+                                                                MaCrep.qv2 = PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv2
                                                             Case Else
-                                                                MaCrep.qv2 = -PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qh2
+                                                                MaCrep.qv2 = -PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qh2
                                                         End Select
 
                                                     End If
                                                     ' qv1_loc and qv2_loc end with the values of the
                                                     ' last overlapped ridge post element.
                                                     .AppliquerChargesRepartiesSurBarre(NbComb, n, MaCrep)
-                                                    PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv1_loc = MaCrep.qv1
-                                                    PoteauxFaitage.Item(j).ChargesRepartiesELU.Item(m).qv2_loc = MaCrep.qv2
+                                                    PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv1_loc = MaCrep.qv1
+                                                    PoteauxFaitage(j).ChargesRepartiesELU.Item(m).qv2_loc = MaCrep.qv2
                                                 End If
                                             End If
                                         Next
@@ -913,7 +913,7 @@ SautAuChargeRepartie4:      End If
 
                                         'Repérage de la position des charges concentrées appliquées par rapport aux éléments
                                         'Cas d'un neolu
-                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
+                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
 
                                             'Conditions de flèche sur appuis
                                             If MaCCl.Repere <> Enu_Reperes.Globale Then
@@ -924,9 +924,9 @@ SautAuChargeRepartie4:      End If
                                             End If
                                             'Conditions de flèche sur appuis
                                             .AppliquerChargesAuNoeud(NbComb, ModeleEF.ConnecElem(n, 1), MaCCl)
-                                        ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) OrElse k = AcrotereGauche.ElementsEFAll.Count - 1 Then
+                                        ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) OrElse k = AcrotereGauche.ElementsEFAll.Count - 1 Then
                                             'Appliquer la charge dans le noeud extrémité de l'élément 
-                                            If MaCCl.x > ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                            If MaCCl.x > ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                                 If MaCCl.Repere <> Enu_Reperes.Globale Then
                                                     MaCCl.Fh = -AcrotereGauche.ChargesConcentreesELU.Item(m).Fv
                                                     MaCCl.Fv = AcrotereGauche.ChargesConcentreesELU.Item(m).Fh
@@ -939,7 +939,7 @@ SautAuChargeRepartie4:      End If
                                             End If
                                         End If
                                         'Cas d'un element de barre
-                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                             If MaCCl.Repere <> Enu_Reperes.Local Then
                                                 ' Quarter turn to local on the element for every
                                                 ' frame but Local.
@@ -948,7 +948,7 @@ SautAuChargeRepartie4:      End If
                                             End If
 
                                             ' Scaled position is in 0..1 of the parapet element.
-                                            MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)))
+                                            MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)))
                                             .AppliquerChargesConcentreesSurBarre(NbComb, n, MaCCl)
                                             AcrotereGauche.ChargesConcentreesELU.Item(m).Fv_loc = MaCCl.Fv
                                         End If
@@ -964,17 +964,17 @@ SautAuChargeRepartie2:              End If
                                     If AcrotereGauche.ChargesRepartiesELU.Item(m).lActive AndAlso AcrotereGauche.ChargesRepartiesELU.Item(m).iCasDeCharges = i Then
 
                                         'Extraction des parties activés et mise à l'echelle par rapport à l'elements (0 à 1)
-                                        If AcrotereGauche.ChargesRepartiesELU.Item(m).x1 < ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) AndAlso AcrotereGauche.ChargesRepartiesELU.Item(m).x2 > ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) Then
+                                        If AcrotereGauche.ChargesRepartiesELU.Item(m).x1 < ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) AndAlso AcrotereGauche.ChargesRepartiesELU.Item(m).x2 > ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) Then
 
                                             MaCrep = New Cls_ChargesReparties(AcrotereGauche.ChargesRepartiesELU.Item(m))
 
                                             'Charges réparties sur l'ame (on change les coordonnées sur élément ama)
 
-                                            If MaCrep.x1 <= ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) Then
+                                            If MaCrep.x1 <= ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) Then
                                                 MaCrep.x1 = 0.0#
                                                 ' Linear intensity at d1 on the left parapet; x2 -
                                                 ' x1 is positive here.
-                                                Lambda = (AcrotereGauche.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1))) / (AcrotereGauche.ChargesRepartiesELU.Item(m).x2 - AcrotereGauche.ChargesRepartiesELU.Item(m).x1)
+                                                Lambda = (AcrotereGauche.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1))) / (AcrotereGauche.ChargesRepartiesELU.Item(m).x2 - AcrotereGauche.ChargesRepartiesELU.Item(m).x1)
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh1 = Lambda * (AcrotereGauche.ChargesRepartiesELU.Item(m).qh1 - AcrotereGauche.ChargesRepartiesELU.Item(m).qh2) + AcrotereGauche.ChargesRepartiesELU.Item(m).qh2
@@ -988,7 +988,7 @@ SautAuChargeRepartie2:              End If
                                                         MaCrep.qv1 = -(Lambda * (AcrotereGauche.ChargesRepartiesELU.Item(m).qh1 - AcrotereGauche.ChargesRepartiesELU.Item(m).qh2) + AcrotereGauche.ChargesRepartiesELU.Item(m).qh2)
                                                 End Select
                                             Else
-                                                MaCrep.x1 = (AcrotereGauche.ChargesRepartiesELU.Item(m).x1 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)))
+                                                MaCrep.x1 = (AcrotereGauche.ChargesRepartiesELU.Item(m).x1 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)))
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh1 = AcrotereGauche.ChargesRepartiesELU.Item(m).qh1 'x_local = x_globale car angle = 0 (angle de l'ame = angle des semelles)
@@ -1004,9 +1004,9 @@ SautAuChargeRepartie2:              End If
 
                                             End If
 
-                                            If MaCrep.x2 > ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) Then
+                                            If MaCrep.x2 > ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) Then
                                                 MaCrep.x2 = 1.0#
-                                                Lambda = (AcrotereGauche.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2))) / (AcrotereGauche.ChargesRepartiesELU.Item(m).x2 - AcrotereGauche.ChargesRepartiesELU.Item(m).x1)
+                                                Lambda = (AcrotereGauche.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 2))) / (AcrotereGauche.ChargesRepartiesELU.Item(m).x2 - AcrotereGauche.ChargesRepartiesELU.Item(m).x1)
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh2 = Lambda * (AcrotereGauche.ChargesRepartiesELU.Item(m).qh1 - AcrotereGauche.ChargesRepartiesELU.Item(m).qh2) + AcrotereGauche.ChargesRepartiesELU.Item(m).qh2
@@ -1020,7 +1020,7 @@ SautAuChargeRepartie2:              End If
                                                         MaCrep.qv2 = -(Lambda * (AcrotereGauche.ChargesRepartiesELU.Item(m).qh1 - AcrotereGauche.ChargesRepartiesELU.Item(m).qh2) + AcrotereGauche.ChargesRepartiesELU.Item(m).qh2)
                                                 End Select
                                             Else
-                                                MaCrep.x2 = (AcrotereGauche.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)))
+                                                MaCrep.x2 = (AcrotereGauche.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(0).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)))
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh2 = AcrotereGauche.ChargesRepartiesELU.Item(m).qh2
@@ -1066,7 +1066,7 @@ SautAuChargeRepartie2:              End If
 
                                         'Repérage de la position des charges concentrées appliquées par rapport aux éléments
                                         'Cas d'un neolu
-                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
+                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) AndAlso MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO Then
 
                                             'Conditions de flèche sur appuis
                                             If MaCCl.Repere <> Enu_Reperes.Globale Then
@@ -1077,9 +1077,9 @@ SautAuChargeRepartie2:              End If
                                             End If
                                             'Conditions de flèche sur appuis
                                             .AppliquerChargesAuNoeud(NbComb, ModeleEF.ConnecElem(n, 1), MaCCl)
-                                        ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) OrElse k = AcrotereDroite.ElementsEFAll.Count - 1 Then
+                                        ElseIf MaCCl.x < ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) OrElse k = AcrotereDroite.ElementsEFAll.Count - 1 Then
                                             'Appliquer la charge dans le noeud extrémité de l'élément 
-                                            If MaCCl.x > ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                            If MaCCl.x > ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                                 If MaCCl.Repere <> Enu_Reperes.Globale Then
                                                     MaCCl.Fh = -AcrotereDroite.ChargesConcentreesELU.Item(m).Fv
                                                     MaCCl.Fv = AcrotereDroite.ChargesConcentreesELU.Item(m).Fh
@@ -1092,7 +1092,7 @@ SautAuChargeRepartie2:              End If
                                             End If
                                         End If
                                         'Cas d'un element de barre
-                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
+                                        If MaCCl.x >= ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) + Mod_Declarations.Constants.ZERO AndAlso MaCCl.x <= ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - Mod_Declarations.Constants.ZERO Then
                                             If MaCCl.Repere <> Enu_Reperes.Local Then
                                                 ' Quarter turn to local on the element for every
                                                 ' frame but Local.
@@ -1100,7 +1100,7 @@ SautAuChargeRepartie2:              End If
                                                 MaCCl.Fv = -AcrotereDroite.ChargesConcentreesELU.Item(m).Fh
                                             End If
 
-                                            MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)))
+                                            MaCCl.x = (MaCCl.x - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)))
                                             .AppliquerChargesConcentreesSurBarre(NbComb, n, MaCCl)
                                             AcrotereDroite.ChargesConcentreesELU.Item(m).Fv_loc = MaCCl.Fv
                                         End If
@@ -1116,17 +1116,17 @@ SautAuChargeRepartie3:              End If
                                     If AcrotereDroite.ChargesRepartiesELU.Item(m).lActive AndAlso AcrotereDroite.ChargesRepartiesELU.Item(m).iCasDeCharges = i Then
 
                                         'Extraction des parties activés et mise à l'echelle par rapport à l'elements (0 à 1)
-                                        If AcrotereDroite.ChargesRepartiesELU.Item(m).x1 < ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) AndAlso AcrotereDroite.ChargesRepartiesELU.Item(m).x2 > ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) Then
+                                        If AcrotereDroite.ChargesRepartiesELU.Item(m).x1 < ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) AndAlso AcrotereDroite.ChargesRepartiesELU.Item(m).x2 > ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) Then
 
                                             MaCrep = New Cls_ChargesReparties(AcrotereDroite.ChargesRepartiesELU.Item(m))
 
                                             'Charges réparties sur l'ame (on change les coordonnées sur élément ama)
 
-                                            If MaCrep.x1 <= ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)) Then
+                                            If MaCrep.x1 <= ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)) Then
                                                 MaCrep.x1 = 0.0#
                                                 ' Linear intensity at d1 on the right parapet; x2 -
                                                 ' x1 is positive here.
-                                                Lambda = (AcrotereDroite.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1))) / (AcrotereDroite.ChargesRepartiesELU.Item(m).x2 - AcrotereDroite.ChargesRepartiesELU.Item(m).x1)
+                                                Lambda = (AcrotereDroite.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1))) / (AcrotereDroite.ChargesRepartiesELU.Item(m).x2 - AcrotereDroite.ChargesRepartiesELU.Item(m).x1)
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh1 = Lambda * (AcrotereDroite.ChargesRepartiesELU.Item(m).qh1 - AcrotereDroite.ChargesRepartiesELU.Item(m).qh2) + AcrotereDroite.ChargesRepartiesELU.Item(m).qh2
@@ -1140,7 +1140,7 @@ SautAuChargeRepartie3:              End If
                                                         MaCrep.qv1 = -(Lambda * (AcrotereDroite.ChargesRepartiesELU.Item(m).qh1 - AcrotereDroite.ChargesRepartiesELU.Item(m).qh2) + AcrotereDroite.ChargesRepartiesELU.Item(m).qh2)
                                                 End Select
                                             Else
-                                                MaCrep.x1 = (AcrotereDroite.ChargesRepartiesELU.Item(m).x1 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)))
+                                                MaCrep.x1 = (AcrotereDroite.ChargesRepartiesELU.Item(m).x1 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)))
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh1 = AcrotereDroite.ChargesRepartiesELU.Item(m).qh1 'x_local = x_globale car angle = 0 (angle de l'ame = angle des semelles)
@@ -1156,9 +1156,9 @@ SautAuChargeRepartie3:              End If
 
                                             End If
 
-                                            If MaCrep.x2 > ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) Then
+                                            If MaCrep.x2 > ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) Then
                                                 MaCrep.x2 = 1.0#
-                                                Lambda = (AcrotereDroite.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2))) / (AcrotereDroite.ChargesRepartiesELU.Item(m).x2 - AcrotereDroite.ChargesRepartiesELU.Item(m).x1)
+                                                Lambda = (AcrotereDroite.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 2))) / (AcrotereDroite.ChargesRepartiesELU.Item(m).x2 - AcrotereDroite.ChargesRepartiesELU.Item(m).x1)
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh2 = Lambda * (AcrotereDroite.ChargesRepartiesELU.Item(m).qh1 - AcrotereDroite.ChargesRepartiesELU.Item(m).qh2) + AcrotereDroite.ChargesRepartiesELU.Item(m).qh2
@@ -1172,7 +1172,7 @@ SautAuChargeRepartie3:              End If
                                                         MaCrep.qv2 = -(Lambda * (AcrotereDroite.ChargesRepartiesELU.Item(m).qh1 - AcrotereDroite.ChargesRepartiesELU.Item(m).qh2) + AcrotereDroite.ChargesRepartiesELU.Item(m).qh2)
                                                 End Select
                                             Else
-                                                MaCrep.x2 = (AcrotereDroite.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef.Item(1), ModeleEF.ConnecElem(n, 1)))
+                                                MaCrep.x2 = (AcrotereDroite.ChargesRepartiesELU.Item(m).x2 - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1))) / (ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 2)) - ModeleEF.Distance2NoeudsEF(Poteaux.Item(Nmeca).NoeudsClef(1), ModeleEF.ConnecElem(n, 1)))
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh2 = AcrotereDroite.ChargesRepartiesELU.Item(m).qh2

@@ -27,7 +27,7 @@ Partial Public Class Cls_Portique
     ''' as new objects. Finite-element models and results are copied only when lCopyModeleEF is
     ''' True.
     ''' </summary>
-    Public Sub New(MyBuilding As Cls_Batiment, MyPortique As Cls_Portique, ByVal lCopyModeleEF As Boolean)
+    Public Sub New(MyBuilding As Cls_Batiment, MyPortique As Cls_Portique, Optional ByVal lCopyModeleEF As Boolean = False)
 
         Dim lOK As Boolean
         Dim k, k1, k2, j, j1 As Integer

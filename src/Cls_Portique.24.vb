@@ -214,10 +214,10 @@ Partial Public Class Cls_Portique
 
                 ' Headers carry the span number j + 1, so apex column numbers in the file can have
                 ' gaps where a span holds something else.
-                Lines.Add("APEXCOL " & j + 1 & " NBCONLOADS         = " & PoteauxFaitage.Item(j).ChargesConcentrees.Count)
+                Lines.Add("APEXCOL " & j + 1 & " NBCONLOADS         = " & PoteauxFaitage(j).ChargesConcentrees.Count)
                 Dim ChargeConcentree As Cls_ChargesConcentrees
-                For k = 0 To PoteauxFaitage.Item(j).ChargesConcentrees.Count - 1
-                    ChargeConcentree = PoteauxFaitage.Item(j).ChargesConcentrees.Item(k)
+                For k = 0 To PoteauxFaitage(j).ChargesConcentrees.Count - 1
+                    ChargeConcentree = PoteauxFaitage(j).ChargesConcentrees.Item(k)
                     Lines.Add("APEXCOL " & j + 1 & " CONLOAD " & k + 1 & " LOADCASE  = " & ChargeConcentree.iCasDeCharges)
                     Lines.Add("APEXCOL " & j + 1 & " CONLOAD " & k + 1 & " X         = " & ChargeConcentree.x)
                     Lines.Add("APEXCOL " & j + 1 & " CONLOAD " & k + 1 & " POSITION  = " & ChargeConcentree.PositionVerticale)
@@ -230,16 +230,16 @@ Partial Public Class Cls_Portique
                 Next k
                 ' Unlike columns, beams and parapets, this count is written without adjustment,
                 ' while the loop below starts at index 1 and skips only load 0.
-                Lines.Add("APEXCOL " & j + 1 & " NBDISLOADS         = " & nbChargesReparties(PoteauxFaitage.Item(j)))
+                Lines.Add("APEXCOL " & j + 1 & " NBDISLOADS         = " & nbChargesReparties(PoteauxFaitage(j)))
 
                 Nombre_Charges_Reparties = 0
 
-                For k = 1 To PoteauxFaitage.Item(j).ChargesReparties.Count - 1
+                For k = 1 To PoteauxFaitage(j).ChargesReparties.Count - 1
                     Dim ChargeRepartie As Cls_ChargesReparties
 
-                    ChargeRepartie = PoteauxFaitage.Item(j).ChargesReparties.Item(k)
+                    ChargeRepartie = PoteauxFaitage(j).ChargesReparties.Item(k)
 
-                    If CasCharges.Item(PoteauxFaitage.Item(j).ChargesReparties.Item(k).iCasDeCharges).Type = Enu_TypeCasCharges.User Then
+                    If CasCharges.Item(PoteauxFaitage(j).ChargesReparties.Item(k).iCasDeCharges).Type = Enu_TypeCasCharges.User Then
                         Nombre_Charges_Reparties = Nombre_Charges_Reparties + 1
 
                         Lines.Add("APEXCOL " & j + 1 & " DISLOAD " & Nombre_Charges_Reparties & " LOADCASE  = " & ChargeRepartie.iCasDeCharges)
@@ -262,10 +262,10 @@ Partial Public Class Cls_Portique
             ' value, so at most one of the two blocks is written for it.
             If ElementEnTravee(j) = enu_ElementEnTravee.PoutrePlancher Then
 
-                Lines.Add("FLOORBEAM " & j + 1 & " NBCONLOADS       = " & PoutresPlancher.Item(j).ChargesConcentrees.Count)
+                Lines.Add("FLOORBEAM " & j + 1 & " NBCONLOADS       = " & PoutresPlancher(j).ChargesConcentrees.Count)
                 Dim ChargeConcentree As Cls_ChargesConcentrees
-                For k = 0 To PoutresPlancher.Item(j).ChargesConcentrees.Count - 1
-                    ChargeConcentree = PoutresPlancher.Item(j).ChargesConcentrees.Item(k)
+                For k = 0 To PoutresPlancher(j).ChargesConcentrees.Count - 1
+                    ChargeConcentree = PoutresPlancher(j).ChargesConcentrees.Item(k)
                     Lines.Add("FLOORBEAM " & j + 1 & " CONLOAD " & k + 1 & " LOADCASE   = " & ChargeConcentree.iCasDeCharges)
                     Lines.Add("FLOORBEAM " & j + 1 & " CONLOAD " & k + 1 & " X          = " & ChargeConcentree.x)
                     Lines.Add("FLOORBEAM " & j + 1 & " CONLOAD " & k + 1 & " POSITION   = " & ChargeConcentree.PositionVerticale)
@@ -278,15 +278,15 @@ Partial Public Class Cls_Portique
                 Next k
                 ' Count written without adjustment and loop from index 1, as for apex columns; the
                 ' span number j + 1 is again the header.
-                Lines.Add("FLOORBEAM " & j + 1 & " NBDISLOADS        = " & nbChargesReparties(PoutresPlancher.Item(j)))
+                Lines.Add("FLOORBEAM " & j + 1 & " NBDISLOADS        = " & nbChargesReparties(PoutresPlancher(j)))
                 Nombre_Charges_Reparties = 0
 
-                For k = 1 To PoutresPlancher.Item(j).ChargesReparties.Count - 1
+                For k = 1 To PoutresPlancher(j).ChargesReparties.Count - 1
                     Dim ChargeRepartie As Cls_ChargesReparties
 
-                    ChargeRepartie = PoutresPlancher.Item(j).ChargesReparties.Item(k)
+                    ChargeRepartie = PoutresPlancher(j).ChargesReparties.Item(k)
 
-                    If CasCharges.Item(PoutresPlancher.Item(j).ChargesReparties.Item(k).iCasDeCharges).Type = Enu_TypeCasCharges.User Then
+                    If CasCharges.Item(PoutresPlancher(j).ChargesReparties.Item(k).iCasDeCharges).Type = Enu_TypeCasCharges.User Then
                         Nombre_Charges_Reparties = Nombre_Charges_Reparties + 1
 
                         Lines.Add("FLOORBEAM " & j + 1 & " DISLOAD " & Nombre_Charges_Reparties & " LOADCASE   = " & ChargeRepartie.iCasDeCharges)

@@ -61,7 +61,7 @@ ByRef lUnrecognizedProfile As Boolean, ByRef lUnrecognizedGrade As Boolean, ByRe
 
                 If MySection.TypeOfProfile = enu_TypeOfProfile.Welded_Dimensions Then
                     '   PROFILE SOUDES DONT LE PROFIL EST FOURNI EN H-BF-TW-TF-RC
-                    If (VERSION = Enum_Version_CTICM_PriroNor.CTICM OrElse InfoPORTAL.lExpert) Then
+                    If (VERSION = Enum_Version_ELNEVIK_PriroNor.ELNEVIK OrElse InfoPORTAL.lExpert) Then
                         If MyCataloguePRS.ContainsKey(MySection.Etiquette) Then
                             MySection = New cls_Section(MyCataloguePRS(MySection.Etiquette))
                         Else
@@ -74,7 +74,7 @@ ByRef lUnrecognizedProfile As Boolean, ByRef lUnrecognizedGrade As Boolean, ByRe
 
                 ElseIf MySection.TypeOfProfile = enu_TypeOfProfile.Welded_Catalogue Then
                     '   PROFILE SOUDE FOURNI PAR NOM SIMILAIRE AU PRS
-                    If (VERSION = Enum_Version_CTICM_PriroNor.CTICM OrElse InfoPORTAL.lExpert) Then
+                    If (VERSION = Enum_Version_ELNEVIK_PriroNor.ELNEVIK OrElse InfoPORTAL.lExpert) Then
                         ' This looks the range up in the class-level CataloguePRS, not in the
                         ' MyCataloguePRS parameter used for dimensioned profiles.
                         If CataloguePRS.ContainsKey(MySection.Gamme) Then
@@ -157,7 +157,7 @@ ByRef lUnrecognizedProfile As Boolean, ByRef lUnrecognizedGrade As Boolean, ByRe
 
                         ' Outside CTICM and expert mode the flag stays True even when the
                         ' dimensions read well, so the caller still reports the profile.
-                        If (VERSION = Enum_Version_CTICM_PriroNor.CTICM OrElse InfoPORTAL.lExpert) Then
+                        If (VERSION = Enum_Version_ELNEVIK_PriroNor.ELNEVIK OrElse InfoPORTAL.lExpert) Then
                             '   ON CONSIDERE LE PROFIL CONNU UNE FOIS SA SAISIE REUSSIE
                             lUnrecognizedProfile = False
                         End If
@@ -295,7 +295,7 @@ ByRef lUnrecognizedProfile As Boolean, ByRef lUnrecognizedGrade As Boolean, ByRe
                             MySection.AcierNew.lUser = (iFlag = 1)
                             ' A zero FY means none was given, and 235 is used in both versions.
                             If IsEqual(MySection.AcierNew.FyImpose, 0) Then
-                                If VERSION = Enum_Version_CTICM_PriroNor.CTICM Then
+                                If VERSION = Enum_Version_ELNEVIK_PriroNor.ELNEVIK Then
                                     MySection.AcierNew.FyImpose = 235
                                 Else
                                     MySection.AcierNew.FyImpose = 235

@@ -947,7 +947,7 @@ Partial Public Class Cls_Portique
                 For i As Integer = 0 To Poteaux.Count - 2
                     '   Un point d'appui en moins en cas de poteau faîtage
                     '   Si le poteau i est en travée i+1
-                    If ElementEnTravee.Item(i) = enu_ElementEnTravee.PoteauFaitage Then
+                    If ElementEnTravee(i) = enu_ElementEnTravee.PoteauFaitage Then
                         If lDataIsValid Then
                             ' Read only for bays marked PoteauFaitage. Overwrites NbUserLoadCases
                             ' with this apex column's number of point loads.
@@ -966,7 +966,7 @@ Partial Public Class Cls_Portique
                         If lDataIsValid Then
                             ' This apex column's point loads are replaced. After a failed read,
                             ' only the loads read before it remain.
-                            PoteauxFaitage.Item(i).ChargesConcentrees.Clear()
+                            PoteauxFaitage(i).ChargesConcentrees.Clear()
                             For iCas As Integer = 0 To NbUserLoadCases - 1
                                 ' A fresh buffer for each load, so no field carries over between
                                 ' loads.
@@ -1062,7 +1062,7 @@ Partial Public Class Cls_Portique
                                         .lActive = (lPoids = 1)
                                         ' A new object built from the buffer is stored, not the
                                         ' buffer itself.
-                                        PoteauxFaitage.Item(i).ChargesConcentrees.Add(New Cls_ChargesConcentrees(ChargeConcentree))
+                                        PoteauxFaitage(i).ChargesConcentrees.Add(New Cls_ChargesConcentrees(ChargeConcentree))
                                     End If
                                 End With
                             Next iCas
@@ -1088,10 +1088,10 @@ Partial Public Class Cls_Portique
                         If lDataIsValid Then
                             ' An entry whose case at index plus iCasCharge2 is not User moves up
                             ' by iCasCharge2, as on the columns.
-                            For iCas As Integer = 0 To PoteauxFaitage.Item(i).ChargesReparties.Count - 1
-                                If CasCharges.Item(PoteauxFaitage.Item(i).ChargesReparties.Item(iCas).iCasDeCharges + _
+                            For iCas As Integer = 0 To PoteauxFaitage(i).ChargesReparties.Count - 1
+                                If CasCharges.Item(PoteauxFaitage(i).ChargesReparties.Item(iCas).iCasDeCharges + _
                                                    iCasCharge2).Type <> Enu_TypeCasCharges.User Then
-                                    With PoteauxFaitage.Item(i).ChargesReparties.Item(iCas)
+                                    With PoteauxFaitage(i).ChargesReparties.Item(iCas)
                                         .iCasDeCharges += iCasCharge2
                                     End With
                                 End If
@@ -1102,7 +1102,7 @@ Partial Public Class Cls_Portique
                         If lDataIsValid Then
                             ' The list must hold at least one entry, or Item throws and the block
                             ' is refused.
-                            PoteauxFaitage.Item(i).ChargesReparties.Item(0).lActive = lDeadWeight
+                            PoteauxFaitage(i).ChargesReparties.Item(0).lActive = lDeadWeight
 
                             For iCas As Integer = 0 To NbUserLoadCases - 1
                                 ' A fresh buffer, so a load skipped for a non-User case keeps its
@@ -1231,7 +1231,7 @@ Partial Public Class Cls_Portique
                                     ' The load is added for any case type as long as nothing
                                     ' failed.
                                     If lDataIsValid Then
-                                        PoteauxFaitage.Item(i).ChargesReparties.Add(New Cls_ChargesReparties(ChargeRepartie))
+                                        PoteauxFaitage(i).ChargesReparties.Add(New Cls_ChargesReparties(ChargeRepartie))
                                     End If
                                 End With
                             Next iCas
@@ -1239,7 +1239,7 @@ Partial Public Class Cls_Portique
                     End If
 
                     '   Si le point d'appui i est en travée i+1
-                    If ElementEnTravee.Item(i) = enu_ElementEnTravee.PoutrePlancher Then
+                    If ElementEnTravee(i) = enu_ElementEnTravee.PoutrePlancher Then
                         ' Read only for bays marked PoutrePlancher. Overwrites NbUserLoadCases
                         ' with this floor beam's number of point loads.
                         If lDataIsValid Then
@@ -1258,7 +1258,7 @@ Partial Public Class Cls_Portique
                         If lDataIsValid Then
                             ' This floor beam's point loads are replaced. After a failed read,
                             ' only the loads read before it remain.
-                            PoutresPlancher.Item(i).ChargesConcentrees.Clear()
+                            PoutresPlancher(i).ChargesConcentrees.Clear()
                             For iCas As Integer = 0 To NbUserLoadCases - 1
                                 ' A fresh buffer for each load, so no field carries over between
                                 ' loads.
@@ -1356,7 +1356,7 @@ Partial Public Class Cls_Portique
                                         .lActive = (lPoids = 1)
                                         ' A new object built from the buffer is stored, not the
                                         ' buffer itself.
-                                        PoutresPlancher.Item(i).ChargesConcentrees.Add(New Cls_ChargesConcentrees(ChargeConcentree))
+                                        PoutresPlancher(i).ChargesConcentrees.Add(New Cls_ChargesConcentrees(ChargeConcentree))
                                     End If
                                 End With
                             Next iCas
@@ -1383,10 +1383,10 @@ Partial Public Class Cls_Portique
                         If lDataIsValid Then
                             ' An entry whose case at index plus iCasCharge2 is not User moves up
                             ' by iCasCharge2.
-                            For iCas As Integer = 0 To PoutresPlancher.Item(i).ChargesReparties.Count - 1
-                                If CasCharges.Item(PoutresPlancher.Item(i).ChargesReparties.Item(iCas).iCasDeCharges + _
+                            For iCas As Integer = 0 To PoutresPlancher(i).ChargesReparties.Count - 1
+                                If CasCharges.Item(PoutresPlancher(i).ChargesReparties.Item(iCas).iCasDeCharges + _
                                                    iCasCharge2).Type <> Enu_TypeCasCharges.User Then
-                                    With PoutresPlancher.Item(i).ChargesReparties.Item(iCas)
+                                    With PoutresPlancher(i).ChargesReparties.Item(iCas)
                                         .iCasDeCharges += iCasCharge2
                                     End With
                                 End If
@@ -1396,7 +1396,7 @@ Partial Public Class Cls_Portique
                         If lDataIsValid Then
                             ' The list must hold at least one entry, or Item throws and the block
                             ' is refused.
-                            PoutresPlancher.Item(i).ChargesReparties.Item(0).lActive = lDeadWeight
+                            PoutresPlancher(i).ChargesReparties.Item(0).lActive = lDeadWeight
                             For iCas As Integer = 0 To NbUserLoadCases - 1
                                 ' A fresh buffer, so a load skipped for a non-User case keeps its
                                 ' constructor values.
@@ -1524,7 +1524,7 @@ Partial Public Class Cls_Portique
                                     ' The load is added for any case type as long as nothing
                                     ' failed.
                                     If lDataIsValid Then
-                                        PoutresPlancher.Item(i).ChargesReparties.Add(New Cls_ChargesReparties(ChargeRepartie))
+                                        PoutresPlancher(i).ChargesReparties.Add(New Cls_ChargesReparties(ChargeRepartie))
                                     End If
                                 End With
                             Next iCas

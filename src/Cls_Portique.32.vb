@@ -228,7 +228,7 @@ Partial Public Class Cls_Portique
                 ' Only ElementEnTravee indices 0 to Poteaux.Count - 2 are visited, so with fewer
                 ' than two columns nothing is read here.
                 For i As Integer = 0 To Poteaux.Count - 2
-                    If Me.ElementEnTravee(i) = Cls_Portique.enu_ElementEnTravee.PoteauFaitage Then
+                    If Me.ElementEnTravee(i) = enu_ElementEnTravee.PoteauFaitage Then
                         PoteauxFaitage(i).OpenResults(BinaryStream, lOK)
                         jEnTravee += 1
                         If Not lBatch Then
@@ -244,7 +244,7 @@ Partial Public Class Cls_Portique
             Dim PoutreEnTravee As Integer = 0
             If lOK Then
                 For i As Integer = 0 To Poteaux.Count - 2
-                    If Me.ElementEnTravee(i) = Cls_Portique.enu_ElementEnTravee.PoutrePlancher Then
+                    If Me.ElementEnTravee(i) = enu_ElementEnTravee.PoutrePlancher Then
                         PoutresPlancher(i).OpenResults(BinaryStream, lOK)
                         PoutreEnTravee += 1
                         If Not lBatch Then

@@ -444,6 +444,90 @@ Partial Public Class Cls_Portique
     End Sub
 #End Region
 
+#Region "Subroutine de dessin des diagrammes et de la déformée"
+    ' ---------------------------------------------------------------------------
+    '   Draw diagrammes N, V, M et deformee du cas iCasEF
+    ' ---------------------------------------------------------------------------
+    Private Sub DrawDiagrams(ByRef MyGr As Graphics, _
+                             ByVal MyParAff As struc_Affichage, _
+                             ByVal TypeResultat As Enu_TypeResultats, ByVal iCasEF As Integer, _
+                             ByVal TypeAnalyse As Enu_TypeAnalyses, ByVal TypeImperfection As Enu_TypeImperfections, _
+                             ByVal lShowDiagramN As Boolean, ByVal lShowDiagramV As Boolean, ByVal lShowDiagramM As Boolean, _
+                             ByVal lShowDeformedShape As Boolean, ByVal AmplifyDiagrams As Double, ByVal lShowValues As Boolean)
+
+        'Local variable
+        Dim Nodes() As PointD = Nothing
+        Dim XF() As Double = Nothing
+        Dim NEd() As Double = Nothing, VEd() As Double = Nothing, MEd() As Double = Nothing
+        Dim U() As Double = Nothing, V() As Double = Nothing, VP() As Double = Nothing
+        Dim Rmax() As Double = Nothing
+        Dim Pts() As PointD
+        Dim Valeur As Double, ValeurMax As Double
+        Dim FontHeight As Double
+        Dim AffCoef As Double
+        Dim Alpha As Double
+        Dim iBarre As Integer, iDiag As Integer, i As Integer, n As Integer, iMax As Integer
+
+        ' Index 0 to 3: N, V, M, déformée, with the colours of the legend of the main window.
+        Dim lShow() As Boolean = {lShowDiagramN, lShowDiagramV, lShowDiagramM, lShowDeformedShape}
+        Dim Maxi() As Double = {Nmax, Tmax, Mmax, Umax}
+        Dim Types() As enu_TypeVariable = {enu_TypeVariable.Force, enu_TypeVariable.Force, enu_TypeVariable.Moment, enu_TypeVariable.Dimension}
+        Dim MyPens() As Pen = {New Pen(Color.Blue, 1.0!), New Pen(Color.Green, 1.0!), New Pen(Color.Red, 1.0!), New Pen(Color.Magenta, 1.0!)}
+        Dim MyBrushes() As SolidBrush = {New SolidBrush(Color.Blue), New SolidBrush(Color.Green), New SolidBrush(Color.Red), New SolidBrush(Color.Magenta)}
+
+        ' As for the mode shape, the peak of each quantity over all results (FindMaxDiagrams) is
+        ' drawn AmplifyDiagrams text heights long.
+        FontHeight = MyGr.MeasureString("X", MyFontCotation).Height / MyParAff.CRed
+
+        For iBarre = 1 To ModeleEF.BARRES.NBT
+            ' Station arrays are 1-based: Nodes(1..n) along the bar.
+            Call Sollicitations(TypeResultat, TypeAnalyse, TypeImperfection, iCasEF, iBarre, Nodes, XF, NEd, VEd, MEd, U, V, VP, Rmax, False)
+            n = Nodes.GetUpperBound(0)
+            Alpha = ModeleEF.AngleBarre(iBarre)
+            For iDiag = 0 To 3
+                If lShow(iDiag) AndAlso Maxi(iDiag) > 0 Then
+                    AffCoef = AmplifyDiagrams * FontHeight / Maxi(iDiag)
+                    ReDim Pts(n + 1)
+                    ValeurMax = 0
+                    iMax = 1
+                    For i = 1 To n
+                        If iDiag = 3 Then
+                            ' Déformée: the station moves by its displacement (U, V)
+                            Valeur = Math.Sqrt(U(i) ^ 2 + V(i) ^ 2)
+                            Pts(i).X = Nodes(i).X + U(i) * AffCoef
+                            Pts(i).Y = Nodes(i).Y + V(i) * AffCoef
+                        Else
+                            ' Diagramme: the value is drawn perpendicular to the bar
+                            Valeur = If(iDiag = 0, NEd(i), If(iDiag = 1, VEd(i), MEd(i)))
+                            Pts(i).X = Nodes(i).X - Math.Sin(Alpha) * Valeur * AffCoef
+                            Pts(i).Y = Nodes(i).Y + Math.Cos(Alpha) * Valeur * AffCoef
+                        End If
+                        If Math.Abs(Valeur) > Math.Abs(ValeurMax) Then ValeurMax = Valeur : iMax = i
+                    Next i
+                    ' A diagram is closed on the bar at both ends; the deformed shape is not.
+                    If iDiag = 3 Then
+                        Pts(0) = Pts(1) : Pts(n + 1) = Pts(n)
+                    Else
+                        Pts(0) = Nodes(1) : Pts(n + 1) = Nodes(n)
+                    End If
+                    AddLignes(MyGr, MyPens(iDiag), Pts, MyParAff)
+                    ' The value printed is the peak of this bar, at its station.
+                    If lShowValues AndAlso Math.Abs(ValeurMax) > Constants.ZERO Then
+                        AddTexte(MyGr, MyBrushes(iDiag), GetStringWithUnit(ValeurMax, Types(iDiag), True), MyFontNormal, Pts(iMax).X, Pts(iMax).Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Bottom)
+                    End If
+                End If
+            Next iDiag
+        Next iBarre
+
+        'Free object and return
+        For iDiag = 0 To 3
+            MyPens(iDiag).Dispose()
+            MyBrushes(iDiag).Dispose()
+        Next iDiag
+
+    End Sub
+#End Region
+
 #Region "Subroutine de Lecture des criteres maximum"
     ' ---------------------------------------------------------------------------
     '     Criterion Value in ULS 

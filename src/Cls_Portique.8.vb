@@ -231,15 +231,15 @@ Partial Public Class Cls_Portique
                     Dh2 = JarretsFaitage(j1).Dh * sLargeur / Poutres(2 * j1).Section.H
                     AddArbaletrierAvec2JarretsDirect(MyGr, RectGradientPTZ, xP1, yP1, xP2, yP2, xP3, yP3, xP4, yP4,
                                                          Jarrets(2 * j1).Dh * sLargeur / Poutres(2 * j1).Section.H, Jarrets(2 * j1).Lh, JarretsFaitage(j1).Dh * sLargeur / Poutres(2 * j1).Section.H, JarretsFaitage(j1).Lh,
-                                                         Jarrets(2 * j1).TypeJarret = Src.Jarrets.enu_TypeJarret.AvecSemelleFilante, JarretsFaitage(j1).TypeJarret = Src.Jarrets.enu_TypeJarret.AvecSemelleFilante, MyParAff, sDiam)
+                                                         Jarrets(2 * j1).TypeJarret = enu_TypeJarret.AvecSemelleFilante, JarretsFaitage(j1).TypeJarret = enu_TypeJarret.AvecSemelleFilante, MyParAff, sDiam)
                 ElseIf Jarrets(2 * j1).lJarret Then
                     Dh1 = Jarrets(2 * j1).Dh * sLargeur / Poutres(2 * j1).Section.H
                     AddArbaletrierAvecJarretDirect(MyGr, RectGradientPTZ, xP1, yP1, xP2, yP2, xP3, yP3, xP4, yP4,
-                                                       Dh1, Jarrets(2 * j1).Lh, MyParAff, Jarrets(2 * j1).TypeJarret = Src.Jarrets.enu_TypeJarret.SansSemelleFilante, True, sDiam)
+                                                       Dh1, Jarrets(2 * j1).Lh, MyParAff, Jarrets(2 * j1).TypeJarret = enu_TypeJarret.SansSemelleFilante, True, sDiam)
                 ElseIf JarretsFaitage(j1).lJarret Then
                     Dh2 = JarretsFaitage(j1).Dh * sLargeur / Poutres(2 * j1).Section.H
                     AddArbaletrierAvecJarretFaitageDirect(MyGr, RectGradientPTZ, xP1, yP1, xP2, yP2, xP3, yP3, xP4, yP4,
-                                                              Dh2, JarretsFaitage(j1).Lh, MyParAff, JarretsFaitage(j1).TypeJarret = Src.Jarrets.enu_TypeJarret.SansSemelleFilante, True, sDiam)
+                                                              Dh2, JarretsFaitage(j1).Lh, MyParAff, JarretsFaitage(j1).TypeJarret = enu_TypeJarret.SansSemelleFilante, True, sDiam)
                 Else
                     AddQuadrilaterePlein(MyGr, RectGradientPTZ, xP1, yP1, xP2, yP2, xP3, yP3, xP4, yP4, MyParAff, True, sDiam)
                 End If
@@ -383,15 +383,15 @@ Partial Public Class Cls_Portique
                     Dh2 = JarretsFaitage(j1).Dh * sLargeur / Poutres(2 * j1 + 1).Section.H
                     AddArbaletrierAvec2JarretsDirect(MyGr, RectGradientPTZ, xP1, yP1, xP2, yP2, xP3, yP3, xP4, yP4,
                                                          Jarrets(2 * j1 + 1).Dh * sLargeur / Poutres(2 * j1 + 1).Section.H, Jarrets(2 * j1 + 1).Lh, JarretsFaitage(j1).Dh * sLargeur / Poutres(2 * j1 + 1).Section.H, JarretsFaitage(j1).Lh,
-                                                         Jarrets(2 * j1 + 1).TypeJarret = Src.Jarrets.enu_TypeJarret.AvecSemelleFilante, JarretsFaitage(j1).TypeJarret = Src.Jarrets.enu_TypeJarret.AvecSemelleFilante, MyParAff, sDiam)
+                                                         Jarrets(2 * j1 + 1).TypeJarret = enu_TypeJarret.AvecSemelleFilante, JarretsFaitage(j1).TypeJarret = enu_TypeJarret.AvecSemelleFilante, MyParAff, sDiam)
                 ElseIf Jarrets(2 * j1 + 1).lJarret Then
                     Dh1 = Jarrets(2 * j1 + 1).Dh * sLargeur / Poutres(2 * j1 + 1).Section.H
                     AddArbaletrierAvecJarretDirect(MyGr, RectGradientPTZ, xP1, yP1, xP2, yP2, xP3, yP3, xP4, yP4,
-                                                       Dh1, Jarrets(2 * j1 + 1).Lh, MyParAff, Jarrets(2 * j1 + 1).TypeJarret = Src.Jarrets.enu_TypeJarret.SansSemelleFilante, True, sDiam)
+                                                       Dh1, Jarrets(2 * j1 + 1).Lh, MyParAff, Jarrets(2 * j1 + 1).TypeJarret = enu_TypeJarret.SansSemelleFilante, True, sDiam)
                 ElseIf JarretsFaitage(j1).lJarret Then
                     Dh2 = JarretsFaitage(j1).Dh * sLargeur / Poutres(2 * j1 + 1).Section.H
                     AddArbaletrierAvecJarretFaitageDirect(MyGr, RectGradientPTZ, xP1, yP1, xP2, yP2, xP3, yP3, xP4, yP4,
-                                                              Dh2, JarretsFaitage(j1).Lh, MyParAff, JarretsFaitage(j1).TypeJarret = Src.Jarrets.enu_TypeJarret.SansSemelleFilante, True, sDiam)
+                                                              Dh2, JarretsFaitage(j1).Lh, MyParAff, JarretsFaitage(j1).TypeJarret = enu_TypeJarret.SansSemelleFilante, True, sDiam)
                 Else
                     AddQuadrilaterePlein(MyGr, RectGradientPTZ, xP1, yP1, xP2, yP2, xP3, yP3, xP4, yP4, MyParAff, True, sDiam)
                 End If

@@ -709,7 +709,7 @@ Public Class Cls_Rapport
         Dim hImC, wImC, LeftImC, TopImC As Single
 
         If (bDate) Then '  non page de garde
-            If (VERSION = Enum_Version_CTICM_PriroNor.PriroNor) Then
+            If (VERSION = Enum_Version_ELNEVIK_PriroNor.PriroNor) Then
                 ' The logo is fitted into the logo box less a half-height margin on each side,
                 ' keeping its aspect ratio; the smaller of the two candidate sizes wins. Example:
                 ' a 100 × 38 box with DemiHauteur 5 leaves 90 × 28. A 200 × 100 logo then gets
@@ -777,7 +777,7 @@ Public Class Cls_Rapport
             End If
 
         Else   'page de garde
-            If (VERSION = Enum_Version_CTICM_PriroNor.PriroNor) Then
+            If (VERSION = Enum_Version_ELNEVIK_PriroNor.PriroNor) Then
                 hImA = Math.Min(TailleEntete - 2 * DemiHauteur, (LogoAM.Height) / (LogoAM.Width) * (TailleLogo.Width - 2 * DemiHauteur))
                 wImA = Math.Min((LogoAM.Width) / (LogoAM.Height) * (TailleEntete - 2 * DemiHauteur), TailleLogo.Width - 2 * DemiHauteur)
                 LeftImA = kECH * (BORDURE + DemiHauteur + (TailleLogo.Width - wImA) / 2)

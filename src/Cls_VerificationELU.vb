@@ -149,7 +149,7 @@ Public Class Cls_VerificationELU
                     ' adjusted values.
                     MyJarret.Lh = (MyHPoteaux - .Section.H / Math.Cos(.Angle) / 2 - _
                                    MyPortique.Poteaux(iTravee).Section.H / 2 * Math.Tan(.Angle) - _
-                                   MyPortique.ModeleEF.get_yNode(.NoeudsClef(0))) * Math.Sin(.Angle) + _
+                                   MyPortique.ModeleEF.yNode(.NoeudsClef(0))) * Math.Sin(.Angle) + _
                                    MyJarret.Lh + MyPortique.Poteaux(iTravee).Section.H / 2 / Math.Cos(.Angle)
                     MyJarret.Dh = MyJarret.Lh * Math.Tan(AngleJarret) + .Section.H
                     ' lMaintien is Lh less the part inside the column half-depth, and lg_courbure
@@ -169,7 +169,7 @@ Public Class Cls_VerificationELU
 
                     MyJarret.Lh = (MyHPoteaux - .Section.H / Math.Cos(-.Angle) / 2 - _
                                     MyPortique.Poteaux(iTravee + 1).Section.H / 2 * Math.Tan(-.Angle) - _
-                                    MyPortique.ModeleEF.get_yNode(.NoeudsClef(1))) * Math.Sin(-.Angle) + _
+                                    MyPortique.ModeleEF.yNode(.NoeudsClef(1))) * Math.Sin(-.Angle) + _
                                     MyJarret.Lh + MyPortique.Poteaux(iTravee + 1).Section.H / 2 / Math.Cos(-.Angle)
                     MyJarret.Dh = MyJarret.Lh * Math.Tan(AngleJarret) + .Section.H
                     lMaintien = (MyJarret.Lh / Math.Cos(-.AngleJarret + .Angle) - MyPortique.Poteaux(iTravee + 1).Section.H / 2 / Math.Cos(-.AngleJarret)) / (MyJarret.Lh / Math.Cos(-.AngleJarret + .Angle)) * MyJarret.Lh
@@ -252,11 +252,11 @@ Public Class Cls_VerificationELU
             Dim tMethodeGenerale As Cls_MethodeGenerale634 = Nothing
             Dim tResistanceBarre As Cls_ResistanceBarre = Nothing
 
-            For iImp As Enu_TypeImperfections = Enu_TypeImperfections.Sans To Enu_TypeImperfections.Vent2
+            For iImp As Enu_TypeImperfections = Enu_TypeImperfections.Sans To Enu_TypeImperfections.MoinsPhi
 
                 ' One pass runs per imperfection type the combination calls for. A combination
                 ' without imperfection runs only with Sans; one with imperfection runs with every
-                ' type after Sans up to Vent2 and never with Sans. All passes compete for the same
+                ' type after Sans up to MoinsPhi and never with Sans. All passes compete for the same
                 ' kept results.
                 If MyPortique.CombinaisonsELU(iCombELU).lImperfection = False And iImp = Enu_TypeImperfections.Sans _
                 OrElse MyPortique.CombinaisonsELU(iCombELU).lImperfection = True And iImp <> Enu_TypeImperfections.Sans Then

@@ -1389,7 +1389,7 @@ Public Class Frm_Combinations
                                                         .NoteCalculPerso.lDisplacements OrElse _
                                                         .NoteCalculPerso.lInternalForces)
                 End With
-                MyBatiment.bCalculsEffectues(iPortiqueEnCours) = True
+                MyBatiment(iPortiqueEnCours) = True
 
                 '-----------------------------------------------------------------------------------
                 '--- Déselection carte résultats et Vérification (liste) 

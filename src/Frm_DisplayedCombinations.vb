@@ -499,10 +499,10 @@ Public Class Frm_DisplayedCombinations
                         Case 1
                             grid_ULS.Item(col_ULS_LoadCase.Index, i_Row).Value = str_Neige(0)
                         Case 2
-                            ' When get_NombreCasNeigeAvecAccumulation(True) returns 2, case 2 is
+                            ' When NombreCasNeigeAvecAccumulation(True) returns 2, case 2 is
                             ' marked "ii" to stand beside case "iii". Otherwise it takes the plain
                             ' with-drift label.
-                            If MyBatiment.get_NombreCasNeigeAvecAccumulation(True) = 2 Then
+                            If MyBatiment.NombreCasNeigeAvecAccumulation(True) = 2 Then
                                 grid_ULS.Item(col_ULS_LoadCase.Index, i_Row).Value = str_Neige(1) & " (" & str_Case & " ii)"
                             Else
                                 grid_ULS.Item(col_ULS_LoadCase.Index, i_Row).Value = str_Neige(1)
@@ -761,7 +761,7 @@ Public Class Frm_DisplayedCombinations
                         Case 1
                             grid_SLS.Item(col_SLS_LoadCase.Index, i_Row).Value = str_Neige(0)
                         Case 2
-                            If MyBatiment.get_NombreCasNeigeAvecAccumulation(True) = 2 Then
+                            If MyBatiment.NombreCasNeigeAvecAccumulation(True) = 2 Then
                                 grid_SLS.Item(col_SLS_LoadCase.Index, i_Row).Value = str_Neige(1) & " (" & str_Case & " ii)"
                             Else
                                 grid_SLS.Item(col_SLS_LoadCase.Index, i_Row).Value = str_Neige(1)

@@ -56,7 +56,7 @@ Partial Public Class Frm_Earthquake
                     ' Eta is derived from the damping, so it is refreshed only when the damping is
                     ' accepted. txt_eta is not in the Handles list, so this assignment does not
                     ' re-enter the handler.
-                    txt_eta.Text = MySeisme.CoefficientCorrectionAmortissement.GetStringWithUnit(enu_TypeVariable.SansDimension)
+                    txt_eta.Text = Mod_Outils.GetStringWithUnit(MySeisme.CoefficientCorrectionAmortissement, enu_TypeVariable.SansDimension, False)
                 End If
 
             Case txt_beta.Name

@@ -553,7 +553,7 @@ Public Class Frm_FloorBeam
 
                 .Portiques(iPortiqueEnCours).CalculePositionNoeudPhysique(.TypeDeDimensions, .EpLongpan, .Largeur, .lAcrotere, .HAcrotere, .HPoteaux, .Parameters, False)
 
-                .Calcule(iPortiqueEnCours) = True
+                .Modified(iPortiqueEnCours) = True
             End With
             Call Frm_PortalPlus.UpdateChecked_Results(False)
             Call Frm_PortalPlus.UpdateEnabled_Results(False)
@@ -574,7 +574,7 @@ Public Class Frm_FloorBeam
         pic_Geometry.Top = grid_Spans.Top + grid_Spans.Height + 14
         pic_Geometry.Height = grp_FloorBeam.Height - 14 - pic_Geometry.Top
 
-        DrawCoupeTransversale(MyBatiment, e.Graphics, pic_Geometry.Width, pic_Geometry.Height, MyPortique, rCell, True, , Enu_FenetreActuelle.Planchers_PoteauxFaitage)
+        DrawCoupeTransversale(MyBatiment, e.Graphics, pic_Geometry.Width, pic_Geometry.Height, MyPortique, rCell, True, False, Enu_FenetreActuelle.Planchers_PoteauxFaitage, False, Enu_ElementsSelectionnes.Indetermine, -1, Enu_Jarrets.Indetermine, False, False, Enu_AppuisEtAssemblages.Indetermine, False, False, 0.0, False, False, -1, -1, -1, False, False, False, Enu_TypeResultats.Aucun, -1, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, False, False, False, False, 1.0, False, False, Enu_TypeCombinaison.None, 0, False, -1)
 
 
     End Sub

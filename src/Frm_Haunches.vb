@@ -817,7 +817,7 @@ Public Class Frm_Haunches
                     ' found. Otherwise nothing is written to the building.
                     .Portiques(iPortiqueEnCours) = New Cls_Portique(MyBatiment, MyPortique, False)
                     .Portiques(iPortiqueEnCours).CalculePositionNoeudPhysique(.TypeDeDimensions, .EpLongpan, .Largeur, .lAcrotere, .HAcrotere, .HPoteaux, .Parameters, False)
-                    .PortiquesOK(iPortiqueEnCours) = True
+                    .Modified(iPortiqueEnCours) = True
 
                 End With
 

@@ -268,7 +268,7 @@ Public Class Frm_LoadCases
         ' Any change invalidates the generated combinations and disables results and criteria in
         ' the main window.
         If lchanged Then
-            MyBatiment.Modif_Frame(iPortiqueEnCours) = True
+            MyBatiment(iPortiqueEnCours) = True
             MyBatiment.Portiques(iPortiqueEnCours).lCombinaisonsGenerees = False
             Frm_PortalPlus.UpdateChecked_Results(False)
             Frm_PortalPlus.UpdateEnabled_Results(False)

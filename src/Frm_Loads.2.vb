@@ -176,7 +176,7 @@ Partial Public Class Frm_Loads
 
             ' These loops must use the same order and conditions as InitialialiseDefaultWindow.
             ' They overwrite existing items by index, so the combo has to be filled first.
-            iCpt = -1
+            Dim iCpt As Integer = -1
             For i As Integer = 0 To MyPortique.nbSpans
                 iCpt = iCpt + 1
                 cmb_Elements.Items(iCpt) = MyPortique.ListElementName(InfoPORTAL.Langue)(iCpt)

@@ -300,8 +300,8 @@ Partial Public Class Frm_Loads
                 ' Targets are only the other members that are of the same type and that the user
                 ' ticked in the selection dialog.
                 If i <> cmb_Elements.SelectedIndex _
-                    AndAlso MyPortique.ElementsSelectionnes.Item(i).lSameType _
-                    AndAlso MyPortique.ElementsSelectionnes.Item(i).lSelected Then
+                    AndAlso MyPortique.ElementsSelectionnes(i).lSameType _
+                    AndAlso MyPortique.ElementsSelectionnes(i).lSelected Then
 
                     Dim Ratio As Double
 
@@ -662,7 +662,7 @@ Partial Public Class Frm_Loads
             ' copy, so later edits to MyPortique do not reach the model through this object.
             MyBatiment.Portiques.Item(iPortiqueEnCours) = New Cls_Portique(MyBatiment, MyPortique, False)
 
-            MyBatiment.Item(iPortiqueEnCours) = True
+            MyBatiment(iPortiqueEnCours) = True
 
             With MyBatiment.Portiques.Item(iPortiqueEnCours)
 

@@ -193,15 +193,15 @@ Public Class Frm_MeteoVentGeneral
             VerrouilleTxtBox(Me.txt_CoefTurbulencePignonA)
             VerrouilleTxtBox(Me.txt_CoefTurbulencePignonX)
             '
-            txt_CoefTurbulenceLongPan1.Text = GetStringInUnit(MyVent.kLOrography(2), enu_TypeVariable.SansDimension, 3, 2)
-            txt_CoefTurbulenceLongPanN.Text = GetStringInUnit(MyVent.kLOrography(3), enu_TypeVariable.SansDimension, 3, 2)
-            txt_CoefTurbulencePignonA.Text = GetStringInUnit(MyVent.kLOrography(0), enu_TypeVariable.SansDimension, 3, 2)
-            txt_CoefTurbulencePignonX.Text = GetStringInUnit(MyVent.kLOrography(1), enu_TypeVariable.SansDimension, 3, 2)
+            txt_CoefTurbulenceLongPan1.Text = GetStringInUnit(MyVent.CoefficientTurbulence(2), enu_TypeVariable.SansDimension, 3, 2)
+            txt_CoefTurbulenceLongPanN.Text = GetStringInUnit(MyVent.CoefficientTurbulence(3), enu_TypeVariable.SansDimension, 3, 2)
+            txt_CoefTurbulencePignonA.Text = GetStringInUnit(MyVent.CoefficientTurbulence(0), enu_TypeVariable.SansDimension, 3, 2)
+            txt_CoefTurbulencePignonX.Text = GetStringInUnit(MyVent.CoefficientTurbulence(1), enu_TypeVariable.SansDimension, 3, 2)
         Else
-            txt_CoefTurbulenceLongPan1.Text = GetStringInUnit(MyVent.kL(2), enu_TypeVariable.SansDimension, 3, 2)
-            txt_CoefTurbulenceLongPanN.Text = GetStringInUnit(MyVent.kL(3), enu_TypeVariable.SansDimension, 3, 2)
-            txt_CoefTurbulencePignonA.Text = GetStringInUnit(MyVent.kL(0), enu_TypeVariable.SansDimension, 3, 2)
-            txt_CoefTurbulencePignonX.Text = GetStringInUnit(MyVent.kL(1), enu_TypeVariable.SansDimension, 3, 2)
+            txt_CoefTurbulenceLongPan1.Text = GetStringInUnit(MyVent.CoefficientTurbulence(2), enu_TypeVariable.SansDimension, 3, 2)
+            txt_CoefTurbulenceLongPanN.Text = GetStringInUnit(MyVent.CoefficientTurbulence(3), enu_TypeVariable.SansDimension, 3, 2)
+            txt_CoefTurbulencePignonA.Text = GetStringInUnit(MyVent.CoefficientTurbulence(0), enu_TypeVariable.SansDimension, 3, 2)
+            txt_CoefTurbulencePignonX.Text = GetStringInUnit(MyVent.CoefficientTurbulence(1), enu_TypeVariable.SansDimension, 3, 2)
         End If
         '
         Pan_OrientationFrenchNA.Visible = lFrenchNA
@@ -404,10 +404,10 @@ Public Class Frm_MeteoVentGeneral
     '	Coefficients de turbulence
     '--------------------------------------------------------------------------------------
     Private Sub MAJ_CoefficientTurbulence()
-        txt_CoefTurbulenceLongPan1.Text = GetStringInUnit(MyVent.kLOrography(2), enu_TypeVariable.SansDimension, 3, 2)
-        txt_CoefTurbulenceLongPanN.Text = GetStringInUnit(MyVent.kLOrography(3), enu_TypeVariable.SansDimension, 3, 2)
-        txt_CoefTurbulencePignonA.Text = GetStringInUnit(MyVent.kLOrography(0), enu_TypeVariable.SansDimension, 3, 2)
-        txt_CoefTurbulencePignonX.Text = GetStringInUnit(MyVent.kLOrography(1), enu_TypeVariable.SansDimension, 3, 2)
+        txt_CoefTurbulenceLongPan1.Text = GetStringInUnit(MyVent.CoefficientTurbulence(2), enu_TypeVariable.SansDimension, 3, 2)
+        txt_CoefTurbulenceLongPanN.Text = GetStringInUnit(MyVent.CoefficientTurbulence(3), enu_TypeVariable.SansDimension, 3, 2)
+        txt_CoefTurbulencePignonA.Text = GetStringInUnit(MyVent.CoefficientTurbulence(0), enu_TypeVariable.SansDimension, 3, 2)
+        txt_CoefTurbulencePignonX.Text = GetStringInUnit(MyVent.CoefficientTurbulence(1), enu_TypeVariable.SansDimension, 3, 2)
     End Sub
 
     '--------------------------------------------------------------------------------------
@@ -674,19 +674,19 @@ Public Class Frm_MeteoVentGeneral
             sender.forecolor = ColorOK
             Select Case sender.name
                 Case txt_CoefTurbulenceLongPan1.Name
-                    MyVent.kL(2) = skl
+                    MyVent.CoefficientTurbulence(2) = skl
                     Err_CTurbLongPan1.SetError(txt_CoefTurbulenceLongPan1, "")
 
                 Case txt_CoefTurbulenceLongPanN.Name
-                    MyVent.kL(3) = skl
+                    MyVent.CoefficientTurbulence(3) = skl
                     Err_CTurbLongPanN.SetError(txt_CoefTurbulenceLongPanN, "")
 
                 Case txt_CoefTurbulencePignonA.Name
-                    MyVent.kL(0) = skl
+                    MyVent.CoefficientTurbulence(0) = skl
                     Err_CTurbPignonA.SetError(txt_CoefTurbulencePignonA, "")
 
                 Case txt_CoefTurbulencePignonX.Name
-                    MyVent.kL(1) = skl
+                    MyVent.CoefficientTurbulence(1) = skl
                     Err_CTurbPignonX.SetError(txt_CoefTurbulencePignonX, "")
             End Select
         Else

@@ -260,13 +260,13 @@ Partial Public Class Frm_MeteoVentNewGeneral
 			For cpt = 0 To MyBatiment.nbPortiques - 1
 				MyBatiment.Portiques(cpt).lCasVentNeigeGeneres = False 
                 MyBatiment.Portiques(cpt).lCombinaisonsGenerees = False
-                MyBatiment.lCalculRealise(cpt) = True
+                MyBatiment(cpt) = True
 			Next cpt
 		End If		
 	End Sub
 	
 	Private Sub MAJ_CoefficientTurbulence(ByVal SideEnCours As Integer, ByVal txtCoefTurbulence As System.Windows.Forms.TextBox)
-        txtCoefTurbulence.Text = GetStringInUnit(Me.MyVent.RapportTurbulence(SideEnCours), enu_TypeVariable.SansDimension, 3, 2, False)
+        txtCoefTurbulence.Text = GetStringInUnit(Me.MyVent.CoefficientTurbulence(SideEnCours), enu_TypeVariable.SansDimension, 3, 2, False)
     End Sub
 	
 	Private Sub MAJ_CoefficientRugosite(ByVal SideEnCours As Integer, ByVal TxtZ0 As System.Windows.Forms.TextBox, ByVal TxtZMin As System.Windows.Forms.TextBox, ByVal TxtKR As System.Windows.Forms.TextBox)

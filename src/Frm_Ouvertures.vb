@@ -582,7 +582,7 @@ Public Class Frm_Ouvertures
         For i As Integer = 0 To MyBatiment.nbPortiques - 1
             MyBatiment.Portiques(i).lCasVentNeigeGeneres = False
             MyBatiment.Portiques(i).lCombinaisonsGenerees = False
-            MyBatiment.MustBeSaved(i) = True
+            MyBatiment(i) = True
         Next
     End Sub
     Private Sub img_Dessin_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles img_Dessin.Paint

@@ -328,7 +328,7 @@ Partial Public Class Frm_PortalPlus
             If MyBatiment.Portiques(iPortiqueEnCours).nbCombinaisonsELU = 0 Then
                 tEnuTypeCombinaison = Enu_TypeCombinaison.ELS
             End If
-            Call DrawCoupeTransversale(MyBatiment, MyGr, sWI, sHI, MyBatiment.Portiques(iPortiqueEnCours), -1, mnu_View_Display_Dimensions.Checked, False, Enu_FenetreActuelle.Frame, (mnu_View_Display_FE.Checked OrElse mnu_View_Display_Results.Checked),
+            Call DrawCoupeTransversale(MyBatiment, MyGr, sWI, sHI, MyBatiment.Portiques(iPortiqueEnCours), -1, mnu_View_Display_Dimensions.Checked, False, Enu_FenetreActuelle.Principale, (mnu_View_Display_FE.Checked OrElse mnu_View_Display_Results.Checked),
                                        Enu_ElementsSelectionnes.Indetermine, -1, Enu_Jarrets.Indetermine, mnu_View_Display_Sections.Checked, mnu_View_Display_SteelGrade.Checked, Enu_AppuisEtAssemblages.Indetermine,
                                        mnu_View_Display_Supports.Checked, mnu_View_Display_LateralRestraints.Checked, lstupdown_RestraintSize.Value, mnu_View_Display_Loads.Checked, False,
                                        MyBatiment.Portiques(iPortiqueEnCours).iCasCharges(cmb_LoadCase.SelectedIndex), -1, -1, (mnu_View_Display_FE.Checked AndAlso mnu_View_Display_ElementsID.Checked), (mnu_View_Display_FE.Checked AndAlso mnu_View_Display_NodesID.Checked), False,

@@ -367,8 +367,9 @@ fin:
     End Sub
 
     Private Sub mnu_Help_About_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu_Help_About.Click
-        Frm_About.ShowDialog()
-        Frm_About.Dispose()
+        Frm_SplashScreen.Button1.Visible = True
+        Frm_SplashScreen.ShowDialog(Me)
+        Frm_SplashScreen.Dispose()
     End Sub
 
     Private Sub ToolsMain_Wind_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolsMain_Wind.Click, mnu_Building_Wind.Click

@@ -84,7 +84,7 @@ Partial Public Class Frm_PortalPlus
         End Try
     End Sub
 
-    Private Sub StatusBar_lbl_LogoCTICM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusBar_lbl_LogoCTICM.Click
+    Private Sub StatusBar_lbl_LogoELNEVIK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StatusBar_lbl_LogoELNEVIK.Click
         '------------------------------------------------------------------------------------------------------
         ' Lancemant du site
         '------------------------------------------------------------------------------------------------------
@@ -407,7 +407,7 @@ Partial Public Class Frm_PortalPlus
         If mnu_View_Display_LateralRestraints.Checked = False Then
             ' Places the load case combo 2 px past the summed widths of the status bar labels, so
             ' it depends on those labels staying before it and on their current widths.
-            cmb_LoadCase.Left = Me.StatusBar_lbl_LogoPriroNor.Width + Me.StatusBar_lbl_LogoCTICM.Width + Me.StatusBar_lbl_Langue.Width + Me.StatusBar_lbl_Unit.Width + Me.StatusBar_lbl_NiveauNDC.Width + Me.StatusBar_lbl_LengthUnit.Width + Me.StatusBar_lbl_ForcesUnit.Width + 2
+            cmb_LoadCase.Left = Me.StatusBar_lbl_LogoPriroNor.Width + Me.StatusBar_lbl_LogoELNEVIK.Width + Me.StatusBar_lbl_Langue.Width + Me.StatusBar_lbl_Unit.Width + Me.StatusBar_lbl_NiveauNDC.Width + Me.StatusBar_lbl_LengthUnit.Width + Me.StatusBar_lbl_ForcesUnit.Width + 2
         Else
             ' With restraints shown, the combo sits 2 px right of the restraint size control.
             cmb_LoadCase.Left = lstupdown_RestraintSize.Left + lstupdown_RestraintSize.Width + 2
@@ -431,7 +431,7 @@ Partial Public Class Frm_PortalPlus
 
         '---
         If mnu_View_Display_LateralRestraints.Checked = False Then
-            cmb_LoadCase.Left = Me.StatusBar_lbl_LogoPriroNor.Width + Me.StatusBar_lbl_LogoCTICM.Width + Me.StatusBar_lbl_Langue.Width + Me.StatusBar_lbl_Unit.Width + Me.StatusBar_lbl_NiveauNDC.Width + Me.StatusBar_lbl_LengthUnit.Width + Me.StatusBar_lbl_ForcesUnit.Width + 2
+            cmb_LoadCase.Left = Me.StatusBar_lbl_LogoPriroNor.Width + Me.StatusBar_lbl_LogoELNEVIK.Width + Me.StatusBar_lbl_Langue.Width + Me.StatusBar_lbl_Unit.Width + Me.StatusBar_lbl_NiveauNDC.Width + Me.StatusBar_lbl_LengthUnit.Width + Me.StatusBar_lbl_ForcesUnit.Width + 2
         Else
             cmb_LoadCase.Left = lstupdown_RestraintSize.Left + lstupdown_RestraintSize.Width + 2
         End If

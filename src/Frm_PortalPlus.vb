@@ -5,7 +5,6 @@ Partial Public Class Frm_PortalPlus
     'Requise par le Concepteur Windows Form
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents StatusBar_lbl_LogoCTICM As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents lbl_panelCriteria As System.Windows.Forms.Label
     Friend WithEvents grp_panelCriteria As System.Windows.Forms.GroupBox
     Friend WithEvents cmb_panelCriteria_Gamma As System.Windows.Forms.ComboBox

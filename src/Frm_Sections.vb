@@ -711,7 +711,7 @@ Public Class Frm_Sections
                 Next
                 ' loi de comportement
                 .Portiques(iPortiqueEnCours) = New Cls_Portique(MyBatiment, MyPortique)
-                .Modifie(iPortiqueEnCours) = True
+                .Modified(iPortiqueEnCours) = True
             End With
             ' Suppresion résultats
             Frm_PortalPlus.UpdateChecked_Results(False)

@@ -50,8 +50,8 @@ Partial Class Frm_SplashScreen
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(620, 458)
-        Me.Controls.Add(Me.img_Main)
         Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.img_Main)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "Frm_SplashScreen"

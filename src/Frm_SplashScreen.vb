@@ -15,6 +15,10 @@ Public Class Frm_SplashScreen
         MyGr.DrawRectangle(Pens.Black, 0, 0, Width - 1, Height - 1)
     End Sub
 
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Me.Close()
+    End Sub
+
     Private Sub Frm_SplashScreen_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
         DessineFormCadre(e.Graphics)
     End Sub

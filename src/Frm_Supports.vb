@@ -1027,7 +1027,7 @@ Public Class Frm_Supports
                 Next l
                 ' Analysis state is reset because the supports and connections it was built on
                 ' have changed.
-                .InitialiseAnalyse(iPortiqueEnCours)
+                .Modified(iPortiqueEnCours) = True
             End With
 
 

@@ -99,7 +99,7 @@ Module Mod_CalculVent
             RugositeZ0 = GetRugositeZ0(MyVent.CategorieTerrain(IndFaceAuVent), lFrenchNA)
             kI = c0 * (1.0 - 0.0002 * ((Math.Log10(RugositeZ0) + 3) ^ 6))
         Else
-            kI = MyVent.Turbulences(IndFaceAuVent)
+            kI = MyVent.CoefficientTurbulence(IndFaceAuVent)
         End If
         GetCoefTurbulenceOLD = kI
     End Function
@@ -278,7 +278,7 @@ Module Mod_CalculVent
         Dim Iv As Double
 
         c0 = MyVent.C0_Orography(IndFaceAuVent)
-        kL = MyVent.Turbulences(IndFaceAuVent)
+        kL = MyVent.CoefficientTurbulence(IndFaceAuVent)
 
         RugositeZ0 = GetRugositeZ0(MyVent.CategorieTerrain(IndFaceAuVent), lFrenchNA)
         RugositeZMin = GetRugositeZMin(MyVent.CategorieTerrain(IndFaceAuVent), lFrenchNA)
@@ -1624,7 +1624,7 @@ Module Mod_CalculVent
         InitialiseVentProfilH(Mod_Declarations.MyBatiment, Angle, hRef)
         i = GetIndiceFaceAuVent(Angle)
         c0 = MyVent.C0_Orography(i)
-        kI = MyVent.Turbulences(i)
+        kI = MyVent.CoefficientTurbulence(i)
 
         z0 = GetRugositeZ0(MyVent.CategorieTerrain(i), lFrenchNA)
         zMin = GetRugositeZMin(MyVent.CategorieTerrain(i), lFrenchNA)
@@ -1735,7 +1735,7 @@ Module Mod_CalculVent
 
         InitialiseVentProfilH(Mod_Declarations.MyBatiment, Angle, hRef)
         c0 = MyVent.C0_Orography(iFaceAuVent)
-        kI = MyVent.Turbulences(iFaceAuVent)
+        kI = MyVent.CoefficientTurbulence(iFaceAuVent)
         z0 = GetRugositeZ0(MyVent.CategorieTerrain(iFaceAuVent), lFrenchNA)
         zMin = GetRugositeZMin(MyVent.CategorieTerrain(iFaceAuVent), lFrenchNA)
         qP.Clear()
@@ -1982,7 +1982,7 @@ Module Mod_CalculVent
         InitialiseVentProfilH(MyBat, Angle, hRef)
         iFaceAuVent = GetIndiceFaceAuVent(Angle)
         c0 = MyVent.C0_Orography(iFaceAuVent)
-        kI = MyVent.Turbulences(iFaceAuVent)
+        kI = MyVent.CoefficientTurbulence(iFaceAuVent)
         z0 = GetRugositeZ0(MyVent.CategorieTerrain(iFaceAuVent), lFrenchNA)
         zMin = GetRugositeZMin(MyVent.CategorieTerrain(iFaceAuVent), lFrenchNA)
         qPHauteur.Clear()
@@ -2186,7 +2186,7 @@ Module Mod_CalculVent
         h = VentHauteurMax(Mod_Declarations.MyBatiment)
 
         c0 = MyVent.C0_Orography(iFaceAuVent)
-        kI = MyVent.Turbulences(iFaceAuVent)
+        kI = MyVent.CoefficientTurbulence(iFaceAuVent)
         z0 = GetRugositeZ0(MyVent.CategorieTerrain(iFaceAuVent), lFrenchNA)
         zMin = GetRugositeZMin(MyVent.CategorieTerrain(iFaceAuVent), lFrenchNA)
         ' Here zRef is the full height, not 0.6·h as for the structural factor.

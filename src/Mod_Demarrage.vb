@@ -170,7 +170,7 @@ Module Mod_Demarrage
 
                                         '#############################
                                         'ECRITURE NDC SANS IR
-                                        Fichier_LongPan = fichier.Substring(0, fichier.ToUpper.LastIndexOf("." & FileExtensions(Enu_TypeFile.TypeBatData).ToUpper)) & "." & NomPortique(cpt_Portique) & "." & FileExtensions(Enu_TypeFile.TypeLongPan)
+                                        Fichier_LongPan = fichier.Substring(0, fichier.ToUpper.LastIndexOf("." & FileExtensions(enu_FileExtensions.FichierPortal).ToUpper)) & "." & NomPortique(cpt_Portique) & "." & FileExtensions(enu_FileExtensions.NoteCalculTXT)
 
                                         ' The note built for this frame is written next to the
                                         ' project file. The data extension is found without regard
@@ -186,7 +186,7 @@ Module Mod_Demarrage
                                     Case enu_ModeExecution.BatchSynthese
                                         ' Same naming rule as the detailed note, with the summary
                                         ' extension.
-                                        Fichier_NoteSynthese = fichier.Substring(0, fichier.ToUpper.LastIndexOf("." & FileExtensions(Enu_TypeFile.TypeBatData).ToUpper)) & "." & NomPortique(cpt_Portique) & "." & FileExtensions(Enu_TypeFile.TypeSynthesePOPR)
+                                        Fichier_NoteSynthese = fichier.Substring(0, fichier.ToUpper.LastIndexOf("." & FileExtensions(enu_FileExtensions.FichierPortal).ToUpper)) & "." & NomPortique(cpt_Portique) & "." & FileExtensions(enu_FileExtensions.BatchSynthese)
                                         NoteSynthese = New List(Of String)
                                         ' The seismic warning line, when present, always comes
                                         ' before the ULS and SLS summaries.

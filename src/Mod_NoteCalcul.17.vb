@@ -282,14 +282,14 @@ Partial Module Mod_NoteCalcul
                                                     ' columns read ridge posts 0 and 1. The last ridge
                                                     ' post is flagged as the last row of the case.
                                                     InitLigneTableauNdC(5, HLIGNETABLE)
-                                                    .DeplacementNode(Enu_TypeResultats.CasElementaire, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iCas, .PoteauxFaitage.Item(iPoteau).NoeudsClef(1), Multiplicateur, aDX(1), aDX(2), aDX(3), False)
+                                                    .DeplacementNode(Enu_TypeResultats.CasElementaire, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iCas, .PoteauxFaitage(iPoteau).NoeudsClef(1), Multiplicateur, aDX(1), aDX(2), aDX(3), False)
 
                                                     If .CasCharges(iCasChargeElement).Type = Enu_TypeCasCharges.Seisme Then
-                                                        EditeDeplacements_Element(iPortique, iCas, LargeurCells, aDX, .PoteauxFaitage.Item(iPoteau).NoeudsClef(1), _
+                                                        EditeDeplacements_Element(iPortique, iCas, LargeurCells, aDX, .PoteauxFaitage(iPoteau).NoeudsClef(1), _
                                                                                   .CasCharges(iCasChargeElement).Notation & "(" & Libelles(7) & VB.Format(.CombinaisonsELU(i_CasChargeElem).iName, "000") & ")", _
                                                                                   iPoteau = (.Poteaux.Count - 2), TailleCas = nbCasElem, Libelles(0) & " " & Libelles(5) & " " & Libelles(2) & ".", Libelles(1), Libelles(9), lAddEnteteTableau)
                                                     Else
-                                                        EditeDeplacements_Element(iPortique, iCas, LargeurCells, aDX, .PoteauxFaitage.Item(iPoteau).NoeudsClef(1), _
+                                                        EditeDeplacements_Element(iPortique, iCas, LargeurCells, aDX, .PoteauxFaitage(iPoteau).NoeudsClef(1), _
                                                                                   .CasCharges(iCasChargeElement).Notation, _
                                                                                   iPoteau = (.Poteaux.Count - 2), TailleCas = nbCasElem, Libelles(0) & " " & Libelles(5) & " " & Libelles(2) & ".", Libelles(1), Libelles(9), lAddEnteteTableau)
                                                     End If
@@ -452,10 +452,10 @@ Partial Module Mod_NoteCalcul
                                                 For iPoteau = 0 To (.Poteaux.Count - 2)
 
                                                     InitLigneTableauNdC(5, HLIGNETABLE)
-                                                    .DeplacementNode(Enu_TypeResultats.ELU, .CombinaisonsELU(i_CasChargeElem).TypeAnalyse, iImperfection, iCas, .PoteauxFaitage.Item(iPoteau).NoeudsClef(1), Multiplicateur, aDX(1), aDX(2), aDX(3), False)
+                                                    .DeplacementNode(Enu_TypeResultats.ELU, .CombinaisonsELU(i_CasChargeElem).TypeAnalyse, iImperfection, iCas, .PoteauxFaitage(iPoteau).NoeudsClef(1), Multiplicateur, aDX(1), aDX(2), aDX(3), False)
 
 
-                                                    EditeDeplacements_Element(iPortique, iCas, LargeurCells, aDX, .PoteauxFaitage.Item(iPoteau).NoeudsClef(1), _
+                                                    EditeDeplacements_Element(iPortique, iCas, LargeurCells, aDX, .PoteauxFaitage(iPoteau).NoeudsClef(1), _
                                                                               sLegendeImperfection, iPoteau = (.Poteaux.Count - 2), TailleCas = nbCasElem, Libelles(0) & " " & Libelles(5) & " " & Libelles(3) & ".", Libelles(6), Libelles(9), lAddEnteteTableau)
 
                                                 Next
@@ -565,10 +565,10 @@ LblELS:
                                             For iPoteau = 0 To (.Poteaux.Count - 2)
 
                                                 InitLigneTableauNdC(5, HLIGNETABLE)
-                                                .DeplacementNode(Enu_TypeResultats.ELS, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iCas, .PoteauxFaitage.Item(iPoteau).NoeudsClef(1), 1, aDX(1), aDX(2), aDX(3), False)
+                                                .DeplacementNode(Enu_TypeResultats.ELS, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iCas, .PoteauxFaitage(iPoteau).NoeudsClef(1), 1, aDX(1), aDX(2), aDX(3), False)
 
 
-                                                EditeDeplacements_Element(iPortique, iCas, LargeurCells, aDX, .PoteauxFaitage.Item(iPoteau).NoeudsClef(1), _
+                                                EditeDeplacements_Element(iPortique, iCas, LargeurCells, aDX, .PoteauxFaitage(iPoteau).NoeudsClef(1), _
                                                                           Libelles(8) & VB.Format(.CombinaisonsELS(i_CasChargeElem).iName, "000"), iPoteau = (.Poteaux.Count - 2), TailleCas = nbCasElem, Libelles(0) & " " & Libelles(5) & " " & Libelles(4) & ".", Libelles(6), Libelles(9), lAddEnteteTableau)
                                             Next
 

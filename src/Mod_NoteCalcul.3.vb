@@ -174,7 +174,7 @@ Partial Module Mod_NoteCalcul
         AddLigneNDC(TABW3 & TextesNdC(12) & " :\T50" & GetStringWithUnit(MyBatiment.MSurfLongpan, enu_TypeVariable.SansDimension, False) & " kg/m\+2\=")
 
         'rep vue de myportique palce par défaut
-        AddImageNdC("FRAME0", 80, 20, True, TextesNdC(18), iPortique)
+        AddImageNdC("FRAME0", 80, 20, True, TextesNdC(18), CStr(iPortique))
 
         'schema en élévation des portiques selon la dispo
         AddImageNdC("FRAMEPOS", 80, 20, True, TextesNdC(19), "")

@@ -34,12 +34,12 @@ Partial Module Mod_NoteCalcul
         lSautePage = True
         ' The title and legend lines are written before the personalised-mode test, so they appear
         ' even when lVerification_SLS is off.
-        AddTitreNdC(2, Mots.Item(12))
+        AddTitreNdC(2, Mots(12))
 
         'Affichage des séparations (vérifications élément par élément ou aux niveaux)
-        AddLigneNDC("\" & "TW3\" & "Iu\" & "i : \" & "T50" & str_ELS.Item(1))
-        AddLigneNDC("\" & "TW3\" & "Iw\" & "i : \" & "T50" & str_ELS.Item(2))
-        AddLigneNDC("\" & "TW3\" & "Iw\-3\=\" & "i : \" & "T50" & str_ELS.Item(3))
+        AddLigneNDC("\" & "TW3\" & "Iu\" & "i : \" & "T50" & str_ELS(1))
+        AddLigneNDC("\" & "TW3\" & "Iw\" & "i : \" & "T50" & str_ELS(2))
+        AddLigneNDC("\" & "TW3\" & "Iw\-3\=\" & "i : \" & "T50" & str_ELS(3))
         SauteLigneNdC()
 
         'Tableau ELS - Fleches inter étage
@@ -57,14 +57,14 @@ Partial Module Mod_NoteCalcul
                     For i = 1 To ilargeurs.GetUpperBound(0)
                         nombreCol += ilargeurs(i)
                     Next
-                    AddTitreNdC(2, str_ELS.Item(7))
+                    AddTitreNdC(2, str_ELS(7))
                     SauteLigneNdC()
 
                     ' Starts the heading on a new page when fewer than five lines remain before
                     ' the 56-line limit, so the legend, placement line and header rows stay
                     ' together.
                     If ((MyNote.nbLignes + 5) > 56) Then SautePageNdC()
-                    AddLegendeTableau(50, str_ELS.Item(7) & ".")
+                    AddLegendeTableau(50, str_ELS(7) & ".")
                     ' The offset centres the table about position 50. Widths 15+20+10+10+15 = 70,
                     ' so 50 - 35 gives "15".
                     AddLigneNDC("\" & "TABLEAU " & VB.Format(50 - CInt(nombreCol / 2), "00"))
@@ -80,8 +80,8 @@ Partial Module Mod_NoteCalcul
                     AddCellFondTableauNdC(ilargeurs(5), 7)
 
                     InitLigneTableauNdC(5, HLIGNETABLE)
-                    AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS.Item(13) & "\" & "g")
-                    AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & Mots.Item(3) & "\" & "g")
+                    AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS(13) & "\" & "g")
+                    AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & Mots(3) & "\" & "g")
                     AddCellFondTableauNdC(ilargeurs(3), 5, , "\" & "Gu\" & "g")
                     AddCellFondTableauNdC(ilargeurs(4), 5, , "\" & "GH/n\" & "g")
                     ' The header limit text uses the same Fh as the check in the data rows, so
@@ -116,9 +116,9 @@ Partial Module Mod_NoteCalcul
                                     If MyNote.nbLignes > 56 OrElse (NumCombi = .nbCombinaisonsELS AndAlso nLigne = .Poteaux.Count - 1) Then
                                         ' iName is padded to three digits, so 7 prints as 007
                                         ' after the label.
-                                        AddCellTableauNdC(ilargeurs(1), 15, , str_ELS.Item(9) & VB.Format(.CombinaisonsELS(lW).iName, "000"))
+                                        AddCellTableauNdC(ilargeurs(1), 15, , str_ELS(9) & VB.Format(.CombinaisonsELS(lW).iName, "000"))
                                     Else
-                                        AddCellTableauNdC(ilargeurs(1), 7, , str_ELS.Item(9) & VB.Format(.CombinaisonsELS(lW).iName, "000"))
+                                        AddCellTableauNdC(ilargeurs(1), 7, , str_ELS(9) & VB.Format(.CombinaisonsELS(lW).iName, "000"))
                                     End If
                                 Else
                                     ' Rows after the first leave the combination cell empty.
@@ -151,9 +151,9 @@ Partial Module Mod_NoteCalcul
 
                                 'Ok ELS ?
                                 If IsSmallerOrEqual(System.Math.Abs(.Poteaux.Item(nLigne).u_w(NumCombi - 1).Valeur), .Poteaux.Item(nLigne).Longueur / MyBatiment.Parameters.Fh) Then
-                                    AddCellTableauNdC(ilargeurs(5), 15, , Mots.Item(7))
+                                    AddCellTableauNdC(ilargeurs(5), 15, , Mots(7))
                                 Else
-                                    AddCellTableauNdC(ilargeurs(5), 15, , "\" & "I" & Mots.Item(8) & "\" & "i")
+                                    AddCellTableauNdC(ilargeurs(5), 15, , "\" & "I" & Mots(8) & "\" & "i")
                                 End If
 
                                 'Controle du saut de page
@@ -167,7 +167,7 @@ Partial Module Mod_NoteCalcul
                                         lActive = True
                                         FinTableauNdC()
                                         SautePageNdC()
-                                        AddLegendeTableau(50, str_ELS.Item(7) & ".", True)
+                                        AddLegendeTableau(50, str_ELS(7) & ".", True)
                                         AddLigneNDC("\" & "TABLEAU " & VB.Format(50 - CInt(nombreCol / 2), "00"))
 
                                         ' These three header rows must stay identical to the ones
@@ -181,8 +181,8 @@ Partial Module Mod_NoteCalcul
                                         AddCellFondTableauNdC(ilargeurs(5), 7)
 
                                         InitLigneTableauNdC(5, HLIGNETABLE)
-                                        AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS.Item(13) & "\" & "g")
-                                        AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & Mots.Item(3) & "\" & "g")
+                                        AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS(13) & "\" & "g")
+                                        AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & Mots(3) & "\" & "g")
                                         AddCellFondTableauNdC(ilargeurs(3), 5, , "\" & "Gu\" & "g")
                                         AddCellFondTableauNdC(ilargeurs(4), 5, , "\" & "GH/n\" & "g")
                                         AddCellFondTableauNdC(ilargeurs(5), 5, , "\" & "G|u|<=H/" & MyBatiment.Parameters.Fh & "\" & "g")
@@ -217,11 +217,11 @@ Partial Module Mod_NoteCalcul
                     For i = 1 To ilargeurs.GetUpperBound(0)
                         nombreCol += ilargeurs(i)
                     Next
-                    AddTitreNdC(2, str_ELS.Item(11))
+                    AddTitreNdC(2, str_ELS(11))
                     SauteLigneNdC()
 
                     If ((MyNote.nbLignes + 5) > 56) Then SautePageNdC()
-                    AddLegendeTableau(50, str_ELS.Item(11) & ".")
+                    AddLegendeTableau(50, str_ELS(11) & ".")
                     AddLigneNDC("\" & "TABLEAU " & VB.Format(50 - CInt(nombreCol / 2), "00"))
 
                     'Figure la hauteur variable des lignes
@@ -236,8 +236,8 @@ Partial Module Mod_NoteCalcul
                     AddCellFondTableauNdC(ilargeurs(8), 7)
 
                     InitLigneTableauNdC(8, HLIGNETABLE)
-                    AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS.Item(13) & "\" & "g")
-                    AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & str_ELS.Item(12) & "\" & "g")
+                    AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS(13) & "\" & "g")
+                    AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & str_ELS(12) & "\" & "g")
                     AddCellFondTableauNdC(ilargeurs(3), 5, , "\" & "Gw\" & "g")
                     AddCellFondTableauNdC(ilargeurs(4), 5, , "\" & "GL\-i\=/n\" & "g")
                     AddCellFondTableauNdC(ilargeurs(5), 5, , "\" & "G|w|<=L\-i\=/" & MyBatiment.Parameters.Fv_apex_GQ & "\" & "g")
@@ -275,9 +275,9 @@ Partial Module Mod_NoteCalcul
                                     ' The last row is the last bay of the last active combination,
                                     ' hence Poteaux.Count - 2.
                                     If MyNote.nbLignes > 56 OrElse (ii = .nbCombinaisonsELS AndAlso nLigne = .Poteaux.Count - 2) Then
-                                        AddCellTableauNdC(ilargeurs(1), 15, , str_ELS.Item(9) & VB.Format(.CombinaisonsELS(iii).iName, "000"))
+                                        AddCellTableauNdC(ilargeurs(1), 15, , str_ELS(9) & VB.Format(.CombinaisonsELS(iii).iName, "000"))
                                     Else
-                                        AddCellTableauNdC(ilargeurs(1), 7, , str_ELS.Item(9) & VB.Format(.CombinaisonsELS(iii).iName, "000"))
+                                        AddCellTableauNdC(ilargeurs(1), 7, , str_ELS(9) & VB.Format(.CombinaisonsELS(iii).iName, "000"))
                                     End If
                                 Else
                                     If MyNote.nbLignes > 56 OrElse (ii = .nbCombinaisonsELS AndAlso nLigne = .Poteaux.Count - 2) Then
@@ -306,9 +306,9 @@ Partial Module Mod_NoteCalcul
 
                                 'Ok ELS ?
                                 If IsSmallerOrEqual(System.Math.Abs(.Poutres.Item(2 * nLigne).u_w(ii - 1).Valeur), longpoutre / MyBatiment.Parameters.Fv_apex_GQ) Then
-                                    AddCellTableauNdC(ilargeurs(5), 15, , Mots.Item(7))
+                                    AddCellTableauNdC(ilargeurs(5), 15, , Mots(7))
                                 Else
-                                    AddCellTableauNdC(ilargeurs(5), 15, , "\" & "I" & Mots.Item(8) & "\" & "i")
+                                    AddCellTableauNdC(ilargeurs(5), 15, , "\" & "I" & Mots(8) & "\" & "i")
                                 End If
 
                                 ' w3 uses the same rank ii and the same span as w; only its limit
@@ -324,9 +324,9 @@ Partial Module Mod_NoteCalcul
 
                                 'Ok ELS ?
                                 If IsSmallerOrEqual(System.Math.Abs(.Poutres.Item(2 * nLigne).w3(ii - 1).Valeur), longpoutre / MyBatiment.Parameters.Fv_apex_Q) Then
-                                    AddCellTableauNdC(ilargeurs(8), 15, , Mots.Item(7))
+                                    AddCellTableauNdC(ilargeurs(8), 15, , Mots(7))
                                 Else
-                                    AddCellTableauNdC(ilargeurs(8), 15, , "\" & "I" & Mots.Item(8) & "\" & "i")
+                                    AddCellTableauNdC(ilargeurs(8), 15, , "\" & "I" & Mots(8) & "\" & "i")
                                 End If
 
                                 'Controle du saut de page
@@ -337,7 +337,7 @@ Partial Module Mod_NoteCalcul
                                         lActive = True
                                         FinTableauNdC()
                                         SautePageNdC()
-                                        AddLegendeTableau(50, str_ELS.Item(11) & ".", True)
+                                        AddLegendeTableau(50, str_ELS(11) & ".", True)
                                         AddLigneNDC("\" & "TABLEAU " & VB.Format(50 - CInt(nombreCol / 2), "00"))
 
                                         'Figure la hauteur variable des lignes
@@ -352,8 +352,8 @@ Partial Module Mod_NoteCalcul
                                         AddCellFondTableauNdC(ilargeurs(8), 7)
 
                                         InitLigneTableauNdC(8, HLIGNETABLE)
-                                        AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS.Item(13) & "\" & "g")
-                                        AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & str_ELS.Item(12) & "\" & "g")
+                                        AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS(13) & "\" & "g")
+                                        AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & str_ELS(12) & "\" & "g")
                                         AddCellFondTableauNdC(ilargeurs(3), 5, , "\" & "Gw\" & "g")
                                         AddCellFondTableauNdC(ilargeurs(4), 5, , "\" & "GL\-i\=/n\" & "g")
                                         AddCellFondTableauNdC(ilargeurs(5), 5, , "\" & "G|w|<=L\-i\=/" & MyBatiment.Parameters.Fv_apex_GQ & "\" & "g")
@@ -395,11 +395,11 @@ Partial Module Mod_NoteCalcul
                     For i = 1 To ilargeurs.GetUpperBound(0)
                         nombreCol += ilargeurs(i)
                     Next
-                    AddTitreNdC(2, str_ELS.Item(14))
+                    AddTitreNdC(2, str_ELS(14))
                     SauteLigneNdC()
 
                     If ((MyNote.nbLignes + 5) > 56) Then SautePageNdC()
-                    AddLegendeTableau(50, str_ELS.Item(14) & ".")
+                    AddLegendeTableau(50, str_ELS(14) & ".")
                     AddLigneNDC("\" & "TABLEAU " & VB.Format(50 - CInt(nombreCol / 2), "00"))
 
                     'Figure la hauteur variable des lignes
@@ -414,8 +414,8 @@ Partial Module Mod_NoteCalcul
                     AddCellFondTableauNdC(ilargeurs(8), 7)
 
                     InitLigneTableauNdC(8, HLIGNETABLE)
-                    AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS.Item(13) & "\" & "g")
-                    AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & str_ELS.Item(12) & "\" & "g")
+                    AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS(13) & "\" & "g")
+                    AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & str_ELS(12) & "\" & "g")
                     AddCellFondTableauNdC(ilargeurs(3), 5, , "\" & "Gw\" & "g")
                     AddCellFondTableauNdC(ilargeurs(4), 5, , "\" & "GL\-i\=/n\" & "g")
                     ' The header limits use Fv_floor_GQ and Fv_floor_Q, the same parameters as the
@@ -448,7 +448,7 @@ Partial Module Mod_NoteCalcul
                                 ' Only bays holding a floor beam get a row. lWIndex counts them so
                                 ' the last-row and page-break tests compare against
                                 ' nbPoutresPlancher instead of the bay count.
-                                If .ElementEnTravee.Item(nLigne) = enu_ElementEnTravee.PoutrePlancher Then
+                                If .ElementEnTravee(nLigne) = enu_ElementEnTravee.PoutrePlancher Then
                                     lWIndex += 1
                                     ' The span rule matches the rafter table: distance between the
                                     ' two columns bounding the bay.
@@ -457,9 +457,9 @@ Partial Module Mod_NoteCalcul
                                     If lActive Then
                                         lActive = False
                                         If MyNote.nbLignes > 56 OrElse (ii = .nbCombinaisonsELS AndAlso lWIndex = .nbPoutresPlancher) Then
-                                            AddCellTableauNdC(ilargeurs(1), 15, , str_ELS.Item(9) & VB.Format(.CombinaisonsELS(iii).iName, "000"))
+                                            AddCellTableauNdC(ilargeurs(1), 15, , str_ELS(9) & VB.Format(.CombinaisonsELS(iii).iName, "000"))
                                         Else
-                                            AddCellTableauNdC(ilargeurs(1), 7, , str_ELS.Item(9) & VB.Format(.CombinaisonsELS(iii).iName, "000"))
+                                            AddCellTableauNdC(ilargeurs(1), 7, , str_ELS(9) & VB.Format(.CombinaisonsELS(iii).iName, "000"))
                                         End If
                                     Else
                                         If MyNote.nbLignes > 56 OrElse (ii = .nbCombinaisonsELS AndAlso lWIndex = .nbPoutresPlancher) Then
@@ -471,35 +471,35 @@ Partial Module Mod_NoteCalcul
                                     AddCellTableauNdC(ilargeurs(2), 15, , nLigne + 1)
                                     ' PoutresPlancher is indexed by bay position nLigne, not by
                                     ' lWIndex, so it needs an entry at every floor-beam bay index.
-                                    AddCellTableauNdC(ilargeurs(3), 15, , VB.Format(.PoutresPlancher.Item(nLigne).u_w(ii - 1).Valeur * 1000, "0.0"))
+                                    AddCellTableauNdC(ilargeurs(3), 15, , VB.Format(.PoutresPlancher(nLigne).u_w(ii - 1).Valeur * 1000, "0.0"))
 
                                     'Affichage de la flèche
-                                    If IsGreater(System.Math.Abs(.PoutresPlancher.Item(nLigne).u_w(ii - 1).Valeur * 1000), 0) Then
-                                        AddCellTableauNdC(ilargeurs(4), 15, , "L\" & "-" & nLigne + 1 & "\" & "=/" & VB.Format(longpoutre / System.Math.Abs(.PoutresPlancher.Item(nLigne).u_w(ii - 1).Valeur), "0"))
+                                    If IsGreater(System.Math.Abs(.PoutresPlancher(nLigne).u_w(ii - 1).Valeur * 1000), 0) Then
+                                        AddCellTableauNdC(ilargeurs(4), 15, , "L\" & "-" & nLigne + 1 & "\" & "=/" & VB.Format(longpoutre / System.Math.Abs(.PoutresPlancher(nLigne).u_w(ii - 1).Valeur), "0"))
                                     Else
                                         AddCellTableauNdC(ilargeurs(4), 15, , "-")
                                     End If
 
                                     'Ok ELS ?
-                                    If IsSmallerOrEqual(System.Math.Abs(.PoutresPlancher.Item(nLigne).u_w(ii - 1).Valeur), longpoutre / MyBatiment.Parameters.Fv_floor_GQ) Then
-                                        AddCellTableauNdC(ilargeurs(5), 15, , Mots.Item(7))
+                                    If IsSmallerOrEqual(System.Math.Abs(.PoutresPlancher(nLigne).u_w(ii - 1).Valeur), longpoutre / MyBatiment.Parameters.Fv_floor_GQ) Then
+                                        AddCellTableauNdC(ilargeurs(5), 15, , Mots(7))
                                     Else
-                                        AddCellTableauNdC(ilargeurs(5), 15, , "\" & "I" & Mots.Item(8) & "\" & "i")
+                                        AddCellTableauNdC(ilargeurs(5), 15, , "\" & "I" & Mots(8) & "\" & "i")
                                     End If
 
-                                    AddCellTableauNdC(ilargeurs(6), 15, , VB.Format(.PoutresPlancher.Item(nLigne).w3(ii - 1).Valeur * 1000, "0.0"))
+                                    AddCellTableauNdC(ilargeurs(6), 15, , VB.Format(.PoutresPlancher(nLigne).w3(ii - 1).Valeur * 1000, "0.0"))
 
                                     'Affichage de la flèche
-                                    If IsGreater(System.Math.Abs(.PoutresPlancher.Item(nLigne).w3(ii - 1).Valeur * 1000), 0) Then
-                                        AddCellTableauNdC(ilargeurs(7), 15, , "L\" & "-" & nLigne + 1 & "\" & "=/" & VB.Format(longpoutre / System.Math.Abs(.PoutresPlancher.Item(nLigne).w3(ii - 1).Valeur), "0"))
+                                    If IsGreater(System.Math.Abs(.PoutresPlancher(nLigne).w3(ii - 1).Valeur * 1000), 0) Then
+                                        AddCellTableauNdC(ilargeurs(7), 15, , "L\" & "-" & nLigne + 1 & "\" & "=/" & VB.Format(longpoutre / System.Math.Abs(.PoutresPlancher(nLigne).w3(ii - 1).Valeur), "0"))
                                     Else
                                         AddCellTableauNdC(ilargeurs(7), 15, , "-")
                                     End If
                                     'Ok ELS ?
-                                    If IsSmallerOrEqual(System.Math.Abs(.PoutresPlancher.Item(nLigne).w3(ii - 1).Valeur), longpoutre / MyBatiment.Parameters.Fv_floor_Q) Then
-                                        AddCellTableauNdC(ilargeurs(8), 15, , Mots.Item(7))
+                                    If IsSmallerOrEqual(System.Math.Abs(.PoutresPlancher(nLigne).w3(ii - 1).Valeur), longpoutre / MyBatiment.Parameters.Fv_floor_Q) Then
+                                        AddCellTableauNdC(ilargeurs(8), 15, , Mots(7))
                                     Else
-                                        AddCellTableauNdC(ilargeurs(8), 15, , "\" & "I" & Mots.Item(8) & "\" & "i")
+                                        AddCellTableauNdC(ilargeurs(8), 15, , "\" & "I" & Mots(8) & "\" & "i")
                                     End If
                                     'Controle du saut de page
                                     If MyNote.nbLignes > 56 Then
@@ -510,7 +510,7 @@ Partial Module Mod_NoteCalcul
                                             lActive = True
                                             FinTableauNdC()
                                             SautePageNdC()
-                                            AddLegendeTableau(50, str_ELS.Item(14) & ".", True)
+                                            AddLegendeTableau(50, str_ELS(14) & ".", True)
                                             AddLigneNDC("\" & "TABLEAU " & VB.Format(50 - CInt(nombreCol / 2), "00"))
 
                                             'Figure la hauteur variable des lignes
@@ -525,8 +525,8 @@ Partial Module Mod_NoteCalcul
                                             AddCellFondTableauNdC(ilargeurs(8), 7)
 
                                             InitLigneTableauNdC(8, HLIGNETABLE)
-                                            AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS.Item(13) & "\" & "g")
-                                            AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & str_ELS.Item(12) & "\" & "g")
+                                            AddCellFondTableauNdC(ilargeurs(1), 5, , "\" & "G" & str_ELS(13) & "\" & "g")
+                                            AddCellFondTableauNdC(ilargeurs(2), 5, , "\" & "G" & str_ELS(12) & "\" & "g")
                                             AddCellFondTableauNdC(ilargeurs(3), 5, , "\" & "Gw\" & "g")
                                             AddCellFondTableauNdC(ilargeurs(4), 5, , "\" & "GL\-i\=/n\" & "g")
                                             AddCellFondTableauNdC(ilargeurs(5), 5, , "\" & "G|w|<=L\-i\=/" & MyBatiment.Parameters.Fv_floor_GQ & "\" & "g")

@@ -19,6 +19,13 @@ Partial Friend Module Mod_NoteCalcul
     Private Const ALPHACRLIM As Double = 100
     Private lSautePage As Boolean
     Private Const str_phi As String = "Φ"
+    Private Const Symbole_Alpha As String = "\Sa"        'symboles grecs (police Symbol, retour par "\s")
+    Private Const Symbole_Beta As String = "\Sb"
+    Private Const Symbole_Gamma As String = "\SG"
+    Private Const Symbole_Lambda As String = "\Sl"
+    Private Const Symbole_Nu As String = "\Sn"
+    Private Const Symbole_Phi As String = "\Sf"
+    Private Const Symbole_Khi As String = "\Sc"
 #End Region
 
 #Region "Propriétés"
@@ -126,11 +133,11 @@ Partial Friend Module Mod_NoteCalcul
         MyNote.nbLignes += hLigne
     End Sub
 
-    Public Sub AddCellTableauNdC(ByVal Largeur As Single, ByVal Bordure As Integer, ByVal Position As Mod_Declarations.PositionTexteInCell, ByVal Chaine As String)
+    Public Sub AddCellTableauNdC(ByVal Largeur As Single, ByVal Bordure As Integer, Optional ByVal Position As Mod_Declarations.PositionTexteInCell = PositionTexteInCell.Centre, Optional ByVal Chaine As String = "")
         MyNote.AddLigneInRapport("CELL " & Largeur.ToString & SP & Bordure.ToString & SP & ClePos(Position) & " :" & Chaine)
     End Sub
 
-    Public Sub AddCellFondTableauNdC(ByVal Largeur As Single, ByVal Bordure As Integer, ByVal Position As Mod_Declarations.PositionTexteInCell, ByVal Chaine As String)
+    Public Sub AddCellFondTableauNdC(ByVal Largeur As Single, ByVal Bordure As Integer, Optional ByVal Position As Mod_Declarations.PositionTexteInCell = PositionTexteInCell.Centre, Optional ByVal Chaine As String = "")
         MyNote.AddLigneInRapport("CELF " & Largeur.ToString & SP & Bordure.ToString & SP & ClePos(Position) & " :" & Chaine)
     End Sub
 

@@ -433,7 +433,7 @@ Module Mod_NoteCalculNeige
             ' The image is centred with a margin of (100 − 80) / 2 = 10 on each side. Its tag
             ' carries the frame, the case type and the drift case, so each image can be told
             ' apart.
-            AddImageNdC("SNOWPORTAL", (100 - sLoadK) / 2.0#, sLoadK, TailleDir, True, iPort & SP & TitrePortique & SP & iCasDrift)
+            AddImageNdC("SNOWPORTAL", CSng((100 - sLoadK) / 2.0#), sLoadK, TailleDir, True, iPort & SP & TitrePortique & SP & iCasDrift)
 
             If lhasSpecific Then
                 SautePageNdC()
@@ -450,7 +450,7 @@ Module Mod_NoteCalculNeige
 
                 FinTableauNdC()
 
-                AddImageNdC("SNOWPORTALAC", (100 - sLoadK) / 2.0#, sLoadK, TailleDir, True, iPort & SP & TitrePortique & SP & iCasDrift)
+                AddImageNdC("SNOWPORTALAC", CSng((100 - sLoadK) / 2.0#), sLoadK, TailleDir, True, iPort & SP & TitrePortique & SP & iCasDrift)
             End If
 
 

@@ -239,7 +239,7 @@ Partial Module Mod_NoteCalculVent
 
         For i = 0 To VitALaPression.Count - 1
             'Vitesse moyenne en fonction de z et CR
-            Cr_Z = GetRugositeCr(VitALaPression(i), Rugosite_z0, Rugosite_zMin, MyVent.RugositeKr(iFace))
+            Cr_Z = GetRugositeCr(VitALaPression(i), Rugosite_z0, Rugosite_zMin, GetRugositeKR(MyVent.CategorieTerrain(iFace), lFrenchNA))
             'Vitesse moyenne
             Vz = VitesseMoyenne(Angle, MyVent, lFrenchNA, VitALaPression(i))
 
@@ -404,7 +404,7 @@ Partial Module Mod_NoteCalculVent
             AddLigneNDC("\TW1" & Bloc("WINDORIENTG") & TAB2 & Orientation & "°")
         End If
 
-        AddImageNdC("PLANTOITV", 20, 60, 40, True, Angle)
+        AddImageNdC("PLANTOITV", 20, 60, 40, True, CStr(Angle))
 
         'Calcul du vent moyen
         EditeVentMoyen(Angle, MyVent, lFrenchNA)

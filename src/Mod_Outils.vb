@@ -17,7 +17,7 @@ Module Mod_Outils
     ''' Side and padding are set for this TextBox only, but BlinkStyle applies to every control of
     ''' the provider.
     ''' </summary>
-    Public Sub PrepareErreurTextBox(ByVal MyErrPo As ErrorProvider, ByVal MyTxtBox As TextBox, ByVal lGauche As Boolean)
+    Public Sub PrepareErreurTextBox(ByVal MyErrPo As ErrorProvider, ByVal MyTxtBox As TextBox, Optional ByVal lGauche As Boolean = False)
         If lGauche Then
             MyErrPo.SetIconAlignment(MyTxtBox, ErrorIconAlignment.MiddleLeft)
         Else
@@ -97,7 +97,7 @@ Module Mod_Outils
     ''' Valeur is in the program's base unit and is divided by the factor of the chosen display
     ''' unit. The number of decimals comes from GetFormatSignificatif.
     ''' </summary>
-    Public Function GetStringInUnit(ByVal Valeur As Double, ByVal Type As enu_TypeVariable, ByVal nbSign As Integer, ByVal nbDigitMax As Integer, ByVal lUnite As Boolean) As String
+    Public Function GetStringInUnit(ByVal Valeur As Double, ByVal Type As enu_TypeVariable, ByVal nbSign As Integer, ByVal nbDigitMax As Integer, Optional ByVal lUnite As Boolean = False) As String
         Dim k As Double
         Dim Sfx As String
         Dim res As Boolean = True
@@ -200,7 +200,7 @@ Module Mod_Outils
     ''' Uses fixed decimal bands rather than significant digits, then strips trailing zeros. Types
     ''' not listed, such as Surface or Frequence, keep k = 1 and get no unit text.
     ''' </summary>
-    Public Function GetStringWithUnit(ByVal Valeur As Double, ByVal Type As enu_TypeVariable, ByVal lShowUnit As Boolean) As String
+    Public Function GetStringWithUnit(ByVal Valeur As Double, ByVal Type As enu_TypeVariable, Optional ByVal lShowUnit As Boolean = False) As String
         Dim i As Integer
         Dim MyChaineSortie As String
         Dim strU As String = String.Empty
@@ -324,7 +324,7 @@ Module Mod_Outils
     ''' The help file name depends on VERSION as well as on LangueHelp.
     ''' </summary>
     Public Function GetHelpFileName() As String
-        If VERSION = Enum_Version_CTICM_PriroNor.CTICM Then
+        If VERSION = Enum_Version_ELNEVIK_PriroNor.ELNEVIK Then
             Return RepPORTAL.Installation & "\" & InfoPORTAL.Racine & "_Help_CTICM_" & InfoPORTAL.LangueHelp.Substring(0, 2).ToUpper & ".chm"
         Else
             Return RepPORTAL.Installation & "\" & InfoPORTAL.Racine & "_Help_PriroNor_" & InfoPORTAL.LangueHelp.Substring(0, 2).ToUpper & ".chm"

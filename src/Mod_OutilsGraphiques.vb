@@ -256,11 +256,11 @@ Module Mod_OutilsGraphiques
         Dim MyPen As New System.Drawing.Pen(Color.Black)
 
         If lRemplissage Then
-            MyGr.FillEllipse(MyBrush, Xxo, Yyo, D * ParAff.CRed, D * ParAff.CRed)
+            MyGr.FillEllipse(MyBrush, Xxo, Yyo, CSng(D * ParAff.CRed), CSng(D * ParAff.CRed))
         End If
 
         If lContour Then
-            MyGr.DrawArc(MyPen, Xxo, Yyo, D * ParAff.CRed, D * ParAff.CRed, 0.0F, 360.0F)
+            MyGr.DrawArc(MyPen, Xxo, Yyo, CSng(D * ParAff.CRed), CSng(D * ParAff.CRed), 0.0F, 360.0F)
         End If
 
         MyPen.Dispose()
@@ -284,11 +284,11 @@ Module Mod_OutilsGraphiques
         Dim MyPen As New System.Drawing.Pen(Color.Black)
 
         If lRemplissage Then
-            MyGr.FillEllipse(MyBrush, Xxo, Yyo, D * ParAff.CRed, D * ParAff.CRed)
+            MyGr.FillEllipse(MyBrush, Xxo, Yyo, CSng(D * ParAff.CRed), CSng(D * ParAff.CRed))
         End If
 
         If lContour Then
-            MyGr.DrawArc(MyPen, Xxo, Yyo, D * ParAff.CRed, D * ParAff.CRed, 0.0F, 360.0F)
+            MyGr.DrawArc(MyPen, Xxo, Yyo, CSng(D * ParAff.CRed), CSng(D * ParAff.CRed), 0.0F, 360.0F)
         End If
 
         ' Each stroke goes through the centre (xo + D/2, yo − D/2) at 45°. Offsetting both axes by
@@ -312,7 +312,7 @@ Module Mod_OutilsGraphiques
         Dim Xxo As Single = xEcran(ParAff, xo)
         Dim Yyo As Single = yEcran(ParAff, yo)
 
-        MyGr.DrawArc(MyPen, Xxo, Yyo, D * ParAff.CRed, D * ParAff.CRed, _
+        MyGr.DrawArc(MyPen, Xxo, Yyo, CSng(D * ParAff.CRed), CSng(D * ParAff.CRed), _
             0.0F, 360.0F)
     End Sub
 

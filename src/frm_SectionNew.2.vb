@@ -17,11 +17,11 @@ Partial Public Class Frm_SectionNew
             lst_TypeOfProfile.Items.Add("Welded (by Dimensions)")
         End If
 
-        lbl_PRSDimensions_Hw_Unit.Text = tabUnitLongueur(UniteLongueur.mm)
-        lbl_PRSDimensions_Bf_Unit.Text = tabUnitLongueur(UniteLongueur.mm)
-        lbl_PRSDimensions_Tw_Unit.Text = tabUnitLongueur(UniteLongueur.mm)
-        lbl_PRSDimensions_Tf_Unit.Text = tabUnitLongueur(UniteLongueur.mm)
-        lbl_PRSDimensions_Rc_Unit.Text = tabUnitLongueur(UniteLongueur.mm)
+        lbl_PRSDimensions_Hw_Unit.Text = tabUnitLongueur(enu_UnitLongueur.mm)
+        lbl_PRSDimensions_Bf_Unit.Text = tabUnitLongueur(enu_UnitLongueur.mm)
+        lbl_PRSDimensions_Tw_Unit.Text = tabUnitLongueur(enu_UnitLongueur.mm)
+        lbl_PRSDimensions_Tf_Unit.Text = tabUnitLongueur(enu_UnitLongueur.mm)
+        lbl_PRSDimensions_Rc_Unit.Text = tabUnitLongueur(enu_UnitLongueur.mm)
 
 
         ' Non-experts cannot impose fy. The steel grid moves up into the reduction curve image's
