@@ -1601,7 +1601,7 @@ Public Class Cls_Element
                                     ' A short load becomes one point load at the middle of its
                                     ' span, at the mean height.
                                     .XLFZ(.NFZ) = CSng((MyCharge.x1 + MyCharge.x2) / 2 / kUnitLongueur(enu_UnitLongueur.cm))
-                                    .FZ(.NFZ) = CSng((MyCharge.qv1 + MyCharge.qv2) / 2 / kUnitForce(enu_UnitForce.daN))
+                                    .FZ(.NFZ) = CSng((MyCharge.qv1 + MyCharge.qv2) / 2 * (MyCharge.x2 - MyCharge.x1) / kUnitForce(enu_UnitForce.daN))
                                     .ZFZC(.NFZ) = CSng((zSNL1 + zSNL2) / 2 / kUnitLongueur(enu_UnitLongueur.cm))
                                 End If
                             End If

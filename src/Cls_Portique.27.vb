@@ -20,7 +20,7 @@ Partial Public Class Cls_Portique
         ' Reads one "GENERAL" block of the portal frame into this instance. lDataIsValid is both
         ' input and output: if it is False on entry, nothing is read, but the three lists are
         ' still cleared. iPortique = -1 selects the unnumbered block. Any other value selects
-        ' frame iPortique + 1, together with its state flags and mid-span elements.
+        ' frame iPortique + 1, together with its position, state flags and mid-span elements.
         Dim ibeam As Integer
         Dim ipotelet As Integer
         Dim compare As Double
@@ -58,9 +58,9 @@ Partial Public Class Cls_Portique
             ' and does mark it invalid.
             If Not tmp Then Exit Try
             If lDataIsValid Then
-                ' ValideSaisieTextBox returns 0 when the value is rejected. The file is then
+                ' ValideSaisieTextBox returns a non-zero code when the value is rejected. The file is then
                 ' treated as invalid, and every later read is skipped by the lDataIsValid guards.
-                If Mod_Outils.ValideSaisieTextBox(Data.Item("CONTINUITY"), True, True, Limits.CONTINUITYFACTORMIN, True, True, Limits.CONTINUITYFACTORMAX, 1.0#, False, ContinuityFactor) = 0 Then lDataIsValid = False
+                If Mod_Outils.ValideSaisieTextBox(Data.Item("CONTINUITY"), True, True, Limits.CONTINUITYFACTORMIN, True, True, Limits.CONTINUITYFACTORMAX, 1.0#, False, ContinuityFactor) <> 0 Then lDataIsValid = False
             End If
         Catch e As Exception
         End Try
@@ -69,13 +69,14 @@ Partial Public Class Cls_Portique
             If tmp Then
                 ' Each state flag must be the integer 0 or 1. iFlag is reused, so each flag is
                 ' assigned only after its own read succeeds.
-                If lDataIsValid AndAlso Mod_Outils.ValideSaisieTextBox(Data.Item("MODIFIED"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) = 0 Then lDataIsValid = False
+                If lDataIsValid AndAlso Mod_Outils.ValideSaisieTextBox(Data.Item("MODIFIED"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) <> 0 Then lDataIsValid = False
                 If lDataIsValid Then lModified = (iFlag = 1)
-                If lDataIsValid AndAlso Mod_Outils.ValideSaisieTextBox(Data.Item("DISPLAYED"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) = 0 Then lDataIsValid = False
+                If lDataIsValid AndAlso Mod_Outils.ValideSaisieTextBox(Data.Item("POSITION"), True, True, 0.0#, False, False, 0.0#, 1.0#, False, Position) <> 0 Then lDataIsValid = False
+                If lDataIsValid AndAlso Mod_Outils.ValideSaisieTextBox(Data.Item("DISPLAYED"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) <> 0 Then lDataIsValid = False
                 If lDataIsValid Then lDisplayed = (iFlag = 1)
-                If lDataIsValid AndAlso Mod_Outils.ValideSaisieTextBox(Data.Item("CALCULATED"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) = 0 Then lDataIsValid = False
+                If lDataIsValid AndAlso Mod_Outils.ValideSaisieTextBox(Data.Item("CALCULATED"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) <> 0 Then lDataIsValid = False
                 If lDataIsValid Then lCalculated = (iFlag = 1)
-                If lDataIsValid AndAlso Mod_Outils.ValideSaisieTextBox(Data.Item("VERIFIED"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) = 0 Then lDataIsValid = False
+                If lDataIsValid AndAlso Mod_Outils.ValideSaisieTextBox(Data.Item("VERIFIED"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) <> 0 Then lDataIsValid = False
                 If lDataIsValid Then lVerified = (iFlag = 1)
             End If
 
@@ -121,12 +122,12 @@ Partial Public Class Cls_Portique
                                     ' position less WIDTHMIN. This keeps every bay at least
                                     ' WIDTHMIN wide.
                                     If Mod_Outils.ValideSaisieTextBox(Data.Item("COLUMN " & CStr(iCol + 1) & " POSITION"), True, True, Poteaux.Item(iCol - 1).Position + Limits.WIDTHMIN, True, True, _
-                                            Math.Min(Poteaux.Item(iCol - 1).Position + Limits.WIDTHMAX, Poteaux.Item(Poteaux.Count - 1).Position - Limits.WIDTHMIN), 1.0#, False, Poteaux.Item(iCol).Position) = 0 Then lDataIsValid = False
+                                            Math.Min(Poteaux.Item(iCol - 1).Position + Limits.WIDTHMAX, Poteaux.Item(Poteaux.Count - 1).Position - Limits.WIDTHMIN), 1.0#, False, Poteaux.Item(iCol).Position) <> 0 Then lDataIsValid = False
                                 End If
                             End If
                             If lDataIsValid Then
                                 If Mod_Outils.ValideSaisieTextBox(Data.Item("COLUMN " & CStr(iCol + 1) & " SUPPORT TYPE"), True, True, 0.0#, True, True, 2.0#, 1.0#, True, AssPiedsPoteaux(iCol).Type) = 0 Then
-                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("COLUMN " & CStr(iCol + 1) & " SUPPORT STIFFNESS"), True, True, 0.0#, False, False, 0.0#, 1.0#, False, AssPiedsPoteaux(iCol).Rigidite) = 0 Then lDataIsValid = False
+                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("COLUMN " & CStr(iCol + 1) & " SUPPORT STIFFNESS"), True, True, 0.0#, False, False, 0.0#, 1.0#, False, AssPiedsPoteaux(iCol).Rigidite) <> 0 Then lDataIsValid = False
                                 End If
                             End If
 
@@ -135,7 +136,7 @@ Partial Public Class Cls_Portique
                             ' length below.
                             If MyVersion >= VERSIONS(2) Then
                                 If lDataIsValid Then
-                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("COLUMN " & CStr(iCol + 1) & " SUPPORT LEVEL"), True, True, -Limits.COLUMNLEVEL, True, True, Limits.COLUMNLEVEL, 1.0#, False, zPiedsPoteaux(iCol)) = 0 Then lDataIsValid = False
+                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("COLUMN " & CStr(iCol + 1) & " SUPPORT LEVEL"), True, True, -Limits.COLUMNLEVEL, True, True, Limits.COLUMNLEVEL, 1.0#, False, zPiedsPoteaux(iCol)) <> 0 Then lDataIsValid = False
                                 End If
                             End If
 
@@ -153,7 +154,7 @@ Partial Public Class Cls_Portique
                         ' There is one apex per bay, so with n columns there are n - 1 apex
                         ' entries.
                         For iCol = 0 To Poteaux.Count - 2
-                            If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(iCol + 1) & " POSITION"), True, True, Limits.PFAITAGEMIN, True, True, Limits.PFAITAGEMAX, 1.0#, False, pFaitage(iCol)) = 0 Then lDataIsValid = False
+                            If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(iCol + 1) & " POSITION"), True, True, Limits.PFAITAGEMIN, True, True, Limits.PFAITAGEMAX, 1.0#, False, pFaitage(iCol)) <> 0 Then lDataIsValid = False
                             If lDataIsValid Then
                                 ' The apex height must lie between the eaves height and the eaves
                                 ' height plus the horizontal distance from the left column to the
@@ -161,11 +162,11 @@ Partial Public Class Cls_Portique
                                 ' with pFaitage 0.5 allows MyHPoteaux to MyHPoteaux + 10. It
                                 ' depends on pFaitage read just above and on column positions
                                 ' already read.
-                                If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(iCol + 1) & " HEIGHT"), True, True, MyHPoteaux, True, True, MyHPoteaux + pFaitage(iCol) * (Poteaux.Item(iCol + 1).Position - Poteaux.Item(iCol).Position), 1.0#, False, HFaitage(iCol)) = 0 Then lDataIsValid = False
+                                If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(iCol + 1) & " HEIGHT"), True, True, MyHPoteaux, True, True, MyHPoteaux + pFaitage(iCol) * (Poteaux.Item(iCol + 1).Position - Poteaux.Item(iCol).Position), 1.0#, False, HFaitage(iCol)) <> 0 Then lDataIsValid = False
                             End If
                             If lDataIsValid Then
                                 If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(iCol + 1) & " CONNEXION TYPE"), True, True, 0.0#, True, True, 2.0#, 1.0#, True, AssFaitage(iCol).Type) = 0 Then
-                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(iCol + 1) & " CONNEXION STIFFNESS"), True, True, 0.0#, False, False, 0.0#, 1.0#, False, AssFaitage(iCol).Rigidite) = 0 Then lDataIsValid = False
+                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(iCol + 1) & " CONNEXION STIFFNESS"), True, True, 0.0#, False, False, 0.0#, 1.0#, False, AssFaitage(iCol).Rigidite) <> 0 Then lDataIsValid = False
                                 End If
                             End If
                             If Not lDataIsValid Then Exit For
@@ -194,11 +195,11 @@ Partial Public Class Cls_Portique
                             End If
 
                             If lDataIsValid Then
-                                If lDataIsValid Then If Mod_Outils.ValideSaisieTextBox(Data.Item("BEAM " & CStr(ibeam + 1) & " HAUNCH ACTIVE"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) = 0 Then lDataIsValid = False
+                                If lDataIsValid Then If Mod_Outils.ValideSaisieTextBox(Data.Item("BEAM " & CStr(ibeam + 1) & " HAUNCH ACTIVE"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) <> 0 Then lDataIsValid = False
                                 If lDataIsValid Then Jarrets(ibeam).lJarret = (iFlag = 1)
 
                                 If lDataIsValid Then
-                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("BEAM " & CStr(ibeam + 1) & " HAUNCH TYPE"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, Jarrets(ibeam).TypeJarret) = 0 Then lDataIsValid = False
+                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("BEAM " & CStr(ibeam + 1) & " HAUNCH TYPE"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, Jarrets(ibeam).TypeJarret) <> 0 Then lDataIsValid = False
                                 End If
 
                                 ' Rafters come in pairs per bay: beams 2k and 2k+1 belong to bay
@@ -210,7 +211,7 @@ Partial Public Class Cls_Portique
                                 If lDataIsValid Then
                                     ' The haunch length is bounded as a fraction of the bay width,
                                     ' so it scales with the span.
-                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("BEAM " & CStr(ibeam + 1) & " HAUNCH LENGTH"), True, True, Limits.MINLHAUNCH * x, True, True, Limits.MAXLHAUNCH * x, kUnitLongueur(0), False, Jarrets(ibeam).Lh) = 0 Then lDataIsValid = False
+                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("BEAM " & CStr(ibeam + 1) & " HAUNCH LENGTH"), True, True, Limits.MINLHAUNCH * x, True, True, Limits.MAXLHAUNCH * x, kUnitLongueur(0), False, Jarrets(ibeam).Lh) <> 0 Then lDataIsValid = False
                                 End If
 
                                 ' compare is the rafter angle in radians, taken from the apex rise
@@ -238,14 +239,14 @@ Partial Public Class Cls_Portique
                                     ' the stored haunch depth is not validated. It is replaced by
                                     ' DHAUNCH times the rafter depth, divided by the cosine.
                                     If UnrecognizedProfilesPortique.Count = 0 Then
-                                        If Mod_Outils.ValideSaisieTextBox(Data.Item("BEAM " & CStr(ibeam + 1) & " HAUNCH DEPTH"), True, True, Poutres.Item(ibeam).Section.H * (1.0# + Limits.MINDHAUNCH) / Math.Cos(compare), True, True, Poutres.Item(ibeam).Section.H * (1.0# + Limits.MAXDHAUNCH) / Math.Cos(compare), kUnitLongueur(0), False, Jarrets(ibeam).Dh) = 0 Then lDataIsValid = False
+                                        If Mod_Outils.ValideSaisieTextBox(Data.Item("BEAM " & CStr(ibeam + 1) & " HAUNCH DEPTH"), True, True, Poutres.Item(ibeam).Section.H * (1.0# + Limits.MINDHAUNCH) / Math.Cos(compare), True, True, Poutres.Item(ibeam).Section.H * (1.0# + Limits.MAXDHAUNCH) / Math.Cos(compare), kUnitLongueur(0), False, Jarrets(ibeam).Dh) <> 0 Then lDataIsValid = False
                                     Else
                                         Jarrets(ibeam).Dh = Mod_Declarations.Constants.DHAUNCH * Poutres.Item(ibeam).Section.H / Math.Cos(compare)
                                     End If
                                 End If
                                 If lDataIsValid Then
                                     If Mod_Outils.ValideSaisieTextBox(Data.Item("BEAM " & CStr(ibeam + 1) & " CONNEXION TYPE"), True, True, 0.0#, True, True, 2.0#, 1.0#, True, AssPoutrePoteau(ibeam).Type) = 0 Then
-                                        If Mod_Outils.ValideSaisieTextBox(Data.Item("BEAM " & CStr(ibeam + 1) & " CONNEXION STIFFNESS"), True, True, 0.0#, False, False, 0.0#, 1.0#, False, AssPoutrePoteau(ibeam).Rigidite) = 0 Then lDataIsValid = False
+                                        If Mod_Outils.ValideSaisieTextBox(Data.Item("BEAM " & CStr(ibeam + 1) & " CONNEXION STIFFNESS"), True, True, 0.0#, False, False, 0.0#, 1.0#, False, AssPoutrePoteau(ibeam).Rigidite) <> 0 Then lDataIsValid = False
                                     End If
                                 End If
                             End If
@@ -258,16 +259,16 @@ Partial Public Class Cls_Portique
                             ' Apex haunch data is only stored from VERSIONS(2) onward.
                             If MyVersion >= VERSIONS(2) Then
                                 If lDataIsValid Then
-                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(ipotelet + 1) & " HAUNCH ACTIVE"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) = 0 Then lDataIsValid = False
+                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(ipotelet + 1) & " HAUNCH ACTIVE"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, iFlag) <> 0 Then lDataIsValid = False
                                     If lDataIsValid Then JarretsFaitage(ipotelet).lJarret = (iFlag = 1)
                                 End If
                                 If lDataIsValid Then
-                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(ipotelet + 1) & " HAUNCH TYPE"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, JarretsFaitage(ipotelet).TypeJarret) = 0 Then lDataIsValid = False
+                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(ipotelet + 1) & " HAUNCH TYPE"), True, True, 0.0#, True, True, 1.0#, 1.0#, True, JarretsFaitage(ipotelet).TypeJarret) <> 0 Then lDataIsValid = False
                                 End If
 
                                 x = Poteaux.Item(ipotelet + 1).Position - Poteaux.Item(ipotelet).Position
                                 If lDataIsValid Then
-                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(ipotelet + 1) & " HAUNCH LENGTH"), True, True, Limits.MINLHAUNCH * x, True, True, Limits.MAXLHAUNCH * x, kUnitLongueur(0), False, JarretsFaitage(ipotelet).Lh) = 0 Then lDataIsValid = False
+                                    If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(ipotelet + 1) & " HAUNCH LENGTH"), True, True, Limits.MINLHAUNCH * x, True, True, Limits.MAXLHAUNCH * x, kUnitLongueur(0), False, JarretsFaitage(ipotelet).Lh) <> 0 Then lDataIsValid = False
                                 End If
 
                                 x = Poteaux(ipotelet).Position + Poteaux(ipotelet).Section.H / 2.0#
@@ -279,7 +280,7 @@ Partial Public Class Cls_Portique
                                     If UnrecognizedProfilesPortique.Count = 0 Then
                                         ' An apex haunch uses the depth of the bay's left-hand
                                         ' rafter, 2 * ipotelet.
-                                        If lDataIsValid Then If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(ipotelet + 1) & " HAUNCH DEPTH"), True, True, Poutres.Item(2 * ipotelet).Section.H * (1.0# + Limits.MINDHAUNCH) / Math.Cos(compareApex), True, True, Poutres.Item(2 * ipotelet).Section.H * (1.0# + Limits.MAXDHAUNCH) / Math.Cos(compareApex), kUnitLongueur(0), False, JarretsFaitage(ipotelet).Dh) = 0 Then lDataIsValid = False
+                                        If lDataIsValid Then If Mod_Outils.ValideSaisieTextBox(Data.Item("APEX " & CStr(ipotelet + 1) & " HAUNCH DEPTH"), True, True, Poutres.Item(2 * ipotelet).Section.H * (1.0# + Limits.MINDHAUNCH) / Math.Cos(compareApex), True, True, Poutres.Item(2 * ipotelet).Section.H * (1.0# + Limits.MAXDHAUNCH) / Math.Cos(compareApex), kUnitLongueur(0), False, JarretsFaitage(ipotelet).Dh) <> 0 Then lDataIsValid = False
                                     Else
                                         JarretsFaitage(ipotelet).Dh = Mod_Declarations.Constants.DHAUNCH * Poutres.Item(2 * ipotelet).Section.H / Math.Cos(compareApex)
                                     End If
@@ -305,7 +306,7 @@ Partial Public Class Cls_Portique
                             For ipotelet = 0 To Poteaux.Count - 2
                                 ' Each bay holds at most one mid-span element, coded as the
                                 ' integer 0, 1 or 2.
-                                If lDataIsValid Then If Mod_Outils.ValideSaisieTextBox(Data.Item("ELEMENT " & CStr(ipotelet + 1)), True, True, 0.0#, True, True, 2.0#, 1.0#, True, ElementEnTravee(ipotelet)) = 0 Then lDataIsValid = False
+                                If lDataIsValid Then If Mod_Outils.ValideSaisieTextBox(Data.Item("ELEMENT " & CStr(ipotelet + 1)), True, True, 0.0#, True, True, 2.0#, 1.0#, True, ElementEnTravee(ipotelet)) <> 0 Then lDataIsValid = False
 
                                 If lDataIsValid AndAlso ElementEnTravee(ipotelet) = enu_ElementEnTravee.PoteauFaitage Then
                                     If lDataIsValid Then LoadSection(Data, "APEXCOL " & CStr(ipotelet + 1), MyCataloguePRS, MySteelStandardForVersionOlder112, MyVersion, PoteauxFaitage(ipotelet).Section, lUnrecognizedProfile, lNewGrade, lDataIsValid)
@@ -331,7 +332,7 @@ Partial Public Class Cls_Portique
                                     ' the same ±COLUMNLEVEL range as the main column supports.
                                     If lDataIsValid AndAlso MyVersion >= VERSIONS(2) Then
                                         If lDataIsValid Then
-                                            If Mod_Outils.ValideSaisieTextBox(Data.Item("APEXCOL " & CStr(ipotelet + 1) & " SUPPORT LEVEL"), True, True, -Limits.COLUMNLEVEL, True, True, Limits.COLUMNLEVEL, 1.0#, False, zPiedsPoteauxFaitage(ipotelet)) = 0 Then lDataIsValid = False
+                                            If Mod_Outils.ValideSaisieTextBox(Data.Item("APEXCOL " & CStr(ipotelet + 1) & " SUPPORT LEVEL"), True, True, -Limits.COLUMNLEVEL, True, True, Limits.COLUMNLEVEL, 1.0#, False, zPiedsPoteauxFaitage(ipotelet)) <> 0 Then lDataIsValid = False
                                         End If
                                     End If
                                 End If
@@ -360,7 +361,7 @@ Partial Public Class Cls_Portique
                                         ' A floor beam must sit at least FLOORBEAMLEVELFOOT above
                                         ' the foot and at least FLOORBEAMLEVELSUMMIT below the
                                         ' eaves height.
-                                        If Mod_Outils.ValideSaisieTextBox(Data.Item("FLOORBEAM " & CStr(ipotelet + 1) & " POSITION"), True, True, CDbl(Limits.FLOORBEAMLEVELFOOT), True, True, CDbl(MyHPoteaux - Limits.FLOORBEAMLEVELSUMMIT), kUnitLongueur(0), False, PoutresPlancher(ipotelet).Position) = 0 Then lDataIsValid = False
+                                        If Mod_Outils.ValideSaisieTextBox(Data.Item("FLOORBEAM " & CStr(ipotelet + 1) & " POSITION"), True, True, CDbl(Limits.FLOORBEAMLEVELFOOT), True, True, CDbl(MyHPoteaux - Limits.FLOORBEAMLEVELSUMMIT), kUnitLongueur(0), False, PoutresPlancher(ipotelet).Position) <> 0 Then lDataIsValid = False
                                     End If
                                 End If
                                 ' Counting happens only after the element has been read

@@ -174,7 +174,7 @@ Partial Public Class Cls_Portique
                 Dim ELU_1erOrdreRdm As Integer = 0
                 Dim ELU_2ndOrdreRdm As Integer = 0
                 Dim lstVerticalElmnInLists As New List(Of Integer)
-                lstVerticalElmnInLists.AddRange(VerticalElementInLists)
+                lstVerticalElmnInLists.AddRange(VerticalElementCrInLists)
                 For iComb As Integer = 0 To CombinaisonsELU.Count - 1
                     '   si combinaison active
                     If CombinaisonsELU(iComb).lActive Then

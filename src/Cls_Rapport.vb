@@ -27,11 +27,11 @@ Public Class Cls_Rapport
     Private AntiSlash As Char = "\"c
     Private lInitEdition As Boolean = False       ' flag de la ref des objets de mise en page
     ''' <summary>
-    ''' Image.FromFile throws when the file is absent, so both logo files must exist in the
+    ''' File.ReadAllBytes throws when the file is absent, so both logo files must exist in the
     ''' installation folder before the report object can be built.
     ''' </summary>
-    Private LogoAM As Image = Image.FromFile(RepPORTAL.Installation & "\LogoAM.bmp")
-    Private LogoCTICM As Image = Image.FromFile(RepPORTAL.Installation & "\LogoCTICM.bmp")
+    Private LogoAM As Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(RepPORTAL.Installation & "\LogoAM.bmp")))
+    Private LogoCTICM As Image = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(RepPORTAL.Installation & "\LogoCTICM.bmp")))
 
     '---------- Constantes ----------'
     Enum Enu_StatutPolice

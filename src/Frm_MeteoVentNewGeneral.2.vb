@@ -176,8 +176,31 @@ Partial Public Class Frm_MeteoVentNewGeneral
         rbtn_ValeursParDefaut.Checked = Not MyVent.lFrequenceUser
         rbtn_ValeursSaisies.Checked = MyVent.lFrequenceUser
 
+        InitialiseFrequences()
+
+        opt_CdirEgal1.Checked = MyVent.lCdir1Imposed
+
+        chk_DrawZones.Checked = OptionsNDCVent.lDrawFiguresCpe
+        chk_Parameters.Checked = OptionsNDCVent.lParameters
+        chk_PortalActions.Checked = OptionsNDCVent.lActionsPortals
+        chk_LongPan1.Checked = OptionsNDCVent.lLongPan1
+        chk_LongPanN.Checked = OptionsNDCVent.lLongPanN
+        chk_PignonA.Checked = OptionsNDCVent.lPignonA
+        chk_PignonX.Checked = OptionsNDCVent.lPignonX
+
+        ' Side indices are 0 = gable A, 1 = last gable, 2 = long side 1 and 3 = last long side.
+        ' The per-side arrays of MyVent use the same order.
+        AfficheOneSide(0, cmb_CategoriePignonA, txt_OrographyPignonA, txt_CDirPignonA, txt_Z0PignonA, txt_ZMinPignonA, txt_kRPignonA, txt_CoefTurbulencePignonA)
+        AfficheOneSide(1, cmb_CategoriePignonX, txt_OrographyPignonX, txt_CDirPignonX, txt_Z0PignonX, txt_ZMinPignonX, txt_KrPignonX, txt_CoefTurbulencePignonX)
+        AfficheOneSide(2, cmb_CategorieLongPan1, txt_OrographyLongPan1, txt_CDirLongPan1, txt_Z0LongPan1, txt_ZMinLongPan1, txt_KRLongPan1, txt_CoefTurbulenceLongPan1)
+        AfficheOneSide(3, cmb_CategorieLongPanN, txt_OrographyLongPanN, txt_CDirLongPanN, txt_Z0LongPanN, txt_ZMinLongPanN, txt_KRLongPanN, txt_CoefTurbulenceLongPanN)
+
+    End Sub
+
+    Private Sub InitialiseFrequences()
+
         ' Unless the user chose their own frequencies, the stored values are replaced by the
-        ' computed defaults each time the window opens.
+        ' computed defaults each time the window opens or the default values are chosen.
         If Not MyVent.lFrequenceUser Then
 
             Dim HauteurMax As Double = VentHauteurMax(MyBatiment)
@@ -207,23 +230,6 @@ Partial Public Class Frm_MeteoVentNewGeneral
             DeVerrouilleTxtBox(txt_FrequenceLong)
             DeVerrouilleTxtBox(txt_FrequenceTrans)
         End If
-
-        opt_CdirEgal1.Checked = MyVent.lCdir1Imposed
-
-        chk_DrawZones.Checked = OptionsNDCVent.lDrawFiguresCpe
-        chk_Parameters.Checked = OptionsNDCVent.lParameters
-        chk_PortalActions.Checked = OptionsNDCVent.lActionsPortals
-        chk_LongPan1.Checked = OptionsNDCVent.lLongPan1
-        chk_LongPanN.Checked = OptionsNDCVent.lLongPanN
-        chk_PignonA.Checked = OptionsNDCVent.lPignonA
-        chk_PignonX.Checked = OptionsNDCVent.lPignonX
-
-        ' Side indices are 0 = gable A, 1 = last gable, 2 = long side 1 and 3 = last long side.
-        ' The per-side arrays of MyVent use the same order.
-        AfficheOneSide(0, cmb_CategoriePignonA, txt_OrographyPignonA, txt_CDirPignonA, txt_Z0PignonA, txt_ZMinPignonA, txt_kRPignonA, txt_CoefTurbulencePignonA)
-        AfficheOneSide(1, cmb_CategoriePignonX, txt_OrographyPignonX, txt_CDirPignonX, txt_Z0PignonX, txt_ZMinPignonX, txt_KrPignonX, txt_CoefTurbulencePignonX)
-        AfficheOneSide(2, cmb_CategorieLongPan1, txt_OrographyLongPan1, txt_CDirLongPan1, txt_Z0LongPan1, txt_ZMinLongPan1, txt_KRLongPan1, txt_CoefTurbulenceLongPan1)
-        AfficheOneSide(3, cmb_CategorieLongPanN, txt_OrographyLongPanN, txt_CDirLongPanN, txt_Z0LongPanN, txt_ZMinLongPanN, txt_KRLongPanN, txt_CoefTurbulenceLongPanN)
 
     End Sub
 

@@ -199,6 +199,30 @@ Partial Public Class Frm_MeteoVentNewGeneral
 
     End Sub
 
+    Private Sub chk_OptionsNdC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_DrawZones.CheckedChanged, chk_Parameters.CheckedChanged, _
+     chk_PortalActions.CheckedChanged, chk_LongPan1.CheckedChanged, chk_LongPanN.CheckedChanged, chk_PignonA.CheckedChanged, chk_PignonX.CheckedChanged
+
+        If lBuild Then Exit Sub
+        OptionsNDCVent.lDrawFiguresCpe = chk_DrawZones.Checked
+        OptionsNDCVent.lParameters = chk_Parameters.Checked
+        OptionsNDCVent.lActionsPortals = chk_PortalActions.Checked
+        OptionsNDCVent.lLongPan1 = chk_LongPan1.Checked
+        OptionsNDCVent.lLongPanN = chk_LongPanN.Checked
+        OptionsNDCVent.lPignonA = chk_PignonA.Checked
+        OptionsNDCVent.lPignonX = chk_PignonX.Checked
+
+    End Sub
+
+    Private Sub rbtn_ValeursParDefaut_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbtn_ValeursParDefaut.CheckedChanged
+
+        If lBuild Then Exit Sub
+        MyVent.lFrequenceUser = Not rbtn_ValeursParDefaut.Checked
+        lBuild = True
+        InitialiseFrequences()
+        lBuild = False
+
+    End Sub
+
     ''' <summary>
     ''' The region is stored first because the base speed shown afterwards is read back from MyVent.
     ''' </summary>

@@ -650,7 +650,7 @@ Partial Public Class Frm_NoteCalcul
             Case Enu_TypeNoteCalcul.Neige
                 GenereNdCNeige(MyBatiment.Neige, MyBatiment.Parameters.Standard = enu_Reglements.EurocodeANFrance, Langue)
             Case Enu_TypeNoteCalcul.Vent
-                NOTEdeCALCUL_Vent(Frm_MeteoVentGeneral.MyVent, MyBatiment.Parameters.Standard = enu_Reglements.EurocodeANFrance, Langue, OptionsNDCVent)
+                NOTEdeCALCUL_Vent(Frm_MeteoVentNewGeneral.MyVent, MyBatiment.Parameters.Standard = enu_Reglements.EurocodeANFrance, Langue, OptionsNDCVent)
         End Select
 
     End Sub

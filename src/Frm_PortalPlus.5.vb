@@ -150,10 +150,10 @@ Partial Public Class Frm_PortalPlus
         xTexte = sWi - M - l_Logo.Width - 2 * Marge
         'ligne verticale 
         MyGr.DrawLine(penTraitFin, xTexte, M + YTop, xTexte, M + YTop + h_Framecartouche)
-        ' Bitmap.FromFile throws if either file is absent from the installation folder. Both files
+        ' File.ReadAllBytes throws if either file is absent from the installation folder. Both files
         ' are loaded even though only one is drawn.
-        Dim LogoAM As Image = Bitmap.FromFile(RepPORTAL.Installation & "\LogoAM.bmp")
-        Dim LogoELNEVIK As Image = Bitmap.FromFile(RepPORTAL.Installation & "\LogoELNEVIK.bmp")
+        Dim LogoAM As Image = Bitmap.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(RepPORTAL.Installation & "\LogoAM.bmp")))
+        Dim LogoELNEVIK As Image = Bitmap.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(RepPORTAL.Installation & "\LogoELNEVIK.bmp")))
         If VERSION = Enum_Version_ELNEVIK_PriroNor.PriroNor Then
             xTexte = sWi - M - l_Logo.Width - Marge
             ' The logo is scaled to the box width with its aspect ratio kept, and centred
@@ -419,18 +419,14 @@ Partial Public Class Frm_PortalPlus
         End If
     End Sub
 
-    ''' <summary>
-    ''' This handler and MouseLeave have no Handles clause, so they only run if attached with
-    ''' AddHandler.
-    ''' </summary>
-    Private Sub img_Main_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub img_Main_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) Handles img_Main.MouseEnter
         'passage or image
         If panel_Avancement.Visible Then Exit Sub
         split_Niveau4.Select()
         lMouseEnter = True
     End Sub
 
-    Private Sub img_Main_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub img_Main_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles img_Main.MouseLeave
         'passage or image
         If panel_Avancement.Visible Then Exit Sub
         lMouseEnter = False

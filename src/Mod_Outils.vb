@@ -1205,6 +1205,8 @@ Module Mod_Outils
         Else
             tabLigne.Add("WEBSECTION        = NO")
         End If
+        ' WEBADDRESS : adresse du serveur de mise à jour
+        tabLigne.Add("WEBADDRESS        = " & AdresseInternetMAJ)
 
         ' DATASECTION
         tabLigne.Add("DATASECTION       = " & VersionPORTAL.DataSection)
@@ -1498,6 +1500,10 @@ Module Mod_Outils
                         Else
                             lControlWebFichier = True
                         End If
+
+                    Case "WEBAD"    ' Adresse du serveur de mise à jour
+                        ' An empty value keeps the address already set.
+                        If StrLue <> String.Empty Then AdresseInternetMAJ = StrLue
 
                     Case "DATAS"    ' Section Designer version 3
                         ' An integer of at least 1, with no upper bound.
