@@ -1,10 +1,18 @@
 Imports System.Reflection
+Imports System.Windows.Forms
 Imports PortalPlus
 
 ' Starts the program's own environment once per test run, as Sub Main does in interactive mode:
 ' versions, folders, databases, INI, language messages and the default building.
 Friend Module Programme
     Private lDemarre As Boolean
+
+    ' The program's default form instances (Frm_X as the program itself names them).
+    Public ReadOnly Property Formes As Global.PortalPlus.My.MyProject.MyForms
+        Get
+            Return Global.PortalPlus.My.MyProject.Forms
+        End Get
+    End Property
 
     Public Sub Demarre()
         If lDemarre Then Exit Sub
@@ -18,7 +26,34 @@ Friend Module Programme
         Appelle("Initialise_PORTALPlus")
     End Sub
 
-    Private Sub Appelle(ByVal Nom As String)
+    ' Calls a private procedure of the start-up module.
+    Public Sub Appelle(ByVal Nom As String)
         GetType(Cls_Batiment).Assembly.GetType("PortalPlus.Mod_Demarrage").GetMethod(Nom, BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
     End Sub
+
+    ' Runs Action on the first shown form of type T (a modal dialog, a message box) as its user
+    ' would, from the message loop of the dialog that waits for it. Message boxes are forms
+    ' whose type is named "MessageBoxForm" under Mono: Nom selects a form by its type name.
+    Public Sub QuandOuvert(Of T As Form)(ByVal Action As Action(Of T), Optional ByVal Nom As String = Nothing)
+        Dim Minuteur As New Timer With {.Interval = 50}
+        AddHandler Minuteur.Tick,
+            Sub()
+                Dim F As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso (Nom Is Nothing OrElse x.GetType().Name = Nom))
+                If F Is Nothing Then Exit Sub
+                Minuteur.Stop()
+                Minuteur.Dispose()
+                Action(F)
+            End Sub
+        Minuteur.Start()
+    End Sub
+
+    ' Closes the next message box as its user would and gives back its text.
+    Public Function RepondMessage() As Func(Of String)
+        Dim Texte As String = Nothing
+        QuandOuvert(Of Form)(Sub(F)
+                                 Texte = CStr(F.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F))
+                                 F.Close()
+                             End Sub, "MessageBoxForm")
+        Return Function() Texte
+    End Function
 End Module
