@@ -119,7 +119,7 @@ Partial Public Class Cls_Portique
                             .Poutres(2 * ne).w3.Clear()
                             .Poutres(2 * ne).w3max = New Cls_CritereELS
                         End If
-                        .DeplacementNode(Enu_TypeResultats.ELS, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iVerif, .PoteauxFaitage(ne).NoeudsClef(1), Fsd(1), Fsd(2), Fsd(3), -1, False)
+                        .DeplacementNode(Enu_TypeResultats.ELS, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iVerif, .PoteauxFaitage(ne).NoeudsClef(1), 1, Fsd(1), Fsd(2), Fsd(3), True)
                         critere = New Cls_CritereELS(Fsd(2), iComb)
                         .Poutres(2 * ne).w3.Add(New Cls_CritereELS(Fsd(2), iComb))
 

@@ -176,7 +176,7 @@ Module Mod_Demarrage
                                         ' project file. The data extension is found without regard
                                         ' to case and is replaced by "." plus the frame name plus
                                         ' the note extension, e.g. hall.<data> becomes
-                                        ' hall.P1.<note>.
+                                        ' hall.A.<note> for the first frame.
                                         NdcDataNote = New List(Of String)
                                         MyNote.EcrireNote(NdcDataNote)
                                         Mod_AccesFichiers.EcrireFile(Fichier_LongPan, NdcDataNote)
