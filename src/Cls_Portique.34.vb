@@ -210,19 +210,19 @@ Partial Public Class Cls_Portique
 
     ''' <summary>
     ''' Adds the modal seismic forces of one combination as point loads at the nodes of an element's
-    ''' modal sub-elements. The first sub-element contributes its start node and later ones their
+    ''' modal sub-elements. The first sub-element contributes its start node and every one its
     ''' end node. lst_NodesAppliques is shared across elements, so a node met twice is loaded once,
     ''' on the first element visited.
     ''' </summary>
     Private Sub MAJ_ChargesSismiquesHorizontales_Element(ByRef MyElement As Cls_Element, ByVal iCasModal As Integer, ByVal iCasSeisme As Integer,
                                                          ByVal xi As Double, ByVal MyTypeCombSEISME As enu_TypeCombSEISME, ByVal lst_NodesAppliques As List(Of Integer))
 
-        For i As Integer = 0 To MyElement.ElementsModalAll.Count - 1
+        For i As Integer = 0 To MyElement.ElementsModalAll.Count
             Dim NoeudAvecAppuis As Integer
             If i = 0 Then
                 NoeudAvecAppuis = Me.ModeleModal.ConnecElem(MyElement.ElementsModalAll(i), 1)
             Else
-                NoeudAvecAppuis = Me.ModeleModal.ConnecElem(MyElement.ElementsModalAll(i), 2)
+                NoeudAvecAppuis = Me.ModeleModal.ConnecElem(MyElement.ElementsModalAll(i - 1), 2)
             End If
             If lst_NodesAppliques.Contains(NoeudAvecAppuis) Then
                 'deja applique

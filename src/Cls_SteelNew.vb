@@ -233,7 +233,7 @@ Public Class Cls_SteelNew
         Else
             If Plages.Count < 1 Then
                 LimiteFy = -1.0
-            ElseIf Epaisseur < Plages.Item(0).Ep Then
+            ElseIf Epaisseur <= Plages.Item(0).Ep Then
                 LimiteFy = Plages.Item(0).Fy
             ElseIf Epaisseur > EpMax Then
                 LimiteFy = Plages.Item(Plages.Count - 1).Fy

@@ -430,6 +430,9 @@ Public Class Frm_Compatibility
             MyBatiment.Portiques(iPortiqueEnCours) = New Cls_Portique(MyBatiment, MyPortique, False)
             MyBatiment(iPortiqueEnCours) = True
         End If
+        ' Set here rather than on the button: Mono closes the dialog (FormClosed drops MyPortique)
+        ' as soon as DialogResult is set, which a button does before its Click handler runs.
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub Frm_Compatibility_FormClosed(ByVal sender As System.Object, _

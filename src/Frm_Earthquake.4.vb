@@ -24,19 +24,19 @@ Partial Public Class Frm_Earthquake
                 ' A True result from ValideSaisieTextBox means the text failed the check. The
                 ' limits, flags and step given to both calls must stay the same, or the message
                 ' will disagree with the test.
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.AGRMIN, True, True, Limits.AGRMAX, .1, False, MySeisme.agr(lANF))) Then
+                If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.AGRMIN, True, True, Limits.AGRMAX, 1, False, MySeisme.agr(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.AGRMIN, True, True, Limits.AGRMAX, True, True, _
-                    0.1, False, _
+                    1, False, _
                     lOK, "agr", _
                     str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, str_ERRVALINT, _
                     "m/s2")
                 End If
             Case txt_avg_ag.Name
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.AVGMIN, True, True, Limits.AVGMAX, .1, False, MySeisme.avg_ag(lANF))) Then
+                If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.AVGMIN, True, True, Limits.AVGMAX, 1, False, MySeisme.avg_ag(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.AVGMIN, True, True, Limits.AVGMAX, True, True, _
-                    0.1, False, _
+                    1, False, _
                     lOK, "avg/ag", _
                     str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, str_ERRVALINT, _
                     "m/s2")
@@ -74,10 +74,10 @@ Partial Public Class Frm_Earthquake
                 ' Under the Eurocode the upper bound is QMAX; under any other standard it is
                 ' QMAX_ANF. Unlike the other values, q is not indexed by lANF.
                 If (MyBatiment.Parameters.Standard = enu_Reglements.Eurocode) Then
-                    If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.QMIN, True, True, Limits.QMAX, 0.1, False, MySeisme.q)) Then
+                    If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.QMIN, True, True, Limits.QMAX, 1, False, MySeisme.q)) Then
                         GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                         Limits.QMIN, True, True, Limits.QMAX, True, True, _
-                        0.1, False, _
+                        1, False, _
                         lOK, "q", _
                         str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, str_ERRVALINT, _
                         String.Empty)
@@ -85,10 +85,10 @@ Partial Public Class Frm_Earthquake
                         MAJ_q()
                     End If
                 Else
-                    If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.QMIN, True, True, Limits.QMAX_ANF, 0.1, False, MySeisme.q)) Then
+                    If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.QMIN, True, True, Limits.QMAX_ANF, 1, False, MySeisme.q)) Then
                         GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                         Limits.QMIN, True, True, Limits.QMAX_ANF, True, True, _
-                        0.1, False, _
+                        1, False, _
                         lOK, "q", _
                         str_ERRVALEUR, str_ERRVALNUM, str_ERRVALHLIM, str_ERRVALINT, _
                         String.Empty)

@@ -568,7 +568,6 @@ Partial Public Class Frm_Geometry
         '
         'btn_OK
         '
-        Me.btn_OK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btn_OK.Location = New System.Drawing.Point(557, 670)
         Me.btn_OK.Name = "btn_OK"
         Me.btn_OK.Size = New System.Drawing.Size(75, 23)

@@ -375,8 +375,9 @@ Partial Public Class Frm_Geometry
                 Frm_PortalPlus.UpdateChecked_Criteria(False)
             End If
             ' The dialog closes after valid input even when nothing changed; in that case
-            ' MyBatiment is left as it was.
-            Me.Close()
+            ' MyBatiment is left as it was. The button carries no DialogResult, so invalid input
+            ' keeps the dialog open.
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
 
     End Sub

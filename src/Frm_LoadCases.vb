@@ -275,6 +275,9 @@ Public Class Frm_LoadCases
             Frm_PortalPlus.UpdateEnabled_Criteria(False)
             Frm_PortalPlus.UpdateChecked_Criteria(False)
         End If
+        ' Set here rather than on the button: Mono closes the dialog (FormClosed drops MyPortique)
+        ' as soon as DialogResult is set, which a button does before its Click handler runs.
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     ''' <summary>

@@ -210,11 +210,12 @@ Partial Public Class Frm_Loads
         ShowComboBox(grid_ConLoads, 0)
     End Sub
     Private Sub Remplir_ConLoad(ByVal MyLoad As Cls_ChargesConcentrees)
+        Dim cRow As Integer = grid_ConLoads.RowCount + 1
+        ' The combos come before their row, as for the distributed loads (Remplir_DisLoad).
+        Addcmb_ConLoad(cRow - 1, MyLoad)
         grid_ConLoads.Rows.Add()
-        Dim cRow As Integer = grid_ConLoads.RowCount
         grid_ConLoads.Item(col_ConLoads_No.Index, cRow - 1).Value = cRow
         grid_ConLoads.Item(col_ConLoads_x.Index, cRow - 1).Value = GetStringWithUnit(MyLoad.x, enu_TypeVariable.Longueur, False)
-        Addcmb_ConLoad(cRow - 1, MyLoad)
         ' The row height follows the real height of the combo, so HLINE is updated from the first
         ' combo added.
         HLINE = grid_ConLoads.Controls("cmb_ConLoad_" & cRow - 1).Height

@@ -186,15 +186,17 @@ Partial Public Class Frm_Loads
     End Sub
 
     Private Sub Remplir_DisLoad(ByVal MyLoad As Cls_ChargesReparties)
+        Dim Ligne As Integer = grid_DisLoads.RowCount
+
+        'Ajout des repères
+        ' The combos come before their row: adding the row resizes the grid, Mono raises Scroll on
+        ' every resize, and the Scroll handler runs ShowComboBox, which needs a combo for every row.
+        Addcmb_DisLoad(Ligne, MyLoad, cmb_Elements.SelectedIndex)
         grid_DisLoads.Rows.Add()
-        Dim Ligne As Integer = grid_DisLoads.RowCount - 1
 
         grid_DisLoads.Item(col_DisLoads_No.Index, Ligne).Value = Ligne + 1
         grid_DisLoads.Item(col_DisLoads_x1.Index, Ligne).Value = GetStringWithUnit(MyLoad.x1, enu_TypeVariable.Longueur, False)
         grid_DisLoads.Item(col_DisLoads_x2.Index, Ligne).Value = GetStringWithUnit(MyLoad.x2, enu_TypeVariable.Longueur, False)
-
-        'Ajout des repères
-        Addcmb_DisLoad(Ligne, MyLoad, cmb_Elements.SelectedIndex)
         '----------
         'Calcul de HLINE
         HLINE = grid_DisLoads.Controls("cmb_DisLoad_" & Ligne).Height

@@ -589,7 +589,7 @@ Partial Public Class Frm_MeteoVentNewGeneral
 
         ' The clicked button is selected first. The old tab is unselected only if it differs, so
         ' clicking the current tab keeps its flag set.
-        GereSelectBouton(sender)
+        GereSelectBouton(CType(sender, Button))
         If OldAff <> AffType Then
             GereUnSelect(OldAff)
         End If

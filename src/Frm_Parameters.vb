@@ -1442,7 +1442,7 @@ Public Class Frm_Parameters
         CheckData = True
 
         For i As Integer = 0 To grid_Parameters.RowCount - 1
-            If grid_Parameters(1, i).ErrorText <> String.Empty Then
+            If grid_Parameters(2, i).ErrorText <> String.Empty Then
                 CheckData = False
                 Exit For
             End If

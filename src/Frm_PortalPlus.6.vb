@@ -84,6 +84,8 @@ Partial Public Class Frm_PortalPlus
                     Write_INIFile()
                     Me.Close()
                 Case System.Windows.Forms.DialogResult.No
+                    ' The answer stands, so FormClosing does not ask again.
+                    MyBatiment.IsModified = False
                     Write_INIFile()
                     Me.Close()
             End Select

@@ -388,11 +388,10 @@ Partial Public Class Frm_PortalPlus
         ' in Print_Screen.
         Print_Screen(gr, img_Main.Width, img_Main.Height, False)
 
-        ' The graphics object and bitmap are disposed only after the image has been placed on the
-        ' clipboard.
+        ' The bitmap is left to the clipboard: under Mono the clipboard reads it only when the
+        ' image is pasted.
         My.Computer.Clipboard.SetImage(bmp)
         gr.Dispose()
-        bmp.Dispose()
 
     End Sub
 

@@ -158,10 +158,12 @@ Public Class Frm_Supports
     ''' <summary>
     ''' Row layout: nbSpans + 1 column bases, labelled S1 to S(n+1), then one row per span whose
     ''' element is PoteauFaitage. Existing combos are removed first, so that lookups by name find
-    ''' only the new ones.
+    ''' only the new ones (only the combos: under Mono the grid's scroll bars are in Controls too).
     ''' </summary>
     Private Sub Remplir_gridSupports()
-        grid_Supports.Controls.Clear()
+        For Each cmb As ComboBox In grid_Supports.Controls.OfType(Of ComboBox)().ToList()
+            grid_Supports.Controls.Remove(cmb)
+        Next
         grid_Supports.Rows.Clear()
         Dim RowIndex As Integer = (-1)
         Dim tmptypeassemblage() As String
@@ -282,7 +284,8 @@ Public Class Frm_Supports
     End Sub
 
     Private Sub grid_Supports_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles grid_Supports.Scroll
-        ShowComboBox(grid_Supports, e.NewValue)
+        ' NewValue is a first row only for a vertical scroll; a horizontal one gives pixels.
+        If e.ScrollOrientation = ScrollOrientation.VerticalScroll Then ShowComboBox(grid_Supports, e.NewValue)
     End Sub
 
     ''' <summary>
@@ -488,7 +491,8 @@ Public Class Frm_Supports
     End Sub
 
     Private Sub grid_Connections_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles grid_Connections.Scroll
-        ShowComboBox(grid_Connections, e.NewValue)
+        ' NewValue is a first row only for a vertical scroll; a horizontal one gives pixels.
+        If e.ScrollOrientation = ScrollOrientation.VerticalScroll Then ShowComboBox(grid_Connections, e.NewValue)
     End Sub
 
     ''' <summary>

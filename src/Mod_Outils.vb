@@ -829,7 +829,7 @@ Module Mod_Outils
         tabAbbrege.Clear()
         tabLangue.Clear()
 
-        Dim StringReq As String = RepRec & "\" & Racine
+        Dim StringReq As String = Path.Combine(RepRec, Racine)
         tabTemp_LNG = Directory.GetFiles(RepRec, "*.LNG")
         For i = 0 To tabTemp_LNG.GetUpperBound(0)
             ind = tabTemp_LNG(i).IndexOf(".LNG")
@@ -844,7 +844,7 @@ Module Mod_Outils
                 Prefixe = tabTemp_LNG(i).Substring(0, ind - 2)
             End If
 
-            ' Compared as text with RepRec & "\" & Racine. RepRec must be in the same form
+            ' Compared as text with RepRec and Racine joined as GetFiles joins them. RepRec must be in the same form
             ' GetFiles returns, with no trailing backslash, and the match is case-sensitive.
             If Prefixe = StringReq Then
                 tabAbbrege.Add(LangueAbbrege)

@@ -1,0 +1,300 @@
+Imports System.Drawing
+Imports System.Drawing.Printing
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports PortalPlus
+
+' The output jobs (issue 14): calculation sheet viewer and exports, printing, settings and help.
+Public Class SortiesTests
+
+    ' The main window on a new building with frame A's tab open, as the program opens it, and
+    ' the frame computed as the batch branch of DefaultBuilding computes it.
+    Private Shared Function PortiqueCalcule() As Frm_PortalPlus
+        Programme.Demarre()
+        MyBatiment = New Cls_Batiment
+        MyBatiment.Portiques(0).lDisplayed = True
+        Dim F As Frm_PortalPlus = Programme.Formes.Frm_PortalPlus
+        If Not F.Visible Then F.Show()
+        F.MAJ_OngletsPortiques()
+        F.tab_PortalPlus.SelectedIndex = 0
+        F.tab_PortalPlus.SelectedIndex = 1
+        With MyBatiment
+            .Portiques(0).CalculerModeleEF_Seisme(.Parameters, .lAcrotere, .HPoteaux, True, .Seisme, F.txt_Tag)
+        End With
+        Return F
+    End Function
+
+    ' Prints Document as a printer would, on bitmaps (under Mono, PrintDocument.Print refuses to
+    ' start, even to a preview, when no printer is installed); gives the number of pages and the
+    ' last one.
+    Private Shared Function Imprime(ByVal Document As PrintDocument, ByRef Page As Bitmap) As Integer
+        Dim Suite As Boolean = True
+        While Suite
+            Page = New Bitmap(827, 1169)
+            Using G As Graphics = Graphics.FromImage(Page)
+                G.Clear(Color.White)
+                Dim Args As New PrintPageEventArgs(G, New Rectangle(40, 40, 747, 1089), New Rectangle(0, 0, 827, 1169), Nothing)
+                GetType(PrintDocument).GetMethod("OnPrintPage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Document, {Args})
+                Suite = Args.HasMorePages
+            End Using
+            Imprime += 1
+        End While
+    End Function
+
+    ' True when nothing was drawn on Page.
+    Private Shared Function Blanche(ByVal Page As Bitmap) As Boolean
+        For x As Integer = 0 To Page.Width - 1 Step 4
+            For y As Integer = 0 To Page.Height - 1 Step 4
+                If Page.GetPixel(x, y).ToArgb() <> Color.White.ToArgb() Then Return False
+            Next
+        Next
+        Return True
+    End Function
+
+    ' Runs a form's private handler as its control would.
+    Private Shared Sub Clique(ByVal F As Form, ByVal Nom As String, Optional ByVal Controle As Object = Nothing)
+        F.GetType().GetMethod(Nom, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, {If(Controle, F), EventArgs.Empty})
+    End Sub
+
+    ' Answers the next file dialog with the full path Nom, as its user would type it.
+    Private Shared Sub ChoisitFichier(ByVal Nom As String)
+        Programme.QuandOuvert(Of Form)(
+            Sub(D)
+                Dim Dialogue As Object = D.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D)
+                CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), ComboBox).Text = Nom
+                CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), Button).PerformClick()
+            End Sub, "DialogForm")
+    End Sub
+
+    ' Frame > Calculation sheet: the viewer shows the pages of the computed frame, moves to the
+    ' next page and to a title of its contents, regroups the checks criterion by criterion and
+    ' gives a shorter sheet at the synthesis level.
+    <Fact>
+    Public Sub NoteDeCalcul()
+        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Intermediaire
+        InfoPORTAL.AffichageNDC = enu_AffichageNDC.ElementParElement
+        Dim Pages, PagesSynthese As Integer, Page2, PageSLS, Langue As String
+        Programme.QuandOuvert(Of Frm_NoteCalcul)(
+            Sub(F)
+                Pages = MyNote.NombrePages
+                Langue = F.StatusLangue.Text
+                Clique(F, "GestionClickBarreOutils", F.BtnPageSuiv)
+                Page2 = F.StatusPage.Text
+                F.Btn_Sommaire.DropDownItems.Cast(Of ToolStripItem).Single(Function(I) I.Text.StartsWith("VI - SLS")).PerformClick()
+                PageSLS = F.StatusPage.Text
+                Clique(F, "GestionTypeAffichageNDC", F.Btn_Criterion)
+                Clique(F, "GestionOptions", F.Btn_Synthese)
+                PagesSynthese = MyNote.NombrePages
+                F.Close()
+            End Sub)
+        P.mnu_Frame_CalculationSheet.PerformClick()
+        Assert.Equal("English", Langue)
+        Assert.Equal("2/" & Pages, Page2)
+        Assert.NotEqual(Page2, PageSLS)
+        Assert.Equal(enu_AffichageNDC.CritereParCritere, InfoPORTAL.AffichageNDC)
+        Assert.True(PagesSynthese < Pages)
+        Assert.Equal("Synthesis", P.StatusBar_lbl_NiveauNDC.Text)
+    End Sub
+
+    ' The viewer's export writes the sheet as text; its print takes the printer and page range
+    ' chosen and draws every page of the range for it.
+    <Fact>
+    Public Sub NoteDeCalculExporteeEtImprimee()
+        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Synthese
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "Sorties.0.txt")
+        File.Delete(Fichier)
+        Dim Imprimees As Integer, Page As Bitmap = Nothing
+        Programme.QuandOuvert(Of Frm_NoteCalcul)(
+            Sub(F)
+                ChoisitFichier(Fichier)
+                Clique(F, "btn_ExportNDC_Click")
+                F.PrintDocument.PrintController = New PreviewPrintController
+                Programme.QuandOuvert(Of Form)(Sub(D) D.AcceptButton.PerformClick(), "DialogForm")
+                Clique(F, "GestionClickBarreOutils", F.BtnImprimer)
+                Imprimees = Imprime(F.PrintDocument, Page)
+                F.Close()
+            End Sub)
+        P.mnu_Frame_CalculationSheet.PerformClick()
+        Assert.Contains("VERIFICATIONS SYNTHESIS OF THE PORTAL FRAME A", File.ReadAllText(Fichier))
+        Assert.Equal(MyNote.NombrePages, Imprimees)
+        Assert.False(Blanche(Page))
+    End Sub
+
+    ' A sheet over the page limit asks first: refusing closes the viewer.
+    <Fact>
+    Public Sub NoteDeCalculTropLongueRefusee()
+        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Synthese
+        Dim Limite As Integer = Constants.NBPAGESMAX
+        Constants.NBPAGESMAX = 3
+        Dim Question As String = Nothing
+        Try
+            Programme.QuandOuvert(Of Frm_MsgBoxYesNo)(Sub(D)
+                                                          Question = D.lbl_MsgBox_Question.Text
+                                                          D.btn_No.PerformClick()
+                                                      End Sub)
+            P.mnu_Frame_CalculationSheet.PerformClick()
+        Finally
+            Constants.NBPAGESMAX = Limite
+        End Try
+        Assert.Contains("n = " & MyNote.NombrePages, Question)
+    End Sub
+
+    ' The status-bar detail label cycles the levels; at Customized it opens the customised sheet,
+    ' whose OK leaves the verifications out of the sheet.
+    <Fact>
+    Public Sub NoteDeCalculPersonnalisee()
+        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Intermediaire
+        P.StatusBar_lbl_NiveauNDC.PerformClick()
+        Assert.Equal(Enum_NiveauDetailNDC.Detaillee, InfoPORTAL.DetailNDC)
+        Programme.QuandOuvert(Of Frm_NoteCalculPerso)(Sub(F)
+                                                          F.chk_VerificationResults.Checked = False
+                                                          F.btn_OK.PerformClick()
+                                                      End Sub)
+        P.StatusBar_lbl_NiveauNDC.PerformClick()
+        Assert.Equal("Customized", P.StatusBar_lbl_NiveauNDC.Text)
+        Assert.False(MyBatiment.Portiques(0).NoteCalculPerso.lVerification_ULS)
+        Assert.True(MyBatiment.IsModified)
+        EDITENOTECALCUL(False, 0)
+        Dim Titres() As String = Nothing, Niveaux() As Integer = Nothing, PagesTitres() As Integer = Nothing, n As Integer
+        MyNote.GetTitles(Titres, Niveaux, PagesTitres, n)
+        Assert.Contains(Titres, Function(T) T.Contains("PARAMETERS OF THE PORTAL FRAME A"))
+        Assert.DoesNotContain(Titres, Function(T) T.Contains("VERIFICATION"))
+    End Sub
+
+    ' File > Export calculation sheet (expert) writes the frame's sheet as text; out of expert
+    ' mode it does nothing.
+    <Fact>
+    Public Sub NoteDeCalculExporteeEnExpert()
+        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Synthese
+        MyBatiment.BatimentName = "Sorties.pop"
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "Sorties.A.txt")
+        File.Delete(Fichier)
+        MyNote = Nothing
+        P.mnu_File_ExportNDC.PerformClick()
+        Assert.Null(MyNote)
+        InfoPORTAL.lExpert = True
+        Try
+            ChoisitFichier(Fichier)
+            P.mnu_File_ExportNDC.PerformClick()
+        Finally
+            InfoPORTAL.lExpert = False
+        End Try
+        Assert.Contains("VERIFICATIONS SYNTHESIS OF THE PORTAL FRAME A", File.ReadAllText(Fichier))
+    End Sub
+
+    ' File > Export PEP (expert) writes the frame's finite element model with every load case
+    ' and the one chosen as combination.
+    <Fact>
+    Public Sub ExportPEP()
+        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        MyBatiment.BatimentName = "Sorties.pop"
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), "Sorties.pep")
+        File.Delete(Fichier)
+        InfoPORTAL.lExpert = True
+        Try
+            Programme.QuandOuvert(Of Frm_ExportPEP)(Sub(F)
+                                                        F.cmb_Type.SelectedIndex = 0
+                                                        ChoisitFichier(Fichier)
+                                                        F.btn_Export.PerformClick()
+                                                    End Sub)
+            P.mnu_File_ExportPEP.PerformClick()
+        Finally
+            InfoPORTAL.lExpert = False
+        End Try
+        Dim Lignes() As String = File.ReadAllLines(Fichier)
+        Dim nbNoeuds As Integer = MyBatiment.Portiques(0).ModeleEF.nbNodes
+        Assert.Contains("UNITE KN M RAD", Lignes)
+        Assert.Contains(Lignes, Function(L) L.StartsWith("             " & nbNoeuds & " "))
+        Assert.Contains("CAS ELEMENTAIRE G", Lignes)
+        Assert.Contains("COMBINAISON 1.00 G", Lignes)
+    End Sub
+
+    ' File > Print: the frame's drawing is printed on one page with its title block.
+    <Fact>
+    Public Sub ImpressionDuDessin()
+        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        Dim Page As Bitmap = Nothing
+        Assert.Equal(1, Imprime(P.PrintDocument_Main, Page))
+        Assert.False(Blanche(Page))
+    End Sub
+
+    ' Edit > Copy image puts the drawing on the clipboard.
+    <Fact>
+    Public Sub CopieImage()
+        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        Clipboard.Clear()
+        P.mnu_File_CopyImage.PerformClick()
+        Assert.True(Clipboard.ContainsImage())
+    End Sub
+
+    ' Options > Configuration: the working folder, units and detail level chosen are kept and
+    ' written to the INI on OK; the status-bar labels cycle the units and languages.
+    <Fact>
+    Public Sub Configuration()
+        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        Dim Dossier As String = Path.Combine(Path.GetTempPath(), "SortiesTravail"), Travail As String = RepPORTAL.WorkData
+        InfoUnit.indUnitLongueur = enu_UnitLongueur.m
+        InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Intermediaire
+        Programme.QuandOuvert(Of Frm_Configuration)(Sub(F)
+                                                        F.txt_WorkingDir.Text = Dossier
+                                                        Programme.QuandOuvert(Of Form)(Sub(D) D.AcceptButton.PerformClick(), "DialogForm")
+                                                        Clique(F, "txt_WorkingDir_Click", F.txt_WorkingDir)
+                                                        F.cmb_LengthUnit.SelectedIndex = enu_UnitLongueur.mm
+                                                        F.cmb_NiveauNDC.SelectedIndex = Enum_NiveauDetailNDC.Synthese
+                                                        Clique(F, "btn_OK_Click")
+                                                    End Sub)
+        P.mnu_Options_Configuration.PerformClick()
+        Dim INI As String = File.ReadAllText(FilePORTAL.INI)
+        RepPORTAL.WorkData = Travail
+        Assert.Contains("WORKING_DIR       = " & Dossier, INI)
+        Assert.Contains("U_LENGTH          = " & tabUnitLongueur(enu_UnitLongueur.mm), INI)
+        Assert.Contains("S_DETAIL          = " & CInt(Enum_NiveauDetailNDC.Synthese), INI)
+        P.StatusBar_lbl_LengthUnit.PerformClick()
+        Assert.Equal(enu_UnitLongueur.m, InfoUnit.indUnitLongueur)
+        Dim Force As enu_UnitForce = InfoUnit.indUnitForce
+        P.StatusBar_lbl_ForcesUnit.PerformClick()
+        Assert.NotEqual(Force, InfoUnit.indUnitForce)
+        InfoUnit.indUnitForce = Force
+        P.StatusBar_lbl_Langue.PerformClick()
+        Assert.Equal("English", InfoPORTAL.Langue)
+    End Sub
+
+    ' The expert-mode dialog has no credential to accept: any code leaves expert mode off.
+    <Fact>
+    Public Sub ModeExpertRefuse()
+        Programme.Demarre()
+        InfoPORTAL.lExpert = False
+        Dim Message As Func(Of String) = Nothing
+        Programme.QuandOuvert(Of Frm_ModeExpert)(Sub(F)
+                                                     F.txt_Code.Text = "1234"
+                                                     Message = Programme.RepondMessage()
+                                                     F.btn_OK.PerformClick()
+                                                 End Sub)
+        Programme.Formes.Frm_ModeExpert.ShowDialog()
+        Programme.Formes.Frm_ModeExpert.Dispose()
+        Assert.False(InfoPORTAL.lExpert)
+        Assert.Contains("cannot be activated", Message())
+    End Sub
+
+    ' Help opens the installed help file of the interface language; About shows the splash
+    ' screen with its Close button.
+    <Fact>
+    Public Sub AideEtAPropos()
+        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        Assert.True(File.Exists(FilePORTAL.Help))
+        Assert.EndsWith("_EN.chm", FilePORTAL.Help)
+        Dim Bouton As Boolean
+        Programme.QuandOuvert(Of Frm_SplashScreen)(Sub(F)
+                                                       Bouton = F.Button1.Visible
+                                                       F.Button1.PerformClick()
+                                                   End Sub)
+        P.mnu_Help_About.PerformClick()
+        Assert.True(Bouton)
+    End Sub
+
+End Class
