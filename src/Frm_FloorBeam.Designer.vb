@@ -116,7 +116,6 @@ Partial Class Frm_FloorBeam
         '
         'btn_OK
         '
-        Me.btn_OK.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btn_OK.Location = New System.Drawing.Point(757, 519)
         Me.btn_OK.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
         Me.btn_OK.Name = "btn_OK"

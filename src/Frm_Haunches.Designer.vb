@@ -142,7 +142,6 @@ Partial Class Frm_Haunches
     '
     'btn_OK
     '
-    Me.btn_OK.DialogResult = System.Windows.Forms.DialogResult.Cancel
     Me.btn_OK.Location = New System.Drawing.Point(775, 752)
     Me.btn_OK.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
     Me.btn_OK.Name = "btn_OK"

@@ -836,7 +836,9 @@ Public Class Frm_Haunches
     End Sub
 
     Private Sub Frm_Haunches_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        ' Releases the working frame when the dialog closes.
+        ' Releases the working frame when the dialog closes. The grids' row events raised while
+        ' the form is disposed then find lBuild set and leave the frame alone.
+        lBuild = True
         MyPortique = Nothing
     End Sub
 

@@ -835,6 +835,8 @@ Public Class Frm_PRSCatalogue
     Private Sub FillProperties()
         Dim i, j As Integer
 
+        ' The grids' selection events raised while the form is disposed find nothing to show.
+        If Disposing Then Exit Sub
         ' The label rows are always rebuilt, so with no section the grid still lists every
         ' parameter with an empty value.
         grid_Properties.Rows.Clear()

@@ -432,7 +432,6 @@ Partial Class Frm_SectionNew
         '
         'btn_OK
         '
-        Me.btn_OK.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btn_OK.Location = New System.Drawing.Point(834, 511)
         Me.btn_OK.Name = "btn_OK"
         Me.btn_OK.Size = New System.Drawing.Size(75, 23)

@@ -77,7 +77,6 @@ Partial Class Frm_Sections
         '
         'btn_OK
         '
-        Me.btn_OK.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btn_OK.Location = New System.Drawing.Point(786, 647)
         Me.btn_OK.Name = "btn_OK"
         Me.btn_OK.Size = New System.Drawing.Size(75, 23)

@@ -112,6 +112,7 @@ Public Class CalculTests
         F.Toolbar_Graphique_Results.PerformClick()
         F.cmb_panelResults_Type.SelectedIndex = 3
         Assert.True(Pixels(Peint(F), Color.Magenta) > 100)
+        F.panelResults_btn_Close.PerformClick()
     End Sub
 
     ' Results view: N, V, M and the deformed shape of the cases, ULS and SLS combinations with

@@ -9,6 +9,8 @@ Public Class ChargesTests
     ' A new building in the main window, frame A's tab selected as the user opens it.
     Private Shared Function Principale() As Frm_PortalPlus
         Programme.Demarre()
+        ' As at start-up, no frame is current until its tab is selected.
+        iPortiqueEnCours = -1
         MyBatiment = New Cls_Batiment
         MyBatiment.Portiques(0).lDisplayed = True
         Dim F As Frm_PortalPlus = Programme.Formes.Frm_PortalPlus

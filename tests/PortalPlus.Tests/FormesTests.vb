@@ -48,12 +48,13 @@ Public Class FormesTests
             Montre("Frm_DisplayedCombinations", "ULS")
             Montre("Frm_Selection", "PERSO")
             ' The section editor reads the access code that Frm_Sections puts in its Tag before ShowDialog:
-            ' it is opened (and closed) from Frm_Sections' own ShowSection.
+            ' it is opened (and closed) from Frm_Sections' Modify button.
             Dim Sections As Frm_Sections = Montre("Frm_Sections", lGarde:=True)
             Sections.grid_Sections.CurrentCell = Sections.grid_Sections(Sections.col_Section.Index, 0)
             Programme.QuandOuvert(Of Frm_SectionNew)(Sub(S) S.Close())
-            Appelle(Sections, "ShowSection", "Frm_SectionNew")
-            Ferme(Sections)
+            Sections.btn_Modify.PerformClick()
+            Verifie("Frm_SectionNew")
+            Sections.Dispose()
             ' The note window shows the note the calculation sheet command makes.
             EDITENOTECALCUL(False, iPortiqueEnCours)
             Montre("Frm_NoteCalcul")
@@ -61,7 +62,7 @@ Public Class FormesTests
             ' (Cartographie.dgp, InfoGeo.dbb) that are not part of the installation.
             ' Back on the building tab, no frame stays current once the window is gone.
             Principale.tab_PortalPlus.SelectedIndex = 0
-            Ferme(Principale)
+            Principale.Dispose()
         Finally
             Boites.Dispose()
             RemoveHandler Application.ThreadException, Intercepte
@@ -81,28 +82,9 @@ Public Class FormesTests
             Erreur = ex
         End Try
         Verifie(Nom)
-        If Not lGarde Then Ferme(F)
+        If Not lGarde Then F.Dispose()
         Return F
     End Function
-
-    ' Mono's grids raise their row and selection events while a form is disposed, after its
-    ' handlers' data is gone: the form lets go of its grids first.
-    Private Shared Sub Ferme(ByVal F As Form)
-        For Each Grille As PropertyInfo In F.GetType().GetProperties(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(P) P.PropertyType Is GetType(DataGridView))
-            Grille.SetValue(F, Nothing)
-        Next
-        F.Dispose()
-    End Sub
-
-    ' Runs the private procedure Nom of F, which opens the dialog Dialogue.
-    Private Sub Appelle(ByVal F As Form, ByVal Nom As String, ByVal Dialogue As String)
-        Try
-            F.GetType().GetMethod(Nom, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, Nothing)
-        Catch ex As TargetInvocationException
-            Erreur = ex.InnerException
-        End Try
-        Verifie(Dialogue)
-    End Sub
 
     Private Sub Verifie(ByVal Nom As String)
         If Erreur IsNot Nothing Then Throw New Xunit.Sdk.XunitException(Nom & ": " & Erreur.ToString())

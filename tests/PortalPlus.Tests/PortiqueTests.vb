@@ -23,20 +23,6 @@ Public Class PortiqueTests
         End With
     End Sub
 
-    ' Runs a form's private click handler (under Mono a button whose DialogResult is set closes
-    ' its modal form before its Click handler runs).
-    Private Shared Sub Clique(ByVal F As Form, ByVal Nom As String)
-        F.GetType().GetMethod(Nom, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, {F, EventArgs.Empty})
-    End Sub
-
-    ' Mono's grids raise their row and selection events while a closed form is disposed, after its
-    ' handlers have let go of their data: the form lets go of its grids first.
-    Private Shared Sub Decroche(ByVal F As Form)
-        For Each Grille As PropertyInfo In F.GetType().GetProperties(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(P) P.PropertyType Is GetType(DataGridView))
-            Grille.SetValue(F, Nothing)
-        Next
-    End Sub
-
     ' Types Texte into a grid cell as its user would (run through the form's own edit handlers:
     ' Mono will not edit a cell made writable in a read-only column).
     Private Shared Sub Saisit(ByVal F As Form, ByVal Grille As DataGridView, ByVal Colonne As Integer, ByVal Ligne As Integer, ByVal Texte As String)
@@ -57,9 +43,9 @@ Public Class PortiqueTests
         F.grid_Sections.CurrentCell = F.grid_Sections(F.col_Section.Index, Ligne)
         Programme.QuandOuvert(Of Frm_SectionNew)(Sub(S)
                                                      Choix(S)
-                                                     Clique(S, "btn_OK_Click")
+                                                     S.btn_OK.PerformClick()
                                                  End Sub)
-        Clique(F, "btn_Modify_Click")
+        F.btn_Modify.PerformClick()
     End Sub
 
     ' Floor beam in span 1: the frame gets it and its columns a restraint under it. A level above
@@ -72,7 +58,7 @@ Public Class PortiqueTests
                                                     CType(F.grid_Spans.Controls("cmb_Element_0"), ComboBox).SelectedIndex = enu_ElementEnTravee.PoutrePlancher
                                                     Saisit(F, F.grid_Spans, 2, 0, "99")
                                                     Erreur = F.grid_Spans(2, 0).ErrorText
-                                                    Clique(F, "btn_OK_Click")
+                                                    F.btn_OK.PerformClick()
                                                 End Sub)
         Formes.Frm_PortalPlus.mnu_Frame_FloorBeam.PerformClick()
         With MyBatiment.Portiques(0)
@@ -99,11 +85,11 @@ Public Class PortiqueTests
                                          Nuance(S, "S355")
                                      End Sub)
                 Programme.QuandOuvert(Of Frm_Selection)(Sub(S)
-                                                            Clique(S, "btn_SelectAll_Click")
-                                                            Clique(S, "btn_OK_Click")
+                                                            S.btn_SelectAll.PerformClick()
+                                                            S.btn_OK.PerformClick()
                                                         End Sub)
-                Clique(F, "btn_Copy_Click")
-                Clique(F, "btn_OK_Click")
+                F.btn_Copy.PerformClick()
+                F.btn_OK.PerformClick()
             End Sub)
         Formes.Frm_PortalPlus.mnu_Frame_Sections.PerformClick()
         For Each Poteau As Cls_Element In {MyBatiment.Portiques(0).Poteaux(0), MyBatiment.Portiques(0).Poteaux(2)}
@@ -133,11 +119,11 @@ Public Class PortiqueTests
                                                                     Assert.False(S.btn_PRSDimensions_Add.Enabled)
                                                                     S.txt_PRSDimensions_Tf.Text = "16"
                                                                     S.txt_PRSDimensions_Hw.Text = "500"
-                                                                    Clique(S, "btn_PRSDimensions_Add_Click")
+                                                                    S.btn_PRSDimensions_Add.PerformClick()
                                                                     S.chk_FyImposed.Checked = True
                                                                     S.txt_fy.Text = "300"
                                                                 End Sub)
-                    Clique(F, "btn_OK_Click")
+                    F.btn_OK.PerformClick()
                 End Sub)
             Formes.Frm_PortalPlus.mnu_Frame_Sections.PerformClick()
         Finally
@@ -169,29 +155,28 @@ Public Class PortiqueTests
                                                                   S.txt_Name.Text = "PRS"
                                                                   Assert.False(S.btn_OK.Enabled)
                                                                   S.txt_Name.Text = "PRS TEST"
-                                                                  Clique(S, "btn_OK_Click")
+                                                                  S.btn_OK.PerformClick()
                                                               End Sub)
-                    Clique(F, "btn_Series_Add_Click")
+                    F.btn_Series_Add.PerformClick()
                     Programme.QuandOuvert(Of frm_NewProfilePRS)(Sub(P)
                                                                     P.txt_Name.Text = "PRS 700x300"
                                                                     P.txt_H.Text = "700"
                                                                     P.txt_Bf.Text = "300"
-                                                                    Clique(P, "btn_OK_Click")
+                                                                    P.btn_OK.PerformClick()
                                                                 End Sub)
-                    Clique(F, "btn_Profiles_Add_Click")
+                    F.btn_Profiles_Add.PerformClick()
                     Programme.QuandOuvert(Of frm_NewProfilePRS)(Sub(P)
                                                                     P.txt_Tw.Text = "12"
-                                                                    Clique(P, "btn_OK_Click")
+                                                                    P.btn_OK.PerformClick()
                                                                 End Sub)
-                    Clique(F, "btn_Profiles_Modify_Click")
+                    F.btn_Profiles_Modify.PerformClick()
                     Programme.QuandOuvert(Of frm_NewSeriePRS)(Sub(S)
                                                                   S.txt_Description.Text = "Test series"
-                                                                  Clique(S, "btn_OK_Click")
+                                                                  S.btn_OK.PerformClick()
                                                               End Sub)
-                    Clique(F, "btn_Series_Modify_Click")
+                    F.btn_Series_Modify.PerformClick()
                     Programme.QuandOuvert(Of Frm_MsgBoxYesNoCancel)(Sub(M) M.btn_Yes.PerformClick())
-                    Clique(F, "btn_OK_Click")
-                    Decroche(F)
+                    F.btn_OK.PerformClick()
                 End Sub)
             Formes.Frm_PortalPlus.mnu_Options_Catalog.PerformClick()
         Finally
@@ -219,8 +204,7 @@ Public Class PortiqueTests
                                                    Assert.False(F.btn_OK.Enabled)
                                                    Saisit(F, F.grid_Haunches, F.col_Length.Index, 0, GetStringWithUnit(2.5, enu_TypeVariable.Longueur, False))
                                                    Assert.True(F.btn_OK.Enabled)
-                                                   Clique(F, "btn_OK_Click")
-                                                   Decroche(F)
+                                                   F.btn_OK.PerformClick()
                                                End Sub)
         Formes.Frm_PortalPlus.mnu_Frame_Hauches.PerformClick()
         Assert.Equal(2.5, MyBatiment.Portiques(0).Jarrets(0).Lh, 6)
@@ -246,7 +230,7 @@ Public Class PortiqueTests
                                                    Assert.False(F.btn_OK.Enabled)
                                                    Saisit(F, F.grid_Supports, F.col_SupportStiffness.Index, 0, "5000")
                                                    Choisit(F, F.grid_Connections, "cmb_Connection_1", enu_TypeAssemblage.Articule)
-                                                   Clique(F, "btn_OK_Click")
+                                                   F.btn_OK.PerformClick()
                                                End Sub)
         Formes.Frm_PortalPlus.mnu_Frame_SupportsandConnections.PerformClick()
         With MyBatiment.Portiques(0)
