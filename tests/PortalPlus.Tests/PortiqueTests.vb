@@ -4,6 +4,13 @@ Imports System.Windows.Forms
 
 ' The frame jobs, run from the main window's menu commands on frame 1 of a new building.
 Public Class PortiqueTests
+    Implements IDisposable
+
+    ' No frame stays current after a test, as at start-up: the main window's Load, when a later
+    ' test shows it, reads the current frame's combinations.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        iPortiqueEnCours = -1
+    End Sub
 
     ' Frame 1 of a new building, made current as selecting its tab does.
     Private Shared Sub OuvrePortique()
