@@ -22,16 +22,6 @@ Public Class BatimentTests
         Return F
     End Function
 
-    ' Answers the next file dialog (open or save) with the full path Nom, as its user would type it.
-    Private Shared Sub ChoisitFichier(ByVal Nom As String)
-        Programme.QuandOuvert(Of Form)(
-            Sub(D)
-                Dim Dialogue As Object = D.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D)
-                CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), ComboBox).Text = Nom
-                CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), Button).PerformClick()
-            End Sub, "DialogForm")
-    End Sub
-
     Private Shared Function Dossier() As String
         Dim Rep As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "PortalPlus")
         Directory.CreateDirectory(Rep)
@@ -73,13 +63,13 @@ Public Class BatimentTests
         End With
         Dim Fichier As String = Path.Combine(Dossier(), "TroisPortiques.pop")
         File.Delete(Fichier)
-        ChoisitFichier(Fichier)
+        Programme.ChoisitFichier(Fichier)
         F.mnu_File_SaveAs.PerformClick()
         Assert.True(File.Exists(Fichier))
         Assert.False(MyBatiment.IsModified)
 
         Nouveau()
-        ChoisitFichier(Fichier)
+        Programme.ChoisitFichier(Fichier)
         F.mnu_File_Open.PerformClick()
         With MyBatiment
             Assert.Equal(Fichier, .FileName)
@@ -177,7 +167,7 @@ Public Class BatimentTests
             Sub(D)
                 D.txt_InfoUtilisateur.Text = "Ingenieur"
                 D.txt_InfoCommentaire.Text = "Essai"
-                ChoisitFichier(Logo)
+                Programme.ChoisitFichier(Logo)
                 D.btn_SelectLogo.PerformClick()
                 D.btn_OK.PerformClick()
             End Sub)

@@ -56,4 +56,29 @@ Friend Module Programme
                              End Sub, "MessageBoxForm")
         Return Function() Texte
     End Function
+
+    ' Answers the next file dialog (open or save) with the full path Nom, as its user would type it.
+    Public Sub ChoisitFichier(ByVal Nom As String)
+        QuandOuvert(Of Form)(
+            Sub(D)
+                Dim Dialogue As Object = D.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D)
+                CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), ComboBox).Text = Nom
+                CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), Button).PerformClick()
+            End Sub, "DialogForm")
+    End Sub
+
+    ' The main window on a new building (set up by Prepare) with frame A's tab open, as the
+    ' program opens it: the tab change generates its load cases and combinations.
+    Public Function OuvrePortiqueA(Optional ByVal Prepare As Action(Of Cls_Batiment) = Nothing) As Frm_PortalPlus
+        Demarre()
+        MyBatiment = New Cls_Batiment
+        If Prepare IsNot Nothing Then Prepare(MyBatiment)
+        MyBatiment.Portiques(0).lDisplayed = True
+        Dim F As Frm_PortalPlus = Formes.Frm_PortalPlus
+        If Not F.Visible Then F.Show()
+        F.MAJ_OngletsPortiques()
+        F.tab_PortalPlus.SelectedIndex = 0
+        F.tab_PortalPlus.SelectedIndex = 1
+        Return F
+    End Function
 End Module

@@ -10,14 +10,7 @@ Public Class SortiesTests
     ' The main window on a new building with frame A's tab open, as the program opens it, and
     ' the frame computed as the batch branch of DefaultBuilding computes it.
     Private Shared Function PortiqueCalcule() As Frm_PortalPlus
-        Programme.Demarre()
-        MyBatiment = New Cls_Batiment
-        MyBatiment.Portiques(0).lDisplayed = True
-        Dim F As Frm_PortalPlus = Programme.Formes.Frm_PortalPlus
-        If Not F.Visible Then F.Show()
-        F.MAJ_OngletsPortiques()
-        F.tab_PortalPlus.SelectedIndex = 0
-        F.tab_PortalPlus.SelectedIndex = 1
+        Dim F As Frm_PortalPlus = Programme.OuvrePortiqueA()
         With MyBatiment
             .Portiques(0).CalculerModeleEF_Seisme(.Parameters, .lAcrotere, .HPoteaux, True, .Seisme, F.txt_Tag)
         End With
@@ -54,16 +47,6 @@ Public Class SortiesTests
     ' Runs a form's private handler as its control would.
     Private Shared Sub Clique(ByVal F As Form, ByVal Nom As String, Optional ByVal Controle As Object = Nothing)
         F.GetType().GetMethod(Nom, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, {If(Controle, F), EventArgs.Empty})
-    End Sub
-
-    ' Answers the next file dialog with the full path Nom, as its user would type it.
-    Private Shared Sub ChoisitFichier(ByVal Nom As String)
-        Programme.QuandOuvert(Of Form)(
-            Sub(D)
-                Dim Dialogue As Object = D.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D)
-                CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), ComboBox).Text = Nom
-                CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), Button).PerformClick()
-            End Sub, "DialogForm")
     End Sub
 
     ' Frame > Calculation sheet: the viewer shows the pages of the computed frame, moves to the
@@ -108,7 +91,7 @@ Public Class SortiesTests
         Dim Imprimees As Integer, Page As Bitmap = Nothing
         Programme.QuandOuvert(Of Frm_NoteCalcul)(
             Sub(F)
-                ChoisitFichier(Fichier)
+                Programme.ChoisitFichier(Fichier)
                 Clique(F, "btn_ExportNDC_Click")
                 F.PrintDocument.PrintController = New PreviewPrintController
                 Programme.QuandOuvert(Of Form)(Sub(D) D.AcceptButton.PerformClick(), "DialogForm")
@@ -179,7 +162,7 @@ Public Class SortiesTests
         Assert.Null(MyNote)
         InfoPORTAL.lExpert = True
         Try
-            ChoisitFichier(Fichier)
+            Programme.ChoisitFichier(Fichier)
             P.mnu_File_ExportNDC.PerformClick()
         Finally
             InfoPORTAL.lExpert = False
@@ -199,7 +182,7 @@ Public Class SortiesTests
         Try
             Programme.QuandOuvert(Of Frm_ExportPEP)(Sub(F)
                                                         F.cmb_Type.SelectedIndex = 0
-                                                        ChoisitFichier(Fichier)
+                                                        Programme.ChoisitFichier(Fichier)
                                                         F.btn_Export.PerformClick()
                                                     End Sub)
             P.mnu_File_ExportPEP.PerformClick()
