@@ -220,15 +220,18 @@ Public Class Cls_Rapport
 
         ' On calcul le bord de la zone de travail
         ' c'est utile en cas de graph sur imprimante
-        HardMarginLeft = MyGr.VisibleClipBounds.Left
-        HardMarginRight = sWi - MyGr.VisibleClipBounds.Left - MyGr.VisibleClipBounds.Width
-        HardMarginTop = MyGr.VisibleClipBounds.Top
-        HardMarginBot = (1.4142857F * sWi) - MyGr.VisibleClipBounds.Top - MyGr.VisibleClipBounds.Height
+        Dim Zone As RectangleF = MyGr.VisibleClipBounds
+        ' A printer's graphics under Mono has no visible area: the whole page stands for it.
+        If Zone.IsEmpty Then Zone = New RectangleF(0, 0, sWi, 1.4142857F * sWi)
+        HardMarginLeft = Zone.Left
+        HardMarginRight = sWi - Zone.Left - Zone.Width
+        HardMarginTop = Zone.Top
+        HardMarginBot = (1.4142857F * sWi) - Zone.Top - Zone.Height
 
         OffSetX = (HardMarginRight - HardMarginLeft) / 2
 
         ' Calcul du coeff d'échelle kEch( Canevas => Origial width=Rmin)
-        kECH = MyGr.VisibleClipBounds.Width / sWi
+        kECH = Zone.Width / sWi
 
     End Sub
     ''' <summary>

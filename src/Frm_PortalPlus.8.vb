@@ -423,7 +423,11 @@ Partial Public Class Frm_PortalPlus
         PrintPreviewDialog_Main.Height = Me.Height
         PrintPreviewDialog_Main.Width = (Me.Height / 297) * 210
         PrintPreviewDialog_Main.Document = PrintDocument_Main
+        Dim Controleur As Printing.PrintController = PrintDocument_Main.PrintController
         PrintPreviewDialog_Main.ShowDialog()
+        ' Under Mono the preview leaves its own controller on the document: File > Print would
+        ' then print to the preview.
+        PrintDocument_Main.PrintController = Controleur
 
     End Sub
 
@@ -473,7 +477,13 @@ Partial Public Class Frm_PortalPlus
 
         ' The drawing is sized to the visible clip bounds, which is the printable area of the page
         ' in the graphics' units.
-        Print_Screen(e.Graphics, e.Graphics.VisibleClipBounds.Width, e.Graphics.VisibleClipBounds.Height, True)
+        Dim Zone As RectangleF = e.Graphics.VisibleClipBounds
+        ' A printer's graphics under Mono has no visible area: the drawing then fills the margins.
+        If Zone.IsEmpty Then
+            Zone = e.MarginBounds
+            e.Graphics.TranslateTransform(Zone.X, Zone.Y)
+        End If
+        Print_Screen(e.Graphics, Zone.Width, Zone.Height, True)
 
         ' The drawing is always printed on a single page.
         e.HasMorePages = False

@@ -7,8 +7,12 @@ Public Class PortiqueTests
     Implements IDisposable
 
     ' No frame stays current after a test, as at start-up: the main window's Load, when a later
-    ' test shows it, reads the current frame's combinations.
+    ' test shows it, reads the current frame's combinations. A main window left open on a frame's
+    ' tab goes back to the building first, or its next paint would draw no frame.
     Public Sub Dispose() Implements IDisposable.Dispose
+        For Each P As Frm_PortalPlus In Application.OpenForms.OfType(Of Frm_PortalPlus)().ToList()
+            P.tab_PortalPlus.SelectedIndex = 0
+        Next
         iPortiqueEnCours = -1
     End Sub
 

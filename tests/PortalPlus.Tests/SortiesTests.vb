@@ -17,21 +17,29 @@ Public Class SortiesTests
         Return F
     End Function
 
-    ' Prints Document as a printer would, on bitmaps (under Mono, PrintDocument.Print refuses to
-    ' start, even to a preview, when no printer is installed); gives the number of pages and the
-    ' last one.
-    Private Shared Function Imprime(ByVal Document As PrintDocument, ByRef Page As Bitmap) As Integer
-        Dim Suite As Boolean = True
-        While Suite
-            Page = New Bitmap(827, 1169)
-            Using G As Graphics = Graphics.FromImage(Page)
-                G.Clear(Color.White)
-                Dim Args As New PrintPageEventArgs(G, New Rectangle(40, 40, 747, 1089), New Rectangle(0, 0, 827, 1169), Nothing)
-                GetType(PrintDocument).GetMethod("OnPrintPage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Document, {Args})
-                Suite = Args.HasMorePages
-            End Using
-            Imprime += 1
-        End While
+    ' What a command writes on its standard output.
+    Private Shared Function Commande(ByVal Nom As String, ByVal Arguments As String) As String
+        Using Processus As Process = Process.Start(New ProcessStartInfo(Nom, Arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return Processus.StandardOutput.ReadToEnd()
+        End Using
+    End Function
+
+    ' The number of jobs the printers have printed (CUPS).
+    Private Shared Function TravauxImprimes() As Integer
+        Return Commande("lpstat", "-W completed -o").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
+    End Function
+
+    ' Waits at most 30 s for the printer to print more than Avant jobs, and gives the text of the
+    ' last one, read from the PDF that the cups-pdf printer wrote.
+    Private Shared Function Imprime(ByVal Avant As Integer) As String
+        For i As Integer = 1 To 300
+            If TravauxImprimes() > Avant Then
+                Dim Sortie As New DirectoryInfo("/var/spool/cups-pdf/" & Environment.UserName)
+                Return Commande("pdftotext", Sortie.GetFiles("*.pdf").OrderBy(Function(F) F.LastWriteTime).Last().FullName & " -")
+            End If
+            Threading.Thread.Sleep(100)
+        Next
+        Return ""
     End Function
 
     ' True when nothing was drawn on Page.
@@ -80,29 +88,28 @@ Public Class SortiesTests
         Assert.Equal("Synthesis", P.StatusBar_lbl_NiveauNDC.Text)
     End Sub
 
-    ' The viewer's export writes the sheet as text; its print takes the printer and page range
-    ' chosen and draws every page of the range for it.
+    ' The viewer's export writes the sheet as text; its print sends every page of the sheet to the
+    ' printer chosen.
     <Fact>
     Public Sub NoteDeCalculExporteeEtImprimee()
         Dim P As Frm_PortalPlus = PortiqueCalcule()
         InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Synthese
         Dim Fichier As String = Path.Combine(Path.GetTempPath(), "Sorties.0.txt")
         File.Delete(Fichier)
-        Dim Imprimees As Integer, Page As Bitmap = Nothing
+        Dim Imprimees As Integer, Travaux As Integer = TravauxImprimes()
         Programme.QuandOuvert(Of Frm_NoteCalcul)(
             Sub(F)
                 Programme.ChoisitFichier(Fichier)
                 Clique(F, "btn_ExportNDC_Click")
-                F.PrintDocument.PrintController = New PreviewPrintController
+                AddHandler F.PrintDocument.PrintPage, Sub() Imprimees += 1
                 Programme.QuandOuvert(Of Form)(Sub(D) D.AcceptButton.PerformClick(), "DialogForm")
                 Clique(F, "GestionClickBarreOutils", F.BtnImprimer)
-                Imprimees = Imprime(F.PrintDocument, Page)
                 F.Close()
             End Sub)
         P.mnu_Frame_CalculationSheet.PerformClick()
         Assert.Contains("VERIFICATIONS SYNTHESIS OF THE PORTAL FRAME A", File.ReadAllText(Fichier))
         Assert.Equal(MyNote.NombrePages, Imprimees)
-        Assert.False(Blanche(Page))
+        Assert.Contains("VERIFICATIONS SYNTHESIS OF THE PORTAL FRAME A", Imprime(Travaux))
     End Sub
 
     ' A sheet over the page limit asks first: refusing closes the viewer.
@@ -197,13 +204,42 @@ Public Class SortiesTests
         Assert.Contains("COMBINAISON 1.00 G", Lignes)
     End Sub
 
-    ' File > Print: the frame's drawing is printed on one page with its title block.
+    ' File > Page setup: the orientation chosen is kept for the drawing's printing.
     <Fact>
-    Public Sub ImpressionDuDessin()
+    Public Sub MiseEnPageDuDessin()
         Dim P As Frm_PortalPlus = PortiqueCalcule()
-        Dim Page As Bitmap = Nothing
-        Assert.Equal(1, Imprime(P.PrintDocument_Main, Page))
-        Assert.False(Blanche(Page))
+        Programme.QuandOuvert(Of Form)(
+            Sub(D)
+                Dim Dialogue As Object = D.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D)
+                CType(GetType(PageSetupDialog).GetField("radio_landscape", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), RadioButton).Checked = True
+                D.AcceptButton.PerformClick()
+            End Sub, "DialogForm")
+        P.mnu_File_PageSetup.PerformClick()
+        Dim Paysage As Boolean = P.PrintDocument_Main.DefaultPageSettings.Landscape
+        P.PrintDocument_Main.DefaultPageSettings.Landscape = False
+        Assert.True(Paysage)
+    End Sub
+
+    ' File > Print preview shows the frame's drawing on one page with its title block; File >
+    ' Print then sends it to the printer chosen.
+    <Fact>
+    Public Sub ApercuEtImpressionDuDessin()
+        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        Dim Pages As Integer, Dessinee As Boolean
+        Programme.QuandOuvert(Of PrintPreviewDialog)(
+            Sub(D)
+                Dim Apercu As PreviewPageInfo() = GetType(PrintPreviewControl).GetField("page_infos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D.PrintPreviewControl)
+                Pages = Apercu.Length
+                Dessinee = Not Blanche(Apercu(0).Image)
+                D.Close()
+            End Sub)
+        P.mnu_File_PrintPreview.PerformClick()
+        Assert.Equal(1, Pages)
+        Assert.True(Dessinee)
+        Dim Travaux As Integer = TravauxImprimes()
+        Programme.QuandOuvert(Of Form)(Sub(D) D.AcceptButton.PerformClick(), "DialogForm")
+        P.mnu_File_Print.PerformClick()
+        Assert.Contains("IPE 600", Imprime(Travaux))
     End Sub
 
     ' Edit > Copy image puts the drawing on the clipboard.
