@@ -57,13 +57,17 @@ Friend Module Programme
         Return Function() Texte
     End Function
 
+    ' The common dialog (file, page setup) that a form of type "DialogForm" shows under Mono.
+    Public Function Dialogue(ByVal D As Form) As Object
+        Return D.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D)
+    End Function
+
     ' Answers the next file dialog (open or save) with the full path Nom, as its user would type it.
     Public Sub ChoisitFichier(ByVal Nom As String)
         QuandOuvert(Of Form)(
             Sub(D)
-                Dim Dialogue As Object = D.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D)
-                CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), ComboBox).Text = Nom
-                CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), Button).PerformClick()
+                CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue(D)), ComboBox).Text = Nom
+                CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue(D)), Button).PerformClick()
             End Sub, "DialogForm")
     End Sub
 

@@ -210,8 +210,7 @@ Public Class SortiesTests
         Dim P As Frm_PortalPlus = PortiqueCalcule()
         Programme.QuandOuvert(Of Form)(
             Sub(D)
-                Dim Dialogue As Object = D.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D)
-                CType(GetType(PageSetupDialog).GetField("radio_landscape", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue), RadioButton).Checked = True
+                CType(GetType(PageSetupDialog).GetField("radio_landscape", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Programme.Dialogue(D)), RadioButton).Checked = True
                 D.AcceptButton.PerformClick()
             End Sub, "DialogForm")
         P.mnu_File_PageSetup.PerformClick()
