@@ -151,9 +151,9 @@ Partial Public Class Cls_Batiment
         If IsNewBatiment Then
             Return RepPORTAL.WorkData
         Else
-            ' FileName must contain a backslash. Without one LastIndexOf returns -1 and Substring
-            ' throws.
-            Return FileName.Substring(0, FileName.LastIndexOf("\"))
+            ' FileName must contain a backslash or a slash. Without one LastIndexOfAny returns -1 and
+            ' Substring throws.
+            Return FileName.Substring(0, FileName.LastIndexOfAny({"\"c, "/"c}))
         End If
     End Function
 

@@ -299,7 +299,7 @@ Partial Public Class Frm_PortalPlus
     ''' and "C:\c\f.ext" stays as it is.
     ''' </summary>
     Private Function ShortFilenameInRecentFilesList(ByVal FileName As String) As String
-        Dim splitfilename As String() = FileName.Split("\")
+        Dim splitfilename As String() = FileName.Split({"\"c, "/"c})
         Dim ShortFileName As String
         ShortFileName = splitfilename(0) & "\"
         If splitfilename.GetUpperBound(0) >= 2 Then
@@ -378,9 +378,9 @@ Partial Public Class Frm_PortalPlus
                 If oSave.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                     If oSave.FileName <> String.Empty Then
                         MyBatiment.FileName = oSave.FileName
-                        ' The building name is the part of the path after the last backslash,
-                        ' extension included.
-                        MyBatiment.BatimentName = oSave.FileName.Substring(oSave.FileName.LastIndexOf("\") + 1, oSave.FileName.Length - oSave.FileName.LastIndexOf("\") - 1)
+                        ' The building name is the part of the path after the last backslash or
+                        ' slash, extension included.
+                        MyBatiment.BatimentName = oSave.FileName.Substring(oSave.FileName.LastIndexOfAny({"\"c, "/"c}) + 1, oSave.FileName.Length - oSave.FileName.LastIndexOfAny({"\"c, "/"c}) - 1)
                         MyBatiment.SaveBatiment()
                         ShowPortalTitle()
                         AddRecentFile()
@@ -434,7 +434,7 @@ Partial Public Class Frm_PortalPlus
                 If Reponse <> DialogResult.Cancel Then
                     ReInitialiseZoom()
                     MyBatiment = oBatiment
-                    MyBatiment.BatimentName = FileName.Substring(FileName.LastIndexOf("\") + 1, FileName.Length - FileName.LastIndexOf("\") - 1)
+                    MyBatiment.BatimentName = FileName.Substring(FileName.LastIndexOfAny({"\"c, "/"c}) + 1, FileName.Length - FileName.LastIndexOfAny({"\"c, "/"c}) - 1)
                     MyBatiment.FileName = FileName
                     MyBatiment.IsNewBatiment = False
                     MyBatiment.IsModified = False

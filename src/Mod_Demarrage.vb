@@ -106,9 +106,9 @@ Module Mod_Demarrage
                     'On sélectionne le fichier vide par défaut
                     MyBatiment.BatimentName = "PortalPlus" & CStr(nbNewFiles)
                 Else
-                    ' The name is the text after the last backslash, e.g. "C:\Jobs\hall.pop" gives
+                    ' The name is the text after the last backslash or slash, e.g. "C:\Jobs\hall.pop" gives
                     ' "hall.pop".
-                    MyBatiment.BatimentName = fichier.Substring(fichier.LastIndexOf("\") + 1)
+                    MyBatiment.BatimentName = fichier.Substring(fichier.LastIndexOfAny({"\"c, "/"c}) + 1)
                     MyBatiment.FileName = fichier
                 End If
                 MyBatiment.IsModified = False
