@@ -172,7 +172,6 @@ Partial Class Frm_FloorBeam
         Me.col_FloorBeam.FillWeight = 40.0!
         Me.col_FloorBeam.HeaderText = "Level of the floor beam"
         Me.col_FloorBeam.Name = "col_FloorBeam"
-        Me.col_FloorBeam.ReadOnly = True
         Me.col_FloorBeam.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
         Me.col_FloorBeam.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
         '

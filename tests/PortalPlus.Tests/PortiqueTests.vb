@@ -34,13 +34,12 @@ Public Class PortiqueTests
         End With
     End Sub
 
-    ' Types Texte into a grid cell as its user would (run through the form's own edit handlers:
-    ' Mono will not edit a cell made writable in a read-only column).
-    Private Shared Sub Saisit(ByVal F As Form, ByVal Grille As DataGridView, ByVal Colonne As Integer, ByVal Ligne As Integer, ByVal Texte As String)
-        Dim Drapeaux As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-        F.GetType().GetMethod(Grille.Name & "_CellBeginEdit", Drapeaux).Invoke(F, {Grille, New DataGridViewCellCancelEventArgs(Colonne, Ligne)})
-        Grille(Colonne, Ligne).Value = Texte
-        F.GetType().GetMethod(Grille.Name & "_CellEndEdit", Drapeaux).Invoke(F, {Grille, New DataGridViewCellEventArgs(Colonne, Ligne)})
+    ' Types Texte into a grid cell as its user would, through the grid's edit control.
+    Private Shared Sub Saisit(ByVal Grille As DataGridView, ByVal Colonne As Integer, ByVal Ligne As Integer, ByVal Texte As String)
+        Grille.CurrentCell = Grille(Colonne, Ligne)
+        Grille.BeginEdit(True)
+        Grille.EditingControl.Text = Texte
+        Grille.EndEdit()
     End Sub
 
     ' Picks a steel grade in the section dialog's steel grid.
@@ -60,15 +59,16 @@ Public Class PortiqueTests
     End Sub
 
     ' Floor beam in span 1: the frame gets it and its columns a restraint under it. A level above
-    ' the columns is refused in the grid and the default level (half the columns) is kept.
+    ' the columns is refused in the grid; the level then typed (2.5) is taken.
     <Fact>
     Public Sub FloorBeam()
         OuvrePortique()
         Dim Erreur As String = Nothing
         Programme.QuandOuvert(Of Frm_FloorBeam)(Sub(F)
                                                     CType(F.grid_Spans.Controls("cmb_Element_0"), ComboBox).SelectedIndex = enu_ElementEnTravee.PoutrePlancher
-                                                    Saisit(F, F.grid_Spans, 2, 0, "99")
+                                                    Saisit(F.grid_Spans, 2, 0, "99")
                                                     Erreur = F.grid_Spans(2, 0).ErrorText
+                                                    Saisit(F.grid_Spans, 2, 0, GetStringWithUnit(2.5, enu_TypeVariable.Longueur, False))
                                                     F.btn_OK.PerformClick()
                                                 End Sub)
         Formes.Frm_PortalPlus.mnu_Frame_FloorBeam.PerformClick()
@@ -76,7 +76,7 @@ Public Class PortiqueTests
             Assert.Equal(enu_ElementEnTravee.PoutrePlancher, .ElementEnTravee(0))
             Assert.Equal(1, .nbPoutresPlancher)
             Assert.NotEmpty(Erreur)
-            Assert.Equal(MyBatiment.HPoteaux / 2, .PoutresPlancher(0).Position)
+            Assert.Equal(2.5, .PoutresPlancher(0).Position)
             Assert.Contains(.Poteaux(0).Maintiens, Function(M) Math.Abs(M.Position - (.PoutresPlancher(0).Position - .PoutresPlancher(0).Section.H / 2)) < 0.001)
         End With
     End Sub
@@ -210,10 +210,10 @@ Public Class PortiqueTests
     Public Sub Haunches()
         OuvrePortique()
         Programme.QuandOuvert(Of Frm_Haunches)(Sub(F)
-                                                   Saisit(F, F.grid_Haunches, F.col_Length.Index, 0, GetStringWithUnit(10.0, enu_TypeVariable.Longueur, False))
+                                                   Saisit(F.grid_Haunches, F.col_Length.Index, 0, GetStringWithUnit(10.0, enu_TypeVariable.Longueur, False))
                                                    Assert.NotEmpty(F.grid_Haunches(F.col_Length.Index, 0).ErrorText)
                                                    Assert.False(F.btn_OK.Enabled)
-                                                   Saisit(F, F.grid_Haunches, F.col_Length.Index, 0, GetStringWithUnit(2.5, enu_TypeVariable.Longueur, False))
+                                                   Saisit(F.grid_Haunches, F.col_Length.Index, 0, GetStringWithUnit(2.5, enu_TypeVariable.Longueur, False))
                                                    Assert.True(F.btn_OK.Enabled)
                                                    F.btn_OK.PerformClick()
                                                End Sub)
@@ -237,9 +237,9 @@ Public Class PortiqueTests
         OuvrePortique()
         Programme.QuandOuvert(Of Frm_Supports)(Sub(F)
                                                    Choisit(F, F.grid_Supports, "cmb_Support_0", enu_TypeAssemblage.Ressort)
-                                                   Saisit(F, F.grid_Supports, F.col_SupportStiffness.Index, 0, "abc")
+                                                   Saisit(F.grid_Supports, F.col_SupportStiffness.Index, 0, "abc")
                                                    Assert.False(F.btn_OK.Enabled)
-                                                   Saisit(F, F.grid_Supports, F.col_SupportStiffness.Index, 0, "5000")
+                                                   Saisit(F.grid_Supports, F.col_SupportStiffness.Index, 0, "5000")
                                                    Choisit(F, F.grid_Connections, "cmb_Connection_1", enu_TypeAssemblage.Articule)
                                                    F.btn_OK.PerformClick()
                                                End Sub)
