@@ -458,7 +458,6 @@ Partial Class Frm_MeteoNeigeGeneral
         'btn_Edit
         '
         Me.btn_Edit.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.btn_Edit.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btn_Edit.Location = New System.Drawing.Point(12, 424)
         Me.btn_Edit.Name = "btn_Edit"
         Me.btn_Edit.Size = New System.Drawing.Size(75, 23)

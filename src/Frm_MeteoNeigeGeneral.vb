@@ -836,10 +836,6 @@ Public Class Frm_MeteoNeigeGeneral
 
         If lOuvrirNote Then
 
-            ' btn_Edit has DialogResult Cancel, so the form would close right after this click.
-            ' Setting this to False makes Frm_FormClosing cancel that one close, and the dialog
-            ' stays open after the report is viewed.
-            lFermetureOK = False
             Frm_NoteCalcul.ShowDialog(Me)
             ' The note window is shown through its default instance and disposed after each
             ' display, so the next call gets a fresh one.

@@ -466,14 +466,14 @@ Partial Public Class Frm_MeteoVentNewGeneral
             Case cmb_CategorieLongPan1.Name
                 TheSide = 2
                 MyVent.CategorieTerrain(TheSide) = sender.SelectedIndex
-                MAJ_CoefficientRugosite(TheSide, txt_ZMinLongPan1, _
+                MAJ_CoefficientRugosite(TheSide, txt_Z0LongPan1, _
                                                 txt_ZMinLongPan1, _
                                                 txt_KRLongPan1)
                 Coef_Turb = txt_CoefTurbulenceLongPan1
             Case cmb_CategorieLongPanN.Name
                 TheSide = 3
                 MyVent.CategorieTerrain(TheSide) = sender.SelectedIndex
-                MAJ_CoefficientRugosite(TheSide, txt_ZMinLongPanN, _
+                MAJ_CoefficientRugosite(TheSide, txt_Z0LongPanN, _
                                                 txt_ZMinLongPanN, _
                                                 txt_KRLongPanN)
                 Coef_Turb = txt_CoefTurbulenceLongPanN

@@ -20,8 +20,6 @@ Partial Public Class Frm_MeteoVentNewGeneral
         ' Leave handling for the side table runs before validation, so the fields are checked
         ' after it has run.
         Me.GestionLeaveTableauSide()
-        ' lFermetureOK stays False when validation fails, and the form is not closed.
-        Me.lFermetureOK = False
         If Me.ValideSaisie = True Then
             Call Me.TransfertSaisie()
             Me.lFermetureOK = True

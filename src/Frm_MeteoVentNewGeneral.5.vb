@@ -331,9 +331,6 @@ Partial Public Class Frm_MeteoVentNewGeneral
     GestionLeaveTableauSide()
     If ValideSaisie() Then
       EditeNoteVent(True)
-    Else
-      ' Failed validation cancels the next close so the user can correct the entries.
-      lFermetureOK = False
     End If
   End Sub
   Private Sub EditeNoteVent(ByVal lOuvrirNote As Boolean)
@@ -342,8 +339,6 @@ Partial Public Class Frm_MeteoVentNewGeneral
     TypeNote = Enu_TypeNoteCalcul.Vent
     NOTEdeCALCUL_Vent(MyVent, lFrenchNA, InfoPORTAL.LangueNote, OptionsNDCVent)
     If lOuvrirNote Then
-      ' Closing is cancelled once after the report is shown, which keeps this window open.
-      lFermetureOK = False
       Frm_NoteCalcul.ShowDialog(Me)
       ' ShowDialog does not dispose the form, so it is disposed here once it is closed.
       Frm_NoteCalcul.Dispose()

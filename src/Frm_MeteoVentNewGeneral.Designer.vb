@@ -163,7 +163,6 @@ Partial Class Frm_MeteoVentNewGeneral
         'btn_OK
         '
         Me.btn_OK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btn_OK.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btn_OK.Location = New System.Drawing.Point(412, 379)
         Me.btn_OK.Name = "btn_OK"
         Me.btn_OK.Size = New System.Drawing.Size(75, 23)
@@ -1166,7 +1165,6 @@ Partial Class Frm_MeteoVentNewGeneral
         'btn_Edit
         '
         Me.btn_Edit.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.btn_Edit.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.btn_Edit.Location = New System.Drawing.Point(12, 379)
         Me.btn_Edit.Name = "btn_Edit"
         Me.btn_Edit.Size = New System.Drawing.Size(187, 23)

@@ -23,23 +23,35 @@ Public Class ClimatTests
         Return String.Join(vbLf, Lignes)
     End Function
 
-    ' A season factor above 1 is refused and keeps the form open; 0.8 reaches the building.
+    ' A season factor above 1 is refused and keeps the form open; 0.8 and a basic speed of 26 m/s
+    ' stay in the form after the sheet is viewed with "Edit", and OK takes them to the building.
+    ' The terrain categories III and IV of the long walls show their z0.
     <Fact>
     Public Sub VentOK()
         Dim P = Principale()
-        Dim Refus As String = Nothing
+        Dim Refus As String = Nothing, Z0 As String = Nothing
         Programme.QuandOuvert(Of Frm_MeteoVentNewGeneral)(
             Sub(F)
                 F.txt_CoefSaison.Text = "2"
                 F.btn_OK.PerformClick()
-                If F.Visible Then Refus = F.Err_CSeason.GetError(F.txt_CoefSaison)
+                Refus = F.Err_CSeason.GetError(F.txt_CoefSaison)
                 F.txt_CoefSaison.Text = "0.8"
-                F.btn_OK.PerformClick()
-                F.btn_Cancel.PerformClick()
+                F.txt_BaseVitesseVent.Text = "26"
+                F.cmb_CategorieLongPan1.SelectedIndex = 3
+                F.cmb_CategorieLongPanN.SelectedIndex = 4
+                Z0 = F.txt_Z0LongPan1.Text & " " & F.txt_Z0LongPanN.Text
+                Edite(F.btn_Edit)
+                Programme.QuandOuvert(Of Frm_MeteoVentNewGeneral)(
+                    Sub(G)
+                        G.btn_OK.PerformClick()
+                        G.btn_Cancel.PerformClick()
+                    End Sub)
             End Sub)
         P.mnu_Building_Wind.PerformClick()
         Assert.NotEmpty(Refus)
+        Assert.Equal("0.300 1.000", Z0)
         Assert.Equal(0.8, MyBatiment.VentN.CoefSeason)
+        Assert.Equal(26.0, MyBatiment.VentN.VitesseBase)
         Assert.False(MyBatiment.Portiques(0).lCasVentNeigeGeneres)
     End Sub
 
@@ -67,7 +79,8 @@ Public Class ClimatTests
         Assert.Contains("n1,x   =   7.87 Hz", Sans)
     End Sub
 
-    ' A non-numeric Ce is refused; Ce = 1.2 gives s = 0.8 x 1.2 x 1.0 x 100 = 96 N/m² in the note, then the building.
+    ' A non-numeric Ce is refused; Ce = 1.2 gives s = 0.8 x 1.2 x 1.0 x 100 = 96 N/m² in the note,
+    ' stays in the form after the note is closed, and reaches the building with OK.
     <Fact>
     Public Sub NeigeOK()
         Dim P = Principale()
@@ -79,8 +92,11 @@ Public Class ClimatTests
                 If F.Visible Then Refus = F.ErrCoefCe.GetError(F.txt_CoefExposition)
                 F.txt_CoefExposition.Text = "1.2"
                 Note = Edite(F.btn_Edit)
-                F.Btn_OK.PerformClick()
-                F.btn_Cancel.PerformClick()
+                Programme.QuandOuvert(Of Frm_MeteoNeigeGeneral)(
+                    Sub(G)
+                        G.Btn_OK.PerformClick()
+                        G.btn_Cancel.PerformClick()
+                    End Sub)
             End Sub)
         P.mnu_Building_Snow.PerformClick()
         Assert.NotEmpty(Refus)
