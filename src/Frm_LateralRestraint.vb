@@ -984,10 +984,12 @@ Public Class Frm_LateralRestraint
         ' Only the position column needs this preparation, because the flange columns are handled
         ' in CellContentClick.
         If e.ColumnIndex = 1 Then
-            ' If a position cell still holds an error, the grid is rebuilt from the model before
-            ' the new edit starts. This discards the rejected text and its error mark.
+            ' If a position cell still holds an error, the grid is rebuilt from the model. This
+            ' discards the rejected text and its error mark, and the cell of this edit with them,
+            ' so the edit is cancelled and the next one starts on the rebuilt grid.
             If Not CheckData() Then
                 Remplir_grid_Restraints()
+                e.Cancel = True
             End If
 
             iMaintien = e.RowIndex

@@ -96,23 +96,27 @@ Public Class ChargesTests
         End With
     End Sub
 
-    ' A restraint too close to the column foot is refused: OK is disabled and the frame keeps
-    ' its restraints.
+    ' A restraint too close to the column foot is refused: OK is disabled. The next keystroke
+    ' in the grid replaces the rejected text, then a valid position is typed and kept by OK.
     <Fact>
     Public Sub MaintienTropProcheRefuse()
         Dim F As Frm_PortalPlus = Principale()
-        Dim Erreur As String = Nothing, OK As Boolean
+        Dim Erreur As String = Nothing, OK As Boolean, Texte As String = Nothing
         Programme.QuandOuvert(Of Frm_LateralRestraint)(Sub(R)
                                                               R.btn_Add.PerformClick()
                                                               Saisit(R.grid_Restraints, 1, 1, "0.01")
                                                               Erreur = R.grid_Restraints(1, 1).ErrorText
                                                               OK = R.btn_OK.Enabled
-                                                              R.btn_Cancel.PerformClick()
+                                                              R.grid_Restraints.BeginEdit(True)
+                                                              Texte = CStr(R.grid_Restraints(1, 1).Value)
+                                                              Saisit(R.grid_Restraints, 1, 1, "2")
+                                                              R.btn_OK.PerformClick()
                                                           End Sub)
         F.mnu_Frame_LateralRestraints.PerformClick()
         Assert.StartsWith("Value out of limits", Erreur)
         Assert.False(OK)
-        Assert.Equal(2, MyBatiment.Portiques(0).Poteaux(0).Maintiens.Count)
+        Assert.NotEqual("0.01", Texte)
+        Assert.Equal(2, MyBatiment.Portiques(0).Poteaux(0).Maintiens(1).Position, 6)
     End Sub
 
     <Fact>
