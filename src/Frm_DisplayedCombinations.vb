@@ -272,9 +272,11 @@ Public Class Frm_DisplayedCombinations
         Update_nbCombinations()
 
         ' Tag picks the limit state: "SLS" keeps the serviceability page, anything else keeps the
-        ' ultimate page. The remaining page ends up at index 0.
+        ' ultimate page. The remaining page ends up at index 0. Mono leaves it hidden when the
+        ' selected page is the one removed, so it is shown.
         If Me.Tag = "SLS" Then
             tab_LimitStates.TabPages.RemoveAt(0)
+            tab_LimitStates.SelectedTab.Show()
         Else
             tab_LimitStates.TabPages.RemoveAt(1)
         End If

@@ -84,7 +84,6 @@ Partial Class Frm_DisplayedLoadCases
         'btn_OK
         '
         Me.btn_OK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btn_OK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btn_OK.Location = New System.Drawing.Point(651, 357)
         Me.btn_OK.Margin = New System.Windows.Forms.Padding(4, 4, 4, 4)
         Me.btn_OK.Name = "btn_OK"

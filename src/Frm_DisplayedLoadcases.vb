@@ -266,6 +266,7 @@ Public Class Frm_DisplayedLoadCases
             MyBatiment.IsModified = True
             MyBatiment.Portiques(iPortiqueEnCours).lModified = True
         End If
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
 
     End Sub
 
