@@ -44,21 +44,24 @@ Public Class BatimentTests
         Assert.Equal(6, MyBatiment.nbPortiques)
     End Sub
 
-    ' File > Save as then File > Open: a building of three frames comes back with its frames,
-    ' positions and stiffnesses, its references, and the file in the recent files list; File >
-    ' Save then writes to that file without asking.
+    ' File > Open of a building from a "/" path, as Mono's file dialog gives it, names it by its
+    ' file in the title. File > Save as then File > Open again: the building comes back with its
+    ' frames, positions and stiffnesses, its references, and the file in the recent files list;
+    ' File > Save then writes to that file without asking.
     <Fact>
     Public Sub EnregistrerSousPuisOuvrirRendLeMemeBatiment()
         Dim F As Frm_PortalPlus = Nouveau()
+        Dim Origine As String = Path.Combine(Dossier(), "batch.pop")
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(BatimentTests).Assembly.Location), "data", "batch.pop"), Origine, True)
+        Programme.ChoisitFichier(Origine)
+        F.mnu_File_Open.PerformClick()
+        Assert.Equal("batch.pop - " & InfoPORTAL.Titre, F.Text)
         With MyBatiment
-            .Portiques.RemoveRange(3, .nbPortiques - 3)
-            .nbPortiques = 3
-            .Modification_Longueur()
-            .Portiques(1).Position = 20
-            .Portiques(2).AssPiedsPoteaux(1).Type = enu_TypeAssemblage.Ressort
-            .Portiques(2).AssPiedsPoteaux(1).Rigidite = 12345
-            .Portiques(2).lDisplayed = True
-            MyBatiment(2) = True
+            .Portiques(1).Position = 5
+            .Portiques(1).AssPiedsPoteaux(1).Type = enu_TypeAssemblage.Ressort
+            .Portiques(1).AssPiedsPoteaux(1).Rigidite = 12345
+            .Portiques(1).lDisplayed = True
+            MyBatiment(1) = True
             .InfoProjet = "Hall 3"
         End With
         Dim Fichier As String = Path.Combine(Dossier(), "TroisPortiques.pop")
@@ -67,21 +70,23 @@ Public Class BatimentTests
         F.mnu_File_SaveAs.PerformClick()
         Assert.True(File.Exists(Fichier))
         Assert.False(MyBatiment.IsModified)
+        Assert.Equal("TroisPortiques.pop - " & InfoPORTAL.Titre, F.Text)
 
-        Nouveau()
+        Dim Enregistre As Cls_Batiment = MyBatiment
         Programme.ChoisitFichier(Fichier)
         F.mnu_File_Open.PerformClick()
+        Assert.NotSame(Enregistre, MyBatiment)
         With MyBatiment
             Assert.Equal(Fichier, .FileName)
             Assert.Equal(3, .nbPortiques)
-            Assert.Equal(20, .Portiques(1).Position)
-            Assert.Equal(enu_TypeAssemblage.Ressort, .Portiques(2).AssPiedsPoteaux(1).Type)
-            Assert.Equal(12345, .Portiques(2).AssPiedsPoteaux(1).Rigidite)
-            Assert.True(.Portiques(2).lDisplayed)
+            Assert.Equal(5, .Portiques(1).Position)
+            Assert.Equal(enu_TypeAssemblage.Ressort, .Portiques(1).AssPiedsPoteaux(1).Type)
+            Assert.Equal(12345, .Portiques(1).AssPiedsPoteaux(1).Rigidite)
+            Assert.True(.Portiques(1).lDisplayed)
             Assert.Equal("Hall 3", .InfoProjet)
         End With
         Assert.Equal(Fichier, F.mnu_File_RecentFiles.DropDownItems(0).ToolTipText)
-        Assert.Equal(2, F.tab_PortalPlus.TabCount)
+        Assert.Equal(4, F.tab_PortalPlus.TabCount)
         MyBatiment.InfoSociete = "Acier SA"
         F.mnu_File_Save.PerformClick()
         Assert.Contains("  COMPANY    = Acier SA", File.ReadAllLines(Fichier))

@@ -8,9 +8,19 @@ Imports PortalPlus
 Public Class SortiesTests
 
     ' The main window on a new building with frame A's tab open, as the program opens it, and
-    ' the frame computed as the batch branch of DefaultBuilding computes it.
-    Private Shared Function PortiqueCalcule() As Frm_PortalPlus
+    ' the frame computed as the batch branch of DefaultBuilding computes it. With Ouvert, the
+    ' building is tests/data/batch.pop opened by File > Open from a "/" path, as Mono's file
+    ' dialog gives it.
+    Private Shared Function PortiqueCalcule(Optional ByVal Ouvert As Boolean = False) As Frm_PortalPlus
         Dim F As Frm_PortalPlus = Programme.OuvrePortiqueA()
+        If Ouvert Then
+            Dim Fichier As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName(), "batch.pop")
+            Directory.CreateDirectory(Path.GetDirectoryName(Fichier))
+            File.Copy(Path.Combine(Path.GetDirectoryName(GetType(SortiesTests).Assembly.Location), "data", "batch.pop"), Fichier)
+            Programme.ChoisitFichier(Fichier)
+            F.mnu_File_Open.PerformClick()
+            F.tab_PortalPlus.SelectedIndex = 1
+        End If
         With MyBatiment
             .Portiques(0).CalculerModeleEF_Seisme(.Parameters, .lAcrotere, .HPoteaux, True, .Seisme, F.txt_Tag)
         End With
@@ -88,11 +98,12 @@ Public Class SortiesTests
         Assert.Equal("Synthesis", P.StatusBar_lbl_NiveauNDC.Text)
     End Sub
 
-    ' The viewer's export writes the sheet as text; its print sends every page of the sheet to the
-    ' printer chosen.
+    ' On a building opened from a "/" path, named by its file in the title, the viewer's export
+    ' writes the sheet as text; its print sends every page of the sheet to the printer chosen.
     <Fact>
     Public Sub NoteDeCalculExporteeEtImprimee()
-        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        Dim P As Frm_PortalPlus = PortiqueCalcule(True)
+        Assert.Equal("batch.pop - " & InfoPORTAL.Titre, P.Text)
         InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Synthese
         Dim Fichier As String = Path.Combine(Path.GetTempPath(), "Sorties.0.txt")
         File.Delete(Fichier)
@@ -133,18 +144,42 @@ Public Class SortiesTests
     End Sub
 
     ' The status-bar detail label cycles the levels; at Customized it opens the customised sheet,
-    ' whose OK leaves the verifications out of the sheet.
+    ' whose OK leaves the verifications out of the sheet. The reactions under load cases and
+    ' under SLS combinations list only the cases (G, S1) and the combination (SLS001) ticked in
+    ' the sheet's lists.
     <Fact>
     Public Sub NoteDeCalculPersonnalisee()
         Dim P As Frm_PortalPlus = PortiqueCalcule()
         InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Intermediaire
         P.StatusBar_lbl_NiveauNDC.PerformClick()
         Assert.Equal(Enum_NiveauDetailNDC.Detaillee, InfoPORTAL.DetailNDC)
-        Programme.QuandOuvert(Of Frm_NoteCalculPerso)(Sub(F)
-                                                          F.chk_VerificationResults.Checked = False
-                                                          F.btn_OK.PerformClick()
-                                                      End Sub)
+        Dim GrilleSLS As Boolean
+        Programme.QuandOuvert(Of Frm_NoteCalculPerso)(
+            Sub(F)
+                F.chk_VerificationResults.Checked = False
+                F.chk_Reactions_LoadCases.Checked = True
+                F.chk_Reactions_SLS.Checked = True
+                Programme.QuandOuvert(Of Frm_DisplayedLoadCases)(
+                    Sub(D)
+                        D.btn_DeselectAll.PerformClick()
+                        For Each Ligne As DataGridViewRow In D.grid_LoadCases.Rows
+                            If {"G", "S1"}.Contains(Ligne.Cells(D.col_Notation.Index).Value) Then GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(D.grid_LoadCases, {New DataGridViewCellEventArgs(D.col_Displayed.Index, Ligne.Index)})
+                        Next
+                        D.btn_OK.PerformClick()
+                    End Sub)
+                F.btn_ListLoadCases.PerformClick()
+                Programme.QuandOuvert(Of Frm_DisplayedCombinations)(
+                    Sub(D)
+                        GrilleSLS = D.grid_SLS.Visible
+                        D.btn_DeactiveAll.PerformClick()
+                        GetType(DataGridView).GetMethod("OnColumnHeaderMouseClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(D.grid_SLS, {New DataGridViewCellMouseEventArgs(D.col_SLS_LoadCase.Index + 1, -1, 0, 0, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))})
+                        D.btn_OK.PerformClick()
+                    End Sub)
+                F.btn_ListSLSComb.PerformClick()
+                F.btn_OK.PerformClick()
+            End Sub)
         P.StatusBar_lbl_NiveauNDC.PerformClick()
+        Assert.True(GrilleSLS)
         Assert.Equal("Customized", P.StatusBar_lbl_NiveauNDC.Text)
         Assert.False(MyBatiment.Portiques(0).NoteCalculPerso.lVerification_ULS)
         Assert.True(MyBatiment.IsModified)
@@ -153,15 +188,20 @@ Public Class SortiesTests
         MyNote.GetTitles(Titres, Niveaux, PagesTitres, n)
         Assert.Contains(Titres, Function(T) T.Contains("PARAMETERS OF THE PORTAL FRAME A"))
         Assert.DoesNotContain(Titres, Function(T) T.Contains("VERIFICATION"))
+        ' The first cells of the rows of the table under the title Titre.
+        Dim Note As New List(Of String)
+        MyNote.EcrireNote(Note)
+        Dim Lignes = Function(Titre As String) Note.SkipWhile(Function(L) Not L.EndsWith(Titre)).Skip(1).TakeWhile(Function(L) L.Trim().StartsWith("|")).Select(Function(L) L.Trim().Split("|"c)(1).Trim()).Where(Function(C) C <> "").Distinct()
+        Assert.Equal({"Case", "G", "S1"}, Lignes("REACTIONS AT SUPPORTS UNDER ELEMENTARY LOAD CASES"))
+        Assert.Equal({"Comb.", "SLS001"}, Lignes("REACTIONS AT SUPPORTS UNDER SLS COMBINATIONS"))
     End Sub
 
-    ' File > Export calculation sheet (expert) writes the frame's sheet as text; out of expert
-    ' mode it does nothing.
+    ' File > Export calculation sheet (expert) writes the sheet of a frame of a building opened
+    ' from a "/" path as text; out of expert mode it does nothing.
     <Fact>
     Public Sub NoteDeCalculExporteeEnExpert()
-        Dim P As Frm_PortalPlus = PortiqueCalcule()
+        Dim P As Frm_PortalPlus = PortiqueCalcule(True)
         InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Synthese
-        MyBatiment.BatimentName = "Sorties.pop"
         Dim Fichier As String = Path.Combine(Path.GetTempPath(), "Sorties.A.txt")
         File.Delete(Fichier)
         MyNote = Nothing
@@ -177,12 +217,11 @@ Public Class SortiesTests
         Assert.Contains("VERIFICATIONS SYNTHESIS OF THE PORTAL FRAME A", File.ReadAllText(Fichier))
     End Sub
 
-    ' File > Export PEP (expert) writes the frame's finite element model with every load case
-    ' and the one chosen as combination.
+    ' File > Export PEP (expert) writes the finite element model of a frame of a building opened
+    ' from a "/" path, with every load case and the one chosen as combination.
     <Fact>
     Public Sub ExportPEP()
-        Dim P As Frm_PortalPlus = PortiqueCalcule()
-        MyBatiment.BatimentName = "Sorties.pop"
+        Dim P As Frm_PortalPlus = PortiqueCalcule(True)
         Dim Fichier As String = Path.Combine(Path.GetTempPath(), "Sorties.pep")
         File.Delete(Fichier)
         InfoPORTAL.lExpert = True
