@@ -52,9 +52,7 @@ Public Class BatimentTests
     Public Sub EnregistrerSousPuisOuvrirRendLeMemeBatiment()
         Dim F As Frm_PortalPlus = Nouveau()
         Dim Origine As String = Path.Combine(Dossier(), "batch.pop")
-        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(BatimentTests).Assembly.Location), "data", "batch.pop"), Origine, True)
-        Programme.ChoisitFichier(Origine)
-        F.mnu_File_Open.PerformClick()
+        Programme.OuvreCopie(F, Origine)
         Assert.Equal("batch.pop - " & InfoPORTAL.Titre, F.Text)
         With MyBatiment
             .Portiques(1).Position = 5

@@ -19,19 +19,6 @@ Public Class ChargesTests
         Return F
     End Function
 
-    ' Types Texte into a cell of a grid, as the user does.
-    Private Shared Sub Saisit(ByVal G As DataGridView, ByVal Col As Integer, ByVal Ligne As Integer, ByVal Texte As String)
-        G.CurrentCell = G(Col, Ligne)
-        G.BeginEdit(True)
-        G.EditingControl.Text = Texte
-        G.EndEdit()
-    End Sub
-
-    ' Clicks the check box of a grid cell.
-    Private Shared Sub Clique(ByVal G As DataGridView, ByVal Col As Integer, ByVal Ligne As Integer)
-        GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(G, {New DataGridViewCellEventArgs(Col, Ligne)})
-    End Sub
-
     ' Left column: a restraint added at mid-height, its outer flange freed, then copied to the
     ' right column.
     Private Shared Sub PoseMaintien(ByVal F As Frm_PortalPlus)

@@ -34,14 +34,6 @@ Public Class PortiqueTests
         End With
     End Sub
 
-    ' Types Texte into a grid cell as its user would, through the grid's edit control.
-    Private Shared Sub Saisit(ByVal Grille As DataGridView, ByVal Colonne As Integer, ByVal Ligne As Integer, ByVal Texte As String)
-        Grille.CurrentCell = Grille(Colonne, Ligne)
-        Grille.BeginEdit(True)
-        Grille.EditingControl.Text = Texte
-        Grille.EndEdit()
-    End Sub
-
     ' Picks a steel grade in the section dialog's steel grid.
     Private Shared Sub Nuance(ByVal S As Frm_SectionNew, ByVal Grade As String)
         S.grid_Steel.ClearSelection()

@@ -71,6 +71,26 @@ Friend Module Programme
             End Sub, "DialogForm")
     End Sub
 
+    ' Types Texte into a cell of a grid, as the user does, through the grid's edit control.
+    Public Sub Saisit(ByVal G As DataGridView, ByVal Col As Integer, ByVal Ligne As Integer, ByVal Texte As String)
+        G.CurrentCell = G(Col, Ligne)
+        G.BeginEdit(True)
+        G.EditingControl.Text = Texte
+        G.EndEdit()
+    End Sub
+
+    ' Clicks the check box of a grid cell.
+    Public Sub Clique(ByVal G As DataGridView, ByVal Col As Integer, ByVal Ligne As Integer)
+        GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(G, {New DataGridViewCellEventArgs(Col, Ligne)})
+    End Sub
+
+    ' Opens with File > Open, as its user would, a copy of tests/data/batch.pop put at the full path Fichier.
+    Public Sub OuvreCopie(ByVal F As Frm_PortalPlus, ByVal Fichier As String)
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(Programme).Assembly.Location), "data", "batch.pop"), Fichier, True)
+        ChoisitFichier(Fichier)
+        F.mnu_File_Open.PerformClick()
+    End Sub
+
     ' The main window on a new building (set up by Prepare) with frame A's tab open, as the
     ' program opens it: the tab change generates its load cases and combinations.
     Public Function OuvrePortiqueA(Optional ByVal Prepare As Action(Of Cls_Batiment) = Nothing) As Frm_PortalPlus

@@ -16,9 +16,7 @@ Public Class SortiesTests
         If Ouvert Then
             Dim Fichier As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName(), "batch.pop")
             Directory.CreateDirectory(Path.GetDirectoryName(Fichier))
-            File.Copy(Path.Combine(Path.GetDirectoryName(GetType(SortiesTests).Assembly.Location), "data", "batch.pop"), Fichier)
-            Programme.ChoisitFichier(Fichier)
-            F.mnu_File_Open.PerformClick()
+            Programme.OuvreCopie(F, Fichier)
             F.tab_PortalPlus.SelectedIndex = 1
         End If
         With MyBatiment
@@ -153,9 +151,12 @@ Public Class SortiesTests
         InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Intermediaire
         P.StatusBar_lbl_NiveauNDC.PerformClick()
         Assert.Equal(Enum_NiveauDetailNDC.Detaillee, InfoPORTAL.DetailNDC)
-        Dim GrilleSLS As Boolean
+        Dim GrilleSLS As Boolean, Decalages As List(Of Integer) = Nothing
         Programme.QuandOuvert(Of Frm_NoteCalculPerso)(
             Sub(F)
+                ' Each result box stands under the label of its column.
+                Decalages = (From L In {"Reactions", "Displacements", "InternalForces"} From C In {"LoadCases", "ULS", "SLS"}
+                             Select F.tpanel_Results.GetPositionFromControl(F.tpanel_Results.Controls("chk_" & L & "_" & C)).Column - F.tpanel_Results.GetPositionFromControl(F.tpanel_Results.Controls("lbl_" & C)).Column).ToList()
                 F.chk_VerificationResults.Checked = False
                 F.chk_Reactions_LoadCases.Checked = True
                 F.chk_Reactions_SLS.Checked = True
@@ -163,7 +164,7 @@ Public Class SortiesTests
                     Sub(D)
                         D.btn_DeselectAll.PerformClick()
                         For Each Ligne As DataGridViewRow In D.grid_LoadCases.Rows
-                            If {"G", "S1"}.Contains(Ligne.Cells(D.col_Notation.Index).Value) Then GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(D.grid_LoadCases, {New DataGridViewCellEventArgs(D.col_Displayed.Index, Ligne.Index)})
+                            If {"G", "S1"}.Contains(Ligne.Cells(D.col_Notation.Index).Value) Then Programme.Clique(D.grid_LoadCases, D.col_Displayed.Index, Ligne.Index)
                         Next
                         D.btn_OK.PerformClick()
                     End Sub)
@@ -180,6 +181,7 @@ Public Class SortiesTests
             End Sub)
         P.StatusBar_lbl_NiveauNDC.PerformClick()
         Assert.True(GrilleSLS)
+        Assert.Equal(Enumerable.Repeat(0, 9), Decalages)
         Assert.Equal("Customized", P.StatusBar_lbl_NiveauNDC.Text)
         Assert.False(MyBatiment.Portiques(0).NoteCalculPerso.lVerification_ULS)
         Assert.True(MyBatiment.IsModified)
