@@ -41,9 +41,12 @@ Public Class CalculTests
         Next
     End Function
 
-    ' The frame is calculated and checked: the column bases carry the snow case's loads, every
-    ' ULS combination has a finite α_cr, the bending work ratio of column 1 is its moment over
-    ' Wpl.fy/γM0 of its IPE 500 in S355 (2194 cm³), and the rafter's LTB factor is the solver's.
+    ' The frame is calculated and checked: the column bases carry the snow case's loads and the
+    ' moment at the top of each column is that of its base reactions, every ULS combination has a
+    ' finite α_cr, the bending work ratio of column 1 is its moment over Wpl.fy/γM0 of its IPE 500
+    ' in S355 (2194 cm³), and the rafter's LTB factor is the solver's, within 10 % of the textbook
+    ' one of its IPE 600 over its length under uniform maximum moment with fork ends,
+    ' Mcr = π²EIz/L².√(Iw/Iz + GIt.L²/(π²EIz)).
     <Fact>
     Public Sub CalculEtVerifications()
         Dim F As Frm_PortalPlus = Principale()
@@ -56,6 +59,10 @@ Public Class CalculTests
         For Each Poteau As Cls_Element In P.Poteaux
             P.ReactionNode(Enu_TypeResultats.CasElementaire, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iCas, Poteau.NoeudsClef(0), RX, RY, MZ)
             Reactions += RY
+            ' No snow on the column: the moment at its top is that of its base reactions.
+            Dim Nodes() As PointD = Nothing, XF(), NEd(), VEd(), MEd(), U(), V(), VP(), Rmax() As Double
+            P.Sollicitations(Enu_TypeResultats.CasElementaire, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iCas, Poteau.ElementsEF.Last(), Nodes, XF, NEd, VEd, MEd, U, V, VP, Rmax)
+            Assert.Equal(-MZ + (Nodes.Last().X - P.ModeleEF.xNode(Poteau.NoeudsClef(0))) * RY - (Nodes.Last().Y - P.ModeleEF.yNode(Poteau.NoeudsClef(0))) * RX, MEd.Last(), 3)
         Next
         For b As Integer = 1 To P.ModeleEF.BARRES.NBT
             Dim a As Double = P.ModeleEF.AngleBarre(b)
@@ -83,17 +90,34 @@ Public Class CalculTests
         Assert.Equal(0, P.Poutres(0).ModeleLTBeamN.CodErr)
         Assert.Equal(Math.Abs(P.Poutres(0).ModeleLTBeamN.ALPHACROP), Kept.alphacr_op, 9)
         Assert.Equal(Math.Sqrt(Kept.alpha_ultk / Kept.alphacr_op), Kept.lambdar_op, 9)
+        With P.Poutres(0).ModeleLTBeamN ' daN, cm; the last element is the plain IPE 600
+            Dim ne As Integer = .BARRES.NBELEM, L As Double = .BARRES.LONGPROJ.Skip(1).Sum()
+            Dim Ncr As Double = Math.PI ^ 2 * .MAT.E * .BARRES.IZ(ne) / L ^ 2, M As Double = .SOLLICITATIONS.MY1.Concat(.SOLLICITATIONS.MY2).Max(Function(x) Math.Abs(x))
+            Dim Mcr As Double = Ncr * Math.Sqrt(.BARRES.IW(ne) / .BARRES.IZ(ne) + .MAT.G * .BARRES.IT(ne) / Ncr)
+            Assert.InRange(Kept.alphacr_op, 0.9 * Mcr / M, 1.1 * Mcr / M)
+        End With
     End Sub
 
     ' With an earthquake the modal analysis gives the periods, and the seismic case is built from
     ' the retained mode: its storey forces add up to Sa(T1).M1 (every node of every member loaded).
+    ' The total mass is that of the bars' uniform masses, less the half that a bar starting at a
+    ' fixed base carries to it.
     <Fact>
     Public Sub CalculSismique()
         Dim F As Frm_PortalPlus = Principale(True)
         Assert.Equal("Analysis completed !", Calcule(F))
         Dim P As Cls_Portique = MyBatiment.Portiques(0)
+        Dim Masse As Double
+        For b As Integer = 1 To P.ModeleModal.nbElem
+            With P.ChargesModal.MASSES
+                For r As Integer = 1 To .NMR(1, b)
+                    Masse += (.MR1(1, r, b) + .MR2(1, r, b)) / 2 * (.XMR2(1, r, b) - .XMR1(1, r, b)) * P.ModeleModal.LongueurBarre(b) / If(P.ModeleModal.NOEUDS.RESN(1, P.ModeleModal.ConnecElem(b, 1)) = -1, 2, 1)
+                Next
+            End With
+        Next
         With P.ResultatsModal
             Assert.Equal(0, .CodErr)
+            Assert.Equal(Masse, .MasseTotale(1), 3)
             Assert.InRange(.Period(1, 1), 0.1, 2.0)
             Dim Mode As Integer = Assert.Single(.lst_ModesPrisEnCompte_H(1))
             Assert.True(.H_MasseModale(1, Mode) >= 0.9 * .MasseTotale(1))
