@@ -309,6 +309,7 @@ Public Class BatimentTests
             Assert.Contains(File.ReadAllLines(FilePORTAL.INI), Function(l) l.StartsWith("D_QGAMMA") AndAlso l.EndsWith("1.6"))
         Finally
             DefaultParameters = Defauts
+            Write_INIFile()
         End Try
     End Sub
 

@@ -1,6 +1,9 @@
 Imports System.Reflection
 Imports System.Windows.Forms
 Imports PortalPlus
+Imports Xunit.Abstractions
+
+<Assembly: TestCollectionOrderer("PortalPlus.Tests.OrdreDesClasses", "PortalPlus.Tests")>
 
 ' Starts the program's own environment once per test run, as Sub Main does in interactive mode:
 ' versions, folders, databases, INI, language messages and the default building.
@@ -106,3 +109,13 @@ Friend Module Programme
         Return F
     End Function
 End Module
+
+' Runs the test classes in the order of their names, the same on every machine and run (xunit
+' orders them at random): the classes share the program's one process and its state.
+Public Class OrdreDesClasses
+    Implements ITestCollectionOrderer
+
+    Public Function OrderTestCollections(ByVal Collections As IEnumerable(Of ITestCollection)) As IEnumerable(Of ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
+        Return Collections.OrderBy(Function(C) C.DisplayName, StringComparer.Ordinal)
+    End Function
+End Class

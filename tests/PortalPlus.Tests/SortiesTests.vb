@@ -297,6 +297,7 @@ Public Class SortiesTests
     Public Sub Configuration()
         Dim P As Frm_PortalPlus = PortiqueCalcule()
         Dim Dossier As String = Path.Combine(Path.GetTempPath(), "SortiesTravail"), Travail As String = RepPORTAL.WorkData
+        Dim Avant As String = File.ReadAllText(FilePORTAL.INI), Detail As Enum_NiveauDetailNDC = InfoPORTAL.DetailNDC
         InfoUnit.indUnitLongueur = enu_UnitLongueur.m
         InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Intermediaire
         Programme.QuandOuvert(Of Frm_Configuration)(Sub(F)
@@ -309,7 +310,10 @@ Public Class SortiesTests
                                                     End Sub)
         P.mnu_Options_Configuration.PerformClick()
         Dim INI As String = File.ReadAllText(FilePORTAL.INI)
+        ' The INI and settings go back as they were: a later Read_INIFile must not bring back mm.
+        File.WriteAllText(FilePORTAL.INI, Avant)
         RepPORTAL.WorkData = Travail
+        InfoPORTAL.DetailNDC = Detail
         Assert.Contains("WORKING_DIR       = " & Dossier, INI)
         Assert.Contains("U_LENGTH          = " & tabUnitLongueur(enu_UnitLongueur.mm), INI)
         Assert.Contains("S_DETAIL          = " & CInt(Enum_NiveauDetailNDC.Synthese), INI)
