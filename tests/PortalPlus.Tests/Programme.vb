@@ -69,8 +69,9 @@ Friend Module Programme
     Public Sub ChoisitFichier(ByVal Nom As String)
         QuandOuvert(Of Form)(
             Sub(D)
-                CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue(D)), ComboBox).Text = Nom
-                CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialogue(D)), Button).PerformClick()
+                Dim Fichiers As Object = Dialogue(D)
+                CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Fichiers), ComboBox).Text = Nom
+                CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Fichiers), Button).PerformClick()
             End Sub, "DialogForm")
     End Sub
 
