@@ -272,7 +272,7 @@ Partial Public Class Cls_Batiment
         End If
 
         ' This draws the eaves line at column height between the two end parapets.
-        AddLigne(MyGr, PosPortique(0) - Portiques(0).Poteaux(0).Section.Bf + Portiques(0).AcrotereGauche.Section.Bf, HPoteaux, PosPortique(nbPortiques - 1) + Portiques(nbPortiques - 1).Poteaux(0).Section.Bf / 2 - Portiques(nbPortiques - 1).AcrotereDroite.Section.Bf, HPoteaux, MyParAff)
+        AddLigne(MyGr, PosPortique(0) - Portiques(0).Poteaux(0).Section.Bf / 2 + Portiques(0).AcrotereGauche.Section.Bf, HPoteaux, PosPortique(nbPortiques - 1) + Portiques(nbPortiques - 1).Poteaux(0).Section.Bf / 2 - Portiques(nbPortiques - 1).AcrotereDroite.Section.Bf, HPoteaux, MyParAff)
 
         Dim HCharCota As Double
         HCharCota = HChar / MyParAff.CRed
@@ -303,7 +303,7 @@ Partial Public Class Cls_Batiment
                 If yB > Portiques(iPortique).zPiedsPoteaux(iPoteau_Section) Then yB = Portiques(iPortique).zPiedsPoteaux(iPoteau_Section)
             Next
             If iPortique = 0 Then
-                MyPosXTraveeZero = yB
+                MyPosXTraveeZero = Math.Min(yB, MyPosXTraveeZero)
             Else
                 MyPosXTraveeZero = Math.Min(yB, MyPosXTraveeZero)
             End If
@@ -377,7 +377,7 @@ Partial Public Class Cls_Batiment
         Next
 
         If lCotation Then
-            AddCotation(MyGr, MyParAff, MyPenCotationInactive, MyPenBrushCotationInactive, PosPortique(0) - bF / 2 - EpPignon, PosPortique(0) - bF / 2 - EpPignon, 0, HPoteaux, HChar / MyParAff.CRed, lEntoure, enu_DirectionCotation.Vertical, True)
+            AddCotation(MyGr, MyParAff, MyPenCotationInactive, MyPenBrushCotationInactive, PosPortique(0) - Portiques(0).Poteaux(0).Section.Bf / 2 - EpPignon, PosPortique(0) - Portiques(0).Poteaux(0).Section.Bf / 2 - EpPignon, 0, HPoteaux, HChar / MyParAff.CRed, lEntoure, enu_DirectionCotation.Vertical, True)
         End If
 
 
@@ -453,6 +453,7 @@ Partial Public Class Cls_Batiment
 
         MyBrush.Dispose()
         MyBrushPoutre.Dispose()
+        MyPen.Dispose()
     End Sub
 
     ''' <summary>
