@@ -108,10 +108,9 @@ Partial Public Class Cls_Batiment
                 InfoProjet = dicoTemp("PROJECT")
 
                 ' The comment is stored on one line, with ';' between its lines, and is rebuilt
-                ' with CRLF. Text is produced only when the value splits into at least two parts.
-                ' A single part leaves the comment empty.
+                ' with CRLF. A value without ';' gives a single-line comment.
                 tableau = dicoTemp("COMMENT").Split(New Char() {";"c})
-                If tableau.GetUpperBound(0) > 0 Then
+                If tableau.GetUpperBound(0) >= 0 Then
                     InfoCommentaire = tableau(0)
                     For line = 1 To tableau.GetUpperBound(0)
                         InfoCommentaire &= vbCrLf & tableau(line)
@@ -434,6 +433,7 @@ Partial Public Class Cls_Batiment
                     Else : Parameters.nbElements = DefaultParameters.nbElements
                     End If
                 Catch ex As Exception
+                    lDataIsValid = False
                 End Try
             End If
 
@@ -452,6 +452,7 @@ Partial Public Class Cls_Batiment
                             lDataIsValid = False
                         End If
                     Catch ex As Exception
+                        lDataIsValid = False
                     End Try
 
                     If lDataIsValid Then
@@ -475,6 +476,7 @@ Partial Public Class Cls_Batiment
                             lDataIsValid = False
                         End If
                     Catch ex As Exception
+                        lDataIsValid = False
                     End Try
 
                     If lDataIsValid Then
@@ -833,11 +835,11 @@ Partial Public Class Cls_Batiment
         End If
 
         ' With architect dimensions, the end frames move inward by the gable thickness plus half
-        ' the flange width of column 0 of frame 0. For example, with EpPignon = 0.2 and Bf = 0.3
-        ' the ends sit at 0.35 and Longueur - 0.35.
+        ' the flange width of column 0 of that end frame. For example, with EpPignon = 0.2 and
+        ' Bf = 0.3 the ends sit at 0.35 and Longueur - 0.35.
         If lDataIsValid AndAlso TypeDeDimensions = enu_TypeOfDimensions.Architect Then
             Portiques(0).Position = EpPignon + (Portiques(0).Poteaux(0).Section.Bf / 2)
-            Portiques(nbPortiques - 1).Position = Longueur - EpPignon - (Portiques(0).Poteaux(0).Section.Bf / 2)
+            Portiques(nbPortiques - 1).Position = Longueur - EpPignon - (Portiques(nbPortiques - 1).Poteaux(0).Section.Bf / 2)
         End If
 
         If lDataIsValid AndAlso (Not lBatch) Then
