@@ -292,9 +292,13 @@ Partial Public Class Cls_Batiment
                 Portiques(iPortique).lCalculated = False
                 Portiques(iPortique).lVerified = False
             End If
-            ' IsModified takes the last value assigned to any frame, so assigning False to one
-            ' frame clears it for the whole building.
-            IsModified = value
+            ' Assigning False to one frame clears IsModified only when no frame is still flagged
+            ' as modified.
+            If value Then
+                IsModified = True
+            Else
+                IsModified = Portiques.Exists(Function(p) p.lModified)
+            End If
         End Set
     End Property
 
@@ -875,14 +879,14 @@ Partial Public Class Cls_Batiment
             ' Frames are evenly spaced: 50.2 over 6 frames gives bays of 10.04.
             GPos = Longueur / (nbPortiques - 1) * iPortique
             ' In Architect dimensions the end frames are moved inside the gable walls by the wall
-            ' thickness plus half the column depth, e.g. 0.2 + 0.4 / 2 = 0.4 from each end. Inner
-            ' frames stay evenly spaced.
+            ' thickness plus half the column flange width, e.g. 0.2 + 0.3 / 2 = 0.35 from each end.
+            ' Inner frames stay evenly spaced.
             If TypeDeDimensions = enu_TypeOfDimensions.Architect Then
                 Select Case iPortique
                     Case 0
-                        GPos = EpPignon + Portiques(iPortique).Poteaux(0).Section.H / 2
+                        GPos = EpPignon + Portiques(iPortique).Poteaux(0).Section.Bf / 2
                     Case nbPortiques - 1
-                        GPos = Longueur - EpPignon - Portiques(iPortique).Poteaux(0).Section.H / 2
+                        GPos = Longueur - EpPignon - Portiques(iPortique).Poteaux(0).Section.Bf / 2
                 End Select
             End If
             Portiques(iPortique).Position = GPos
