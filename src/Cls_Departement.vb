@@ -97,7 +97,9 @@ Public Class Cls_Departement
     End Property
 
     Public Sub AfficheId(ByVal MyGr As Graphics, ByVal MyParAff As struc_Affichage, ByVal MyFont As Font, ByVal MyColor As Color)
-        AddTexte(MyGr, New SolidBrush(MyColor), Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+        Using TextBrush As New SolidBrush(MyColor)
+            AddTexte(MyGr, TextBrush, Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+        End Using
     End Sub
 
     Public Sub Draw(ByVal MyGr As Graphics, ByVal MyParAff As struc_Affichage, ByVal MyPen As Pen, ByVal lId As Boolean)
@@ -110,7 +112,9 @@ Public Class Cls_Departement
 
         If lId Then
             Dim MyFont As New Font("Arial", 8)
-            AddTexte(MyGr, New SolidBrush(MyPen.Color), Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            Using TextBrush As New SolidBrush(MyPen.Color)
+                AddTexte(MyGr, TextBrush, Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            End Using
             MyFont.Dispose()
         End If
 
@@ -134,7 +138,9 @@ Public Class Cls_Departement
 
         If lId Then
             Dim MyFont As New Font("Arial", 8)
-            AddTexte(MyGr, New SolidBrush(Color.White), Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            Using TextBrush As New SolidBrush(Color.White)
+                AddTexte(MyGr, TextBrush, Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            End Using
             MyFont.Dispose()
         End If
 
@@ -150,7 +156,9 @@ Public Class Cls_Departement
                     If HomogeneVent Then
                         DrawContourZone(MyGr, MyParAff, Contour, MyColor, lClick, lSelect)
                     Else 'INHOMOGENE
-                        Draw(MyGr, MyParAff, New Pen(Color.Black, 1), lId)
+                        Using ContourPen As New Pen(Color.Black, 1)
+                            Draw(MyGr, MyParAff, ContourPen, lId)
+                        End Using
                     End If
                 Else
                     ' Every sub-zone label must be a key of DicColor, or Item throws.
@@ -163,7 +171,9 @@ Public Class Cls_Departement
                     If HomogeneNeige Then
                         DrawContourZone(MyGr, MyParAff, Contour, MyColor, lClick, lSelect)
                     Else
-                        Draw(MyGr, MyParAff, New Pen(Color.Black, 1), lId)
+                        Using ContourPen As New Pen(Color.Black, 1)
+                            Draw(MyGr, MyParAff, ContourPen, lId)
+                        End Using
                     End If
                 Else
                     For i As Integer = 0 To ZonesNeige.NbZones - 1
@@ -175,7 +185,9 @@ Public Class Cls_Departement
                     If HomogenePS92 Then
                         DrawContourZone(MyGr, MyParAff, Contour, MyColor, lClick, lSelect)
                     Else
-                        Draw(MyGr, MyParAff, New Pen(Color.Black, 1), lId)
+                        Using ContourPen As New Pen(Color.Black, 1)
+                            Draw(MyGr, MyParAff, ContourPen, lId)
+                        End Using
                     End If
                 Else
                     For i As Integer = 0 To ZonesPS92.NbZones - 1
@@ -189,7 +201,9 @@ Public Class Cls_Departement
         ' Par défaut, la couleuer est blanche
         If lId Then
             Dim MyFont As New Font("Arial", 8)
-            AddTexte(MyGr, New SolidBrush(Color.White), Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            Using TextBrush As New SolidBrush(Color.White)
+                AddTexte(MyGr, TextBrush, Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            End Using
             MyFont.Dispose()
         End If
     End Sub
@@ -218,7 +232,9 @@ Public Class Cls_Departement
 
         If lSelect Then
             ' The selection outline is drawn after the fill so it stays on top.
-            ContourZone(MyGr, New Pen(Color.Orange, 2), X, Y, Nb, MyParAff)
+            Using SelectPen As New Pen(Color.Orange, 2)
+                ContourZone(MyGr, SelectPen, X, Y, Nb, MyParAff)
+            End Using
         End If
 
     End Sub
@@ -241,7 +257,9 @@ Public Class Cls_Departement
 
         If lId Then
             Dim MyFont As New Font("Arial", 8)
-            AddTexte(MyGr, New SolidBrush(Color.White), Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            Using TextBrush As New SolidBrush(Color.White)
+                AddTexte(MyGr, TextBrush, Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            End Using
             MyFont.Dispose()
         End If
 
@@ -266,7 +284,9 @@ Public Class Cls_Departement
 
         If lId Then
             Dim MyFont As New Font("Arial", 8)
-            AddTexte(MyGr, New SolidBrush(Color.White), Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            Using TextBrush As New SolidBrush(Color.White)
+                AddTexte(MyGr, TextBrush, Id, MyFont, Barycentre.X, Barycentre.Y, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            End Using
             MyFont.Dispose()
         End If
 
