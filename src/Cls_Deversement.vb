@@ -131,8 +131,8 @@ Public Class Cls_Deversement
     End Sub
 
     ''' <summary>
-    ''' Overload for a member without a haunch. Unlike the overload above, when lambdarLT does not
-    ''' exceed lambdarLT0 it leaves khiLT, khiLTmod and MbRd at their previous values.
+    ''' Overload for a member without a haunch. Like the overload above, when lambdarLT does not
+    ''' exceed lambdarLT0 it sets khiLT and khiLTmod to 1, so MbRd equals MRk / GammaM1.
     ''' </summary>
     Public Sub Calculer(ByVal MySection As cls_Section,
                         ByVal MylambdarLT As Double,
@@ -188,9 +188,12 @@ Public Class Cls_Deversement
                     .khiLTmod = .khiLT
                 End If
 
-                .MbRd = .khiLTmod * MRk / MyParameters.GammaM1
-
+            Else
+                .khiLT = 1.0
+                .khiLTmod = 1.0
             End If
+
+            .MbRd = .khiLTmod * MRk / MyParameters.GammaM1
 
         End With
 
