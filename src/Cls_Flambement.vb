@@ -344,7 +344,7 @@ Public Class Cls_FlambementEnPlan
 
             SumMomentPos /= SumLong
 
-            ' Both column stiffnesses below use the length of this left column.
+            ' Each column stiffness below uses the length of its own column.
             Lpout = MyPortique.Poteaux(iTravee).PhysicalLength
 
             ' An inner column also belongs to the neighbouring bay, so only half its Iyy counts
@@ -362,8 +362,8 @@ Public Class Cls_FlambementEnPlan
             Else
                 IyPot2 = MyPortique.Poteaux(iTravee + 1).Section.Iyy / 2
             End If
-            k2 = 2.0726169242287651E+12 * IyPot2 / Lpout ^ 2
-            kPot2 = IyPot2 / Lpout
+            k2 = 2.0726169242287651E+12 * IyPot2 / MyPortique.Poteaux(iTravee + 1).PhysicalLength ^ 2
+            kPot2 = IyPot2 / MyPortique.Poteaux(iTravee + 1).PhysicalLength
 
             Iy = MyPortique.Poutres(2 * iTravee).Section.Iyy
             ' kb_1 divides by the whole rafter length of the bay, not by the length of one rafter.
@@ -861,9 +861,8 @@ Public Class Cls_FlambementHorsPlan
 
         If MySection.TypeOfProfile = enu_TypeOfProfile.Rolled Then
 
-            ' This overload switches grade at 355000000, while the haunch overload switches at
-            ' 420000000.
-            If IsSmallerOrEqual(MySection.LimiteFy, 355000000.0#) Then
+            ' This overload switches grade at 420000000, as the haunch overload does.
+            If IsSmallerOrEqual(MySection.LimiteFy, 420000000.0#) Then
 
                 If IsGreater(MySection.H / MySection.Bf, 1.2) Then
                     If IsSmallerOrEqual(MySection.Tf, 40.0#) Then
