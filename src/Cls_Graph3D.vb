@@ -313,7 +313,14 @@ Public Class Cls_Graph3D
         If Blocs.Count > 1 Then
             Blocs(1).Extrema2D(xMin, yMin, xMax, yMax)
             For i = 2 To Blocs.Count - 1
+                Xmi = xMin : Ymi = yMin : XMa = xMax : YMa = yMax
                 Blocs(i).Extrema2D(Xmi, Ymi, XMa, YMa)
+                For Each MyTexte As strTexte3D In Blocs(i).Texte
+                    Xmi = Min(Xmi, MyTexte.RefPt2D.X)
+                    Ymi = Min(Ymi, MyTexte.RefPt2D.Y)
+                    XMa = Max(XMa, MyTexte.RefPt2D.X)
+                    YMa = Max(YMa, MyTexte.RefPt2D.Y)
+                Next
                 xMin = Min(xMin, Xmi)
                 yMin = Min(yMin, Ymi)
                 xMax = Max(xMax, XMa)
@@ -367,6 +374,7 @@ Public Class Cls_Graph3D
     Const DECREMENTWHEEL As Double = 0.95
     Dim MyFont As New Drawing.Font("Arial", 8)
     Dim xMin As Double, yMin As Double, xMax As Double, yMax As Double
+    Dim xMaxSansTexte As Double
     Public Sub Dessine(MyGr As Graphics, sWI As Integer, sHI As Integer, Optional XLeft As Single = 0, Optional YTop As Single = 0)
         ' While rotating, the fit is frozen (see ParametresAffichage) so the scale does not
         ' jump during a drag.
@@ -376,6 +384,7 @@ Public Class Cls_Graph3D
         If lProjection Then
             Projection3DObjet()
             Extrema2D(xMin, yMin, xMax, yMax)
+            xMaxSansTexte = xMax
             lProjection = False
         End If
         If lAffichage Then
@@ -389,6 +398,8 @@ Public Class Cls_Graph3D
         MyParAff.uOri = MyParAff.uOri + XLeft
         MyParAff.vOri = MyParAff.vOri + YTop
         AfficheProjection2D(MyGr)
+        MyParAff.uOri = MyParAff.uOri - XLeft
+        MyParAff.vOri = MyParAff.vOri - YTop
         'Affichage des bords du batiment
         Dim xP10 As Double = XProj3D(Mod_Declarations.MyBatiment.Largeur / 2.0#, -Mod_Declarations.MyBatiment.Longueur / 2.0#, 0.0#)
         Dim yP10 As Double = YProj3D(Mod_Declarations.MyBatiment.Largeur / 2.0#, -Mod_Declarations.MyBatiment.Longueur / 2.0#, 0.0#)
@@ -406,6 +417,7 @@ Public Class Cls_Graph3D
     Private Sub MAJParametresFromTexte(MyGr As Graphics, sWI As Integer, sHI As Integer)
         'Actualise les limites de l'affichage 2D, prend en compte les chaines de caractères a afficher
         Dim LargeurChaine As Double
+        xMax = xMaxSansTexte
         For iBloc As Integer = 0 To Blocs.Count - 1
             For i As Integer = 0 To Blocs(iBloc).Texte.Count - 1
                 ' Pixel width divided by CRed gives the label width in metres, so xMax reaches
@@ -460,6 +472,7 @@ Public Class Cls_Graph3D
             End If
         Next iOBJ
         MyBrush.Dispose()
+        MyPen.Dispose()
     End Sub
 
     Public Function xEcran(xReel As Double) As Single
