@@ -95,9 +95,9 @@ Public Class Cls_InteractionMN
                     .epsilony = Math.Abs(maxMEd) / MRk * NRk / maxNEd
                 End If
                 .Cmy = Cmy0 + (1 - Cmy0) * Math.Sqrt(.epsilony) * .aLT / (1 + Math.Sqrt(.epsilony) * .aLT)
-                .CmyLT = CmyLT0 + (1 - CmyLT0) * Math.Sqrt(.epsilony) * .aLT / (1 + Math.Sqrt(.epsilony) * .aLT)
+                .CmyLT = Cmy0LT + (1 - Cmy0LT) * Math.Sqrt(.epsilony) * .aLT / (1 + Math.Sqrt(.epsilony) * .aLT)
                 ' CmLT is floored at 1.
-                .CmLT = Math.Max(.CmyLT ^ 2 * .aLT / Math.Sqrt((1 - maxNEd / FlambementHorsPlan.Ncrz) * (1 - maxNEd / .NcrT)), 1)
+                .CmLT = Math.Max(.CmyLT ^ 2 * .aLT / Math.Sqrt((1 - maxNEd / FlambementHorsPlan.Ncrz) * (1 - maxNEd / NcrT)), 1)
             End If
             ' Cyy is floored at Wely/Wply.
             .Cyy = Math.Max(1 + (.wy - 1) * ((2 - 1.6 * .Cmy ^ 2 * .lambdarmax / .wy - 1.6 * .Cmy ^ 2 * .lambdarmax ^ 2 / .wy) * .npl), MySection.Wely() / MySection.Wply())
