@@ -309,7 +309,7 @@ Partial Public Class Cls_Portique
                     'FORCES PONCTUELLES
                     For iCharge = 0 To Poutres(2 * iTrav + 1).ChargesConcentrees.Count - 1
                         If Poutres(2 * iTrav + 1).ChargesConcentrees(iCharge).iCasDeCharges = iCas Then
-                            If Poutres(2 * iTrav + 1).ChargesConcentrees(iCharge).Repere = Enu_Reperes.Projete Then
+                            If Poutres(2 * iTrav + 1).ChargesConcentrees(iCharge).Repere = Enu_Reperes.Local Then
                                 ' The right rafter is rotated by the negated Angle, otherwise the
                                 ' same formula as the left rafter.
                                 Fv = Math.Abs(Poutres(2 * iTrav + 1).ChargesConcentrees(iCharge).Fv * Math.Cos(-Poutres(2 * iTrav + 1).Angle) + Poutres(2 * iTrav + 1).ChargesConcentrees(iCharge).Fh * Math.Sin(-Poutres(2 * iTrav + 1).Angle))
