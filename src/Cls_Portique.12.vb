@@ -55,7 +55,7 @@ Partial Public Class Cls_Portique
             'La Hauteur du faitage doit prendre en compte l'inclinaison de la médiane (Ok)
             If IsGreater(Poteaux(i + 1).Section.H / 2 - Poteaux(i).Section.H / 2, (1 - 2 * pFaitage(i)) * (yPoteau(i + 1, MyTypeDeDimensions, MyEpLongpan, MyLargeur) - yPoteau(i, MyTypeDeDimensions, MyEpLongpan, MyLargeur))) Then
                 'Calcule de la pente de la medianne
-                MypenteIntroduite = Atan((HFaitage(i) - MyHPoteaux) / ((1 - pFaitage(i)) * (yPoteau(i + 1, MyTypeDeDimensions, MyEpLongpan, MyLargeur) - yPoteau(i, MyTypeDeDimensions, MyEpLongpan, MyLargeur)) + Poteaux(i + 1).Section.H / 2))
+                MypenteIntroduite = Atan((HFaitage(i) - MyHPoteaux) / ((1 - pFaitage(i)) * (yPoteau(i + 1, MyTypeDeDimensions, MyEpLongpan, MyLargeur) - yPoteau(i, MyTypeDeDimensions, MyEpLongpan, MyLargeur)) - Poteaux(i + 1).Section.H / 2))
                 'Calcul de la coordonnée du point A' (sur le bord supérieur de la médiane)
                 MysIntersection = MyHFaitage - Poutres(2 * i + 1).Section.H / Cos(MypenteIntroduite) / 2
                 'h est la hauteur de la section de la poutre
@@ -252,6 +252,7 @@ Partial Public Class Cls_Portique
                 If Jarrets(2 * i + 1).lJarret Then
                     'Appel de la méthode pour determiner l'angle du Jarret
                     Poutres(2 * i + 1).AngleJarret = -Atan((.Noeud(1).Y + Poteaux(i + 1).Section.H / 2 * Tan(-Poutres(2 * i + 1).Angle) + Jarrets(2 * i + 1).Lh * Sin(-Poutres(2 * i + 1).Angle) - (MyHPoteaux - Jarrets(2 * i + 1).Dh / 2)) / (Jarrets(2 * i + 1).Lh * Cos(-Poutres(2 * i + 1).Angle)))
+                    MyR = (.Noeud(1).Y - (MyHPoteaux - Jarrets(2 * i + 1).Dh / 2 - Poteaux(i + 1).Section.H / 2 * Tan(-Poutres(2 * i + 1).AngleJarret))) * Sin(-Poutres(2 * i + 1).Angle)
                 Else
                     MyR = 0
                 End If
