@@ -164,6 +164,7 @@ Partial Public Class Cls_Portique
                     ' one floor beam NoeudG equals NoeudD, so the same end is written again after
                     ' the next block, together with its Cr key node.
                     PoutresPlancher(i - NoeudD).NoeudsClefModal(NoeudD) = ModeleModal.nbNodes
+                    PoutresPlancher(i - NoeudD).NoeudsClefCr(NoeudD) = ModeleEF_AlphaCr.nbNodes
 
                     For k = NoeudDebPoteauEF To .nbNodes - 1
                         'Long / Nb elements FE * Angle de la poutre
@@ -310,12 +311,12 @@ Partial Public Class Cls_Portique
                     End If
                 ElseIf i > 0 Then
                     If Jarrets(2 * i - 1).lJarret Then
-                        ' Inner columns keep the higher of the two axis heights in Y5, so Y5 is at
-                        ' least Y1.
-                        Y5 = Math.Max(Y1, MyHPoteaux - (Jarrets(2 * i - 1).Dh / 2) - (Poteaux(i).Section.H / 2) * Math.Tan(-Poutres(2 * i - 1).AngleJarret))
+                        ' Inner columns keep the axis height of the left rafter in Y5, while Y1
+                        ' holds the right one.
+                        Y5 = MyHPoteaux - (Jarrets(2 * i - 1).Dh / 2) - (Poteaux(i).Section.H / 2) * Math.Tan(-Poutres(2 * i - 1).AngleJarret)
                     Else
-                        Y5 = Math.Max(Y1, MyHPoteaux - (Poutres(2 * i - 1).Section.H / Math.Cos(-Poutres(2 * i - 1).Angle) / 2) _
-                                - (Poteaux(i).Section.H / 2) * Math.Tan(-Poutres(2 * i - 1).Angle))
+                        Y5 = MyHPoteaux - (Poutres(2 * i - 1).Section.H / Math.Cos(-Poutres(2 * i - 1).Angle) / 2) _
+                                - (Poteaux(i).Section.H / 2) * Math.Tan(-Poutres(2 * i - 1).Angle)
                     End If
                 End If
 
@@ -330,9 +331,9 @@ Partial Public Class Cls_Portique
                     Y4 = Y5
                     NoeudD = 1
                 Else
-                    ' For an inner column Y5 was taken as Max(Y1, ...), so Y5 is never below Y1.
-                    ' The Else branch therefore runs only when both rafter axes meet the column at
-                    ' the same height. Y is the higher axis level and Y4 the lower one. NoeudG
+                    ' For an inner column Y5 and Y1 may come in either order. The Else branch
+                    ' runs when the right rafter axis is at least as high as the left one. Y is
+                    ' the higher axis level and Y4 the lower one. NoeudG
                     ' marks the rafter end that gets Y, and NoeudD the end that gets Y4.
                     If Y1 < Y5 Then
                         Y = Y5
@@ -1446,19 +1447,22 @@ Partial Public Class Cls_Portique
                 Else
                     X3 = Poteaux(d + 1).Noeud(1).X - Poteaux(d + 1).Section.H / 2
                     ' Without a haunch the rafter ends on the column face at its axis height. The
-                    ' segment continues from the ridge node, with the start flag False.
+                    ' segment continues from the last node laid, at X5, Y5, with the start flag False.
                     Y3 = MyHPoteaux - Poutres(2 * d + 1).Section.H / Math.Cos(-Poutres(2 * d + 1).Angle) / 2
                     'Renumerotation si bibliothèque Modelite
                     'non utilisée pour ce projet
                     .VentileNode(Poutres(2 * d + 1).Longueur, _
                                 nbNodesFE(enu_Elements.Arbaletriers, MyParameters.nbElements), False, True, _
-                                Poutres(2 * d + 1).Noeud(0).X, Poutres(2 * d + 1).Noeud(0).Y, X3, Y3)
+                                X5, Y5, X3, Y3)
                     ModeleEF_AlphaCr.VentileNode(Poutres(2 * d + 1).Longueur, _
                                 FE.nbNodesAlphaCr(1), False, True, _
-                                Poutres(2 * d + 1).Noeud(0).X, Poutres(2 * d + 1).Noeud(0).Y, X3, Y3)
+                                X5, Y5, X3, Y3)
                     ModeleModal.VentileNode(Poutres(2 * d + 1).Longueur, _
                                 FE.nbNodesModal(1), False, True, _
-                                Poutres(2 * d + 1).Noeud(0).X, Poutres(2 * d + 1).Noeud(0).Y, X3, Y3)
+                                X5, Y5, X3, Y3)
+                    Poutres(2 * d + 1).ModeleEF.VentileNode(Poutres(2 * d + 1).Longueur, _
+                                FE.nbNodesLocal(1), False, True, _
+                                X5, Y5, X3, Y3)
                     ' The loop runs to .nbNodes inclusive. AddElement adds no node, so on the last
                     ' pass k equals .nbNodes and the pass builds the link from the column-face
                     ' node to the rafter key node in column d+1.
@@ -1468,7 +1472,7 @@ Partial Public Class Cls_Portique
                         Else
                             .AddElement(k, k + 1, Poutres(2 * d + 1).Section.A, Poutres(2 * d + 1).Section.Iyy, _
                                         nbTroncons(enu_Elements.Arbaletriers, False, Poutres(2 * d + 1).Longueur, _
-                                                   Distance2points(Poutres(2 * d + 1).Noeud(0).X, Poutres(2 * d + 1).Noeud(0).Y, X3, Y3) / nbNodesFE(enu_Elements.Arbaletriers, MyParameters.nbElements)))
+                                                   Distance2points(X5, Y5, X3, Y3) / nbNodesFE(enu_Elements.Arbaletriers, MyParameters.nbElements)))
                         End If
                         If k < .nbNodes Then
                             Poutres(2 * d + 1).ElementsEF.Add(.nbElem)
@@ -1485,7 +1489,7 @@ Partial Public Class Cls_Portique
                             'non utilisée pour ce projet
                             ModeleEF_AlphaCr.AddElement(k, k + 1, Poutres(2 * d + 1).Section.A, Poutres(2 * d + 1).Section.Iyy, _
                                         nbTroncons(enu_Elements.Arbaletriers, False, Poutres(2 * d + 1).Longueur, _
-                                                   Distance2points(Poutres(2 * d + 1).Noeud(0).X, Poutres(2 * d + 1).Noeud(0).Y, X3, Y3) / FE.nbNodesAlphaCr(1)))
+                                                   Distance2points(X5, Y5, X3, Y3) / FE.nbNodesAlphaCr(1)))
                         End If
                         Poutres(2 * d + 1).ElementsEFAlphaCrAll.Add(ModeleEF_AlphaCr.nbElem)
                     Next k
@@ -1499,7 +1503,7 @@ Partial Public Class Cls_Portique
                             'non utilisée pour ce projet
                             ModeleModal.AddElement(k, k + 1, Poutres(2 * d + 1).Section.A, Poutres(2 * d + 1).Section.Iyy, _
                                         nbTroncons(enu_Elements.Arbaletriers, False, Poutres(2 * d + 1).Longueur, _
-                                                   Distance2points(Poutres(2 * d + 1).Noeud(0).X, Poutres(2 * d + 1).Noeud(0).Y, X3, Y3) / FE.nbNodesModal(1)))
+                                                   Distance2points(X5, Y5, X3, Y3) / FE.nbNodesModal(1)))
                         End If
                         Poutres(2 * d + 1).ElementsModalAll.Add(ModeleModal.nbElem)
                     Next k
