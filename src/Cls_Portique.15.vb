@@ -135,7 +135,7 @@ Partial Public Class Cls_Portique
 						Dim strTemp As String
 						strTemp = .TextErreur.Substring(0, .TextErreur.LastIndexOf(" "))
 						MsgBox(strMessageErreur(4) + " - " + strMessageErreur(6) + " " + _
-							   CStr(strTemp.LastIndexOf(" ")) + " " + strMessageErreur(7))
+							   strTemp.Substring(strTemp.LastIndexOf(" ") + 1) + " " + strMessageErreur(7))
 					Case 1026
 						MsgBox(strMessageErreur(8))
 					Case 1040
