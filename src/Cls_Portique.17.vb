@@ -276,7 +276,7 @@ Partial Public Class Cls_Portique
                                                 mrep.x1 = ((Poutres.Item(k).ChargesRepartiesELU.Item(m).x1 * Cos(Poutres.Item(k).Angle) / Cos(ModeleModal.AngleBarre(NumOrdreElement))) - (Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1)))) / (Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2)) - Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1)))
 
                                                 If (Poutres.Item(k).ChargesRepartiesELU.Item(m).Repere <> Enu_Reperes.Globale) Then
-                                                    mrep.m1 = Poutres.Item(k).ChargesRepartiesELU.Item(m).qv1 * Cos(Poutres.Item(k).Angle) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qh1 * Sin(-Poutres.Item(k).Angle)
+                                                    mrep.m1 = Poutres.Item(k).ChargesRepartiesELU.Item(m).qv1 * Cos(Poutres.Item(k).Angle) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qh1 * Sin(Poutres.Item(k).Angle)
                                                 Else
                                                     mrep.m1 = Poutres.Item(k).ChargesRepartiesELU.Item(m).qv1
                                                 End If
@@ -295,7 +295,7 @@ Partial Public Class Cls_Portique
                                                 c = (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 - ((Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2)) * Cos(ModeleModal.AngleBarre(NumOrdreElement))) / Cos(Poutres.Item(k).Angle))) / (Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 - Poutres.Item(k).ChargesRepartiesELU.Item(m).x1)
 
                                                 If (Poutres.Item(k).ChargesRepartiesELU.Item(m).Repere <> Enu_Reperes.Globale) Then
-                                                    mrep.m2 = (c * (Poutres.Item(k).ChargesRepartiesELU.Item(m).qv1 - Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2) * Cos(Poutres.Item(k).Angle) + (c * (Poutres.Item(k).ChargesRepartiesELU.Item(m).qh1 - Poutres.Item(k).ChargesRepartiesELU.Item(m).qh2) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qh2) * Sin(-Poutres.Item(k).Angle)
+                                                    mrep.m2 = (c * (Poutres.Item(k).ChargesRepartiesELU.Item(m).qv1 - Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2) * Cos(Poutres.Item(k).Angle) + (c * (Poutres.Item(k).ChargesRepartiesELU.Item(m).qh1 - Poutres.Item(k).ChargesRepartiesELU.Item(m).qh2) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qh2) * Sin(Poutres.Item(k).Angle)
                                                 Else
                                                     mrep.m2 = c * (Poutres.Item(k).ChargesRepartiesELU.Item(m).qv1 - Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2
                                                 End If
@@ -305,7 +305,7 @@ Partial Public Class Cls_Portique
                                                 mrep.x2 = ((Poutres.Item(k).ChargesRepartiesELU.Item(m).x2 * Cos(Poutres.Item(k).Angle) / Cos(ModeleModal.AngleBarre(NumOrdreElement))) - (Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1)))) / (Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2)) - Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1)))
 
                                                 If (Poutres.Item(k).ChargesRepartiesELU.Item(m).Repere <> Enu_Reperes.Globale) Then
-                                                    mrep.m2 = Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2 * Cos(Poutres.Item(k).Angle) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qh2 * Sin(-Poutres.Item(k).Angle)
+                                                    mrep.m2 = Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2 * Cos(Poutres.Item(k).Angle) + Poutres.Item(k).ChargesRepartiesELU.Item(m).qh2 * Sin(Poutres.Item(k).Angle)
                                                 Else
                                                     mrep.m2 = Poutres.Item(k).ChargesRepartiesELU.Item(m).qv2
                                                 End If
