@@ -445,9 +445,9 @@ SautAuChargeReparti:                Next
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh2 = Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh2
                                                     Case Enu_Reperes.Globale
-                                                        MaCrep.qh2 = Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh1 * Math.Cos(Poutres.Item(2 * j).Angle) + Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qv1 * Math.Sin(Poutres.Item(2 * j).Angle)
+                                                        MaCrep.qh2 = Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh2 * Math.Cos(Poutres.Item(2 * j).Angle) + Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qv2 * Math.Sin(Poutres.Item(2 * j).Angle)
                                                     Case Enu_Reperes.Projete
-                                                        MaCrep.qh2 = (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh1 * Math.Cos(Poutres.Item(2 * j).Angle) + Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qv1 * Math.Sin(Poutres.Item(2 * j).Angle)) * Math.Cos(Poutres.Item(2 * j).Angle)
+                                                        MaCrep.qh2 = (Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qh2 * Math.Cos(Poutres.Item(2 * j).Angle) + Poutres.Item(2 * j).ChargesRepartiesELU.Item(m).qv2 * Math.Sin(Poutres.Item(2 * j).Angle)) * Math.Cos(Poutres.Item(2 * j).Angle)
                                                 End Select
                                                 Select Case MaCrep.Repere
                                                     Case Enu_Reperes.Local
@@ -623,9 +623,9 @@ SautAuChargeReparti1:               Next
                                                     Case Enu_Reperes.Local
                                                         MaCrep.qh2 = Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh2
                                                     Case Enu_Reperes.Globale
-                                                        MaCrep.qh2 = Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh1 * Math.Cos(Poutres.Item(2 * j + 1).Angle) + Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qv1 * Math.Sin(Poutres.Item(2 * j + 1).Angle)
+                                                        MaCrep.qh2 = Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh2 * Math.Cos(Poutres.Item(2 * j + 1).Angle) + Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qv2 * Math.Sin(Poutres.Item(2 * j + 1).Angle)
                                                     Case Enu_Reperes.Projete
-                                                        MaCrep.qh2 = (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh1 * Math.Cos(Poutres.Item(2 * j + 1).Angle) + Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qv1 * Math.Sin(Poutres.Item(2 * j + 1).Angle)) * Math.Cos(Poutres.Item(2 * j + 1).Angle)
+                                                        MaCrep.qh2 = (Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qh2 * Math.Cos(Poutres.Item(2 * j + 1).Angle) + Poutres.Item(2 * j + 1).ChargesRepartiesELU.Item(m).qv2 * Math.Sin(Poutres.Item(2 * j + 1).Angle)) * Math.Cos(Poutres.Item(2 * j + 1).Angle)
                                                 End Select
                                                 'x_local = x_globale car angle = 0 (angle de l'ame = angle des semelles)
                                                 Select Case MaCrep.Repere
