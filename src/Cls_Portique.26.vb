@@ -213,7 +213,7 @@ ByRef lUnrecognizedProfile As Boolean, ByRef lUnrecognizedGrade As Boolean, ByRe
 
                             Dim lqualOK As Boolean = False
                             '   5/ RECHERCHE DU PREMIER COUPLE QUALITE REDUCTION EN VERIFIANT DES ROND DU CATALOGUE DES ACIERS
-                            If lDataIsValid AndAlso iFlag = 0 Then
+                            If lDataIsValid AndAlso (iFlag = 0 OrElse MySection.TypeOfProfile <> enu_TypeOfProfile.Rolled) Then
                                 '   TANT QUE LA NUANCE N EST PAS IDENTIFIEE.....................................................
                                 If MySteelStandardForVersionOlder112 = enu_NormeAcier.EN1993_1_1 Then
                                     For Each itemQUAL In NewSteelBase.Grades(MySection.AcierNew.Nuance).Qualites
