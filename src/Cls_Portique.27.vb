@@ -228,7 +228,7 @@ Partial Public Class Cls_Portique
                                     compare = Math.Atan((hApex - compare) / (y - x))
                                 Else
                                     x = Poteaux.Item(ipotelet + 1).Position - Poteaux.Item(ipotelet + 1).Section.H / 2.0#
-                                    y = Poteaux.Item(ipotelet + 1).Position - pFaitage(ipotelet) * (Poteaux.Item(ipotelet + 1).Position - Poteaux.Item(ipotelet).Position)
+                                    y = Poteaux.Item(ipotelet + 1).Position - (1 - pFaitage(ipotelet)) * (Poteaux.Item(ipotelet + 1).Position - Poteaux.Item(ipotelet).Position)
                                     compare = MyHPoteaux
                                     hApex = HFaitage(ipotelet)
                                     compare = -Math.Atan((hApex - compare) / (y - x))
@@ -289,7 +289,12 @@ Partial Public Class Cls_Portique
                                 ' Older files get a default apex haunch length of LHAUNCH times
                                 ' the bay width.
                                 JarretsFaitage(ipotelet).Lh = Mod_Declarations.Constants.LHAUNCH * (Poteaux.Item(ipotelet + 1).Position - Poteaux.Item(ipotelet).Position)
-                                JarretsFaitage(ipotelet).Dh = 2.0# * Poutres.Item(2 * ipotelet).Section.H / Math.Cos(compareApex)
+                                x = Poteaux(ipotelet).Position + Poteaux(ipotelet).Section.H / 2.0#
+                                y = Poteaux(ipotelet).Position + pFaitage(ipotelet) * (Poteaux(ipotelet + 1).Position - Poteaux(ipotelet).Position)
+                                compare = MyHPoteaux
+                                hApex = HFaitage(ipotelet)
+                                compareApex = Math.Atan((hApex - compare) / (y - x))
+                                JarretsFaitage(ipotelet).Dh = Mod_Declarations.Constants.DHAUNCH * Poutres.Item(2 * ipotelet).Section.H / Math.Cos(compareApex)
                             End If
                             If Not lDataIsValid Then Exit For
                         Next
