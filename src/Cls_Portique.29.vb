@@ -153,7 +153,7 @@ Partial Public Class Cls_Portique
                             ' Refuses the block when the new case's notation equals that of
                             ' another case in the range scanned here. The first match ends the
                             ' scan.
-                            For j As Integer = 0 To CasCharges.Count - 2
+                            For j As Integer = 0 To CasCharges.Count - 1
                                 ' The inserted case is skipped (j <> i) so it is not compared with
                                 ' itself.
                                 If (j <> i) AndAlso (CasCharges.Item(j).Notation = CasCharges.Item(i).Notation) Then
