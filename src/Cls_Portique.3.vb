@@ -1122,7 +1122,7 @@ Partial Public Class Cls_Portique
             End If
             ' Individual span widths appear only when there is more than one span. The end spans
             ' measure from 0 and to Largeur, not from the outer column axes.
-            If MyBuilding.nbTravees > 1 Then
+            If MyBuilding.nbTravees > 1 AndAlso FenetreActuelle <> Enu_FenetreActuelle.Geometrie Then
                 For iTrav = 0 To MyBuilding.nbTravees - 1
                     Select Case iTrav
                         Case 0
