@@ -242,6 +242,7 @@ Partial Public Class Cls_Portique
             If lDataIsValid Then NoteCalculPerso.lVerification_SLS = lValue = 1
 
         Catch ex As Exception
+            lDataIsValid = False
         Finally
             ' The dictionary is emptied on every exit path, including after an exception was
             ' caught.
