@@ -233,7 +233,7 @@ Partial Public Class Cls_Portique
                         ' Concentrated loads: NCC gives how many there are per case and bar, and
                         ' XF is the position of each. Forces and moments are converted from N to
                         ' kN.
-                        If ChargesEF_1erOrdre.CH_BARRES.FCX(nbCC, iCas, iBar) ^ 2 + ChargesEF_1erOrdre.CH_BARRES.FCY(nbCC, iCas, iBar) ^ 2 + ChargesEF_1erOrdre.CH_BARRES.FCZ(nbCC, iCas, iBar) ^ 2 ^ 2 > Mod_Declarations.Constants.ZERO Then
+                        If ChargesEF_1erOrdre.CH_BARRES.FCX(nbCC, iCas, iBar) ^ 2 + ChargesEF_1erOrdre.CH_BARRES.FCY(nbCC, iCas, iBar) ^ 2 + ChargesEF_1erOrdre.CH_BARRES.FCZ(nbCC, iCas, iBar) ^ 2 > Mod_Declarations.Constants.ZERO Then
                             If lNewBloc Then
                                 Lines.Add("CHA/BAR " & iBar & " CON LOC FX=" & Mod_Outils.RealPEP(ChargesEF_1erOrdre.CH_BARRES.FCX(nbCC, iCas, iBar) / 1000.0#) & " FY=" & Mod_Outils.RealPEP(ChargesEF_1erOrdre.CH_BARRES.FCY(nbCC, iCas, iBar) / 1000.0#) & " MZ=" & Mod_Outils.RealPEP(ChargesEF_1erOrdre.CH_BARRES.FCZ(nbCC, iCas, iBar) / 1000.0#) & " XF=" & Mod_Outils.RealPEP(ChargesEF_1erOrdre.CH_BARRES.XFC(nbCC, iCas, iBar)))
                                 lNewBloc = False
@@ -246,7 +246,7 @@ Partial Public Class Cls_Portique
                     For iCas = 1 To ChargesEF_1erOrdre.CH_BARRES.NCR(nbCC, iBar)
                         ' Trapezoidal loads give origin values (suffix O) and end values (suffix
                         ' E), each with its own position.
-                        If ChargesEF_1erOrdre.CH_BARRES.FRX1(nbCC, iCas, iBar) ^ 2 + ChargesEF_1erOrdre.CH_BARRES.FRX2(nbCC, iCas, iBar) ^ 2 + ChargesEF_1erOrdre.CH_BARRES.FRY1(nbCC, iCas, iBar) ^ 2 ^ 2 + ChargesEF_1erOrdre.CH_BARRES.FRY2(nbCC, iCas, iBar) ^ 2 ^ 2 > Mod_Declarations.Constants.ZERO Then
+                        If ChargesEF_1erOrdre.CH_BARRES.FRX1(nbCC, iCas, iBar) ^ 2 + ChargesEF_1erOrdre.CH_BARRES.FRX2(nbCC, iCas, iBar) ^ 2 + ChargesEF_1erOrdre.CH_BARRES.FRY1(nbCC, iCas, iBar) ^ 2 + ChargesEF_1erOrdre.CH_BARRES.FRY2(nbCC, iCas, iBar) ^ 2 > Mod_Declarations.Constants.ZERO Then
                             If lNewBloc Then
                                 Lines.Add("CHA/BAR " & iBar & " TRA LOC FXO=" & Mod_Outils.RealPEP(ChargesEF_1erOrdre.CH_BARRES.FRX1(nbCC, iCas, iBar) / 1000.0#) & " FYO=" & Mod_Outils.RealPEP(ChargesEF_1erOrdre.CH_BARRES.FRY1(nbCC, iCas, iBar) / 1000.0#) & " XFO=" & Mod_Outils.RealPEP(ChargesEF_1erOrdre.CH_BARRES.XFR1(nbCC, iCas, iBar)) & " FXE=" & Mod_Outils.RealPEP(ChargesEF_1erOrdre.CH_BARRES.FRX2(nbCC, iCas, iBar) / 1000.0#) & " FYE=" & Mod_Outils.RealPEP(ChargesEF_1erOrdre.CH_BARRES.FRY2(nbCC, iCas, iBar) / 1000.0#) & " XFE=" & Mod_Outils.RealPEP(ChargesEF_1erOrdre.CH_BARRES.XFR2(nbCC, iCas, iBar)))
                                 lNewBloc = False
