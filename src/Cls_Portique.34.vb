@@ -109,10 +109,12 @@ Partial Public Class Cls_Portique
                                     '' Point haut 
                                     If Math.Abs(dpoint1) > dr_PointBas Then
                                         Me.Poteaux(i).DeplacementEtages(Idr_PointBas).dr = New Cls_CritereELS(Math.Abs(dpoint1), iLoadCase)
+                                        dr_PointBas = Math.Abs(dpoint1)
                                     End If
                                 Else
                                     If Math.Abs(dpoint2) > dr_PointBas Then
                                         Me.Poteaux(i).DeplacementEtages(Idr_PointBas).dr = New Cls_CritereELS(Math.Abs(dpoint2), iLoadCase)
+                                        dr_PointBas = Math.Abs(dpoint2)
                                     End If
                                 End If
 
@@ -125,6 +127,7 @@ Partial Public Class Cls_Portique
                                 ' base.
                                 If Math.Abs(dpoint2 - dpoint1) > dr_ME Then
                                     Me.Poteaux(i).DeplacementEtages(Idr_ME).dr = New Cls_CritereELS(Math.Abs(dpoint2 - dpoint1), iLoadCase)
+                                    dr_ME = Math.Abs(dpoint2 - dpoint1)
                                 End If
                             End If
 
@@ -133,10 +136,12 @@ Partial Public Class Cls_Portique
                             If IsSmallerOrEqual(YPointHaut, YPointBas) Then
                                 If Math.Abs(dHaut - dpoint2) > dr_Haut Then
                                     Me.Poteaux(i).DeplacementEtages(Idr_Haut).dr = New Cls_CritereELS(Math.Abs(dHaut - dpoint2), iLoadCase)
+                                    dr_Haut = Math.Abs(dHaut - dpoint2)
                                 End If
                             Else
                                 If Math.Abs(dHaut - dpoint1) > dr_Haut Then
                                     Me.Poteaux(i).DeplacementEtages(Idr_Haut).dr = New Cls_CritereELS(Math.Abs(dHaut - dpoint1), iLoadCase)
+                                    dr_Haut = Math.Abs(dHaut - dpoint1)
                                 End If
 
                             End If
