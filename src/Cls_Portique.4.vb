@@ -247,7 +247,7 @@ Partial Public Class Cls_Portique
 
             If Poutres(2 * i).Section.H < Poutres(2 * i + 1).Section.H Then
                 'calcul de la pente non connue
-                AngleInterne = Atan((HFaitage(i) - MyBuilding.HPoteaux) / (-pFaitage(i) * (yPoteau(i + 1, MyBuilding) - yPoteau(i, MyBuilding)) + Poteaux(i + 1).Section.H / 2))
+                AngleInterne = Atan((HFaitage(i) - MyBuilding.HPoteaux) / (-(1 - pFaitage(i)) * (yPoteau(i + 1, MyBuilding) - yPoteau(i, MyBuilding)) + Poteaux(i + 1).Section.H / 2))
                 ' The left rafter is shallower than the right one here. The right rafter's slope
                 ' runs from the ridge down to the face of the right column, a negative run that
                 ' gives a negative angle, and it sets h23, the height of the right rafter's axis
@@ -490,7 +490,7 @@ Partial Public Class Cls_Portique
                     HSup = h13 - Poutres(2 * i).Section.H / Cos(AngleInterne)
                 Else
                     XGauche = yPoteau(i + 1, MyBuilding) - Poteaux(i + 1).Section.H / 2
-                    XDroit = yPoteau(i + 1, MyBuilding) - pFaitage(i) * (yPoteau(i + 1, MyBuilding) - yPoteau(i, MyBuilding))
+                    XDroit = yPoteau(i, MyBuilding) + pFaitage(i) * (yPoteau(i + 1, MyBuilding) - yPoteau(i, MyBuilding))
                     h10 = MyBuilding.HPoteaux
                     h13 = HFaitage(i)
                     AngleInterne = Atan((h13 - h10) / (XGauche - XDroit))
