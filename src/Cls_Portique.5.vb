@@ -246,7 +246,7 @@ Partial Public Class Cls_Portique
             HFaitageD = HFaitage(i)
 
             If Poutres(2 * i).Section.H < Poutres(2 * i + 1).Section.H Then
-                aFaitage = Math.Atan((HFaitage(i) - MyBuilding.HPoteaux) / (-pFaitage(i) * (yPoteau(i + 1, MyBuilding) - yPoteau(i, MyBuilding)) + Poteaux(i + 1).Section.H / 2))
+                aFaitage = Math.Atan((HFaitage(i) - MyBuilding.HPoteaux) / ((1 - pFaitage(i)) * (yPoteau(i + 1, MyBuilding) - yPoteau(i, MyBuilding)) - Poteaux(i + 1).Section.H / 2))
                 ' Mid-depth of the deeper right rafter at the ridge, measured vertically (depth /
                 ' cos / 2).
                 zAssTraverseD = HFaitageD - Poutres(2 * i + 1).Section.H / Math.Cos(aFaitage) / 2
@@ -285,7 +285,7 @@ Partial Public Class Cls_Portique
                     End If
                 Case enu_TypeAssemblage.Articule
                     If ConnectionActivee = Enu_AppuisEtAssemblages.Assemblage_TraverseGauche AndAlso i = iTraveeSelectionnee Then
-                        AddCirclePlein(MyGr, ColorAssemblageActive, Xpied - 3 * h / 8 * (1 - Math.Cos(aFaitage)), (HFaitageG + yRessortG) / 2 + 3 * h / 8 * (1 + Math.Sin(aFaitage)), 3 * h / 4, MyParAff, True, True)
+                        AddCirclePlein(MyGr, ColorAssemblageActive, Xpied, (HFaitageG + yRessortG) / 2 + 3 * h / 8, 3 * h / 4, MyParAff, True, True)
                     Else
                         AddCirclePlein(MyGr, ColorAssemblageInactive, Xpied, (HFaitageG + yRessortG) / 2 + 3 * h / 8, 3 * h / 4, MyParAff, True, True)
                     End If
@@ -319,7 +319,7 @@ Partial Public Class Cls_Portique
 
             'Test des hauteurs pour déterminer l'angle et la hauteur des traverses
             If Poutres(2 * i).Section.H < Poutres(2 * i + 1).Section.H Then
-                aFaitage = Math.Atan((HFaitage(i) - MyBuilding.HPoteaux) / (-pFaitage(i) * (yPoteau(i + 1, MyBuilding) - yPoteau(i, MyBuilding)) + Poteaux(i + 1).Section.H / 2))
+                aFaitage = Math.Atan((HFaitage(i) - MyBuilding.HPoteaux) / (-(1 - pFaitage(i)) * (yPoteau(i + 1, MyBuilding) - yPoteau(i, MyBuilding)) + Poteaux(i + 1).Section.H / 2))
                 ' Depth is taken from the deeper right rafter. In the other branch the left rafter
                 ' is at least as deep.
                 zAssTraverseD = HFaitageD - Poutres(2 * i + 1).Section.H / Math.Cos(aFaitage)
