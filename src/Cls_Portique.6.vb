@@ -428,9 +428,9 @@ Partial Public Class Cls_Portique
 
             'Draw deformee
             Mod_OutilsGraphiques.AddLigne(MyGr, MyPen, _
-                                          CType(MyModele(MyModele.ConnecElem(j, 1)) - ULx / sngMax * AffCoef, Single), _
+                                          CType(MyModele.xNode(MyModele.ConnecElem(j, 1)) - ULx / sngMax * AffCoef, Single), _
                                           CType(MyModele.yNode(MyModele.ConnecElem(j, 1)) - Vsx / sngMax * AffCoef, Single), _
-                                          CType(MyModele(MyModele.ConnecElem(j, 2)) - UL / sngMax * AffCoef, Single), _
+                                          CType(MyModele.xNode(MyModele.ConnecElem(j, 2)) - UL / sngMax * AffCoef, Single), _
                                           CType(MyModele.yNode(MyModele.ConnecElem(j, 2)) - Vs / sngMax * AffCoef, Single), _
                                           MyParAff)
 
