@@ -67,7 +67,7 @@ Partial Public Class Cls_Portique
                         If i < NbSpan AndAlso ElementEnTravee(i) = enu_ElementEnTravee.PoutrePlancher Then
                             Dim YPotelet As Double
                             Dim YPoutre As Double
-                            YPotelet = .yNode(.ConnecElem(Poteaux(i).ElementsEF(0), 0))
+                            YPotelet = .yNode(.ConnecElem(Poteaux(i).ElementsEF(0), 1))
                             ' YPoutre is the height from YPotelet up to the second node of the
                             ' second FE element. The label goes at the midpoint of the longer of
                             ' 0..YPotelet and YPotelet..that node. For example, YPotelet = 3 and a
