@@ -191,7 +191,7 @@ Partial Public Class Cls_Portique
                     ' slope, from the ridge to the left face of the right column. Its run is
                     ' negative, so a normal pitch gives a negative angle; Cos below is unaffected
                     ' by the sign.
-                    sAngle = Atan((HFaitage(j1) - MyBuilding.HPoteaux) / (-pFaitage(j1) * (yPoteau(j1 + 1, MyBuilding) - yPoteau(j1, MyBuilding)) + Poteaux(j1 + 1).Section.H / 2))
+                    sAngle = Atan((HFaitage(j1) - MyBuilding.HPoteaux) / (-(1 - pFaitage(j1)) * (yPoteau(j1 + 1, MyBuilding) - yPoteau(j1, MyBuilding)) + Poteaux(j1 + 1).Section.H / 2))
                     ' Drops the ridge point by half the right rafter's depth measured vertically
                     ' (depth / cos), giving yInter on that rafter's axis at the ridge. Example: a
                     ' 0.6 deep rafter at 10° puts yInter 0.6 / 0.985 / 2 ≈ 0.305 below yP2.
@@ -779,6 +779,13 @@ Partial Public Class Cls_Portique
             AddTexte(MyGr, SoildBrushAzeX, "x", MyFontBold, 0, sWI / MyParAff.CRed / 10, 0, MyParAff,
                          HorizontalAlignment.Left, VerticalAlignement.Bottom)
         End If
+        PenSoildBlackThin.Dispose()
+        MyPenBrushAxeX.Dispose()
+        SoildBrushAzeX.Dispose()
+        MyPenBrushAxeY.Dispose()
+        SolidBrushAxeY.Dispose()
+        RectGradientPB.Dispose()
+        RectGradientPTZ.Dispose()
     End Sub
 
 #End Region
