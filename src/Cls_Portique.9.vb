@@ -268,7 +268,7 @@ Partial Public Class Cls_Portique
                                 End If
                             End If
                         ' This branch covers projected loads and any frame not listed above. Their
-                        ' horizontal component is drawn at π rather than π/2, and the length
+                        ' horizontal component is drawn at π/2, and the length
                         ' passed is the horizontal span of the member.
                         Case Else
                             If qvMax > 0 Then
@@ -280,7 +280,7 @@ Partial Public Class Cls_Portique
                             If qhMax > 0 Then
                                 If Math.Abs(Element.ChargesReparties(DisLoadCount).qh1) > 0 OrElse Math.Abs(Element.ChargesReparties(DisLoadCount).qh2) > 0 Then
                                     DrawDistributedLoads = True
-                                    AddDistributedLoad(MyGr, MySolidBrush, MyCurrentPenLoad, MyParAff, 0.30000000000000004 * dTextHeight, GetStringWithUnit(Math.Abs(Element.ChargesReparties(DisLoadCount).qh1), enu_TypeVariable.ChargeLineique, False), ConLoadPoint.X, ConLoadPoint.Y, Element.ChargesReparties(DisLoadCount).qh1 / qhMax * Fmax, GetStringWithUnit(Math.Abs(Element.ChargesReparties(DisLoadCount).qh2), enu_TypeVariable.ChargeLineique, False), DisLoadPoint2.X, DisLoadPoint2.Y, Element.ChargesReparties(DisLoadCount).qh2 / qhMax * Fmax, Math.PI, False, Math.Abs(AxisSloped(1).X - AxisSloped(0).X), lSelectedLoad, lSelectedLoad AndAlso lShowValue, lFirstPlane)
+                                    AddDistributedLoad(MyGr, MySolidBrush, MyCurrentPenLoad, MyParAff, 0.30000000000000004 * dTextHeight, GetStringWithUnit(Math.Abs(Element.ChargesReparties(DisLoadCount).qh1), enu_TypeVariable.ChargeLineique, False), ConLoadPoint.X, ConLoadPoint.Y, Element.ChargesReparties(DisLoadCount).qh1 / qhMax * Fmax, GetStringWithUnit(Math.Abs(Element.ChargesReparties(DisLoadCount).qh2), enu_TypeVariable.ChargeLineique, False), DisLoadPoint2.X, DisLoadPoint2.Y, Element.ChargesReparties(DisLoadCount).qh2 / qhMax * Fmax, Math.PI / 2, False, Math.Abs(AxisSloped(1).X - AxisSloped(0).X), lSelectedLoad, lSelectedLoad AndAlso lShowValue, lFirstPlane)
                                 End If
                             End If
 
@@ -405,10 +405,10 @@ Partial Public Class Cls_Portique
         Jarrets(iTravee * 2).Lh = Constants.LHAUNCH * L
 
         ' The right half is measured from the right column's inner face back towards the ridge,
-        ' with pFaitage taken from the right column. The run is negative there, hence the
+        ' which lies at the same point as for the left half. The run is negative there, hence the
         ' negation. Cosine is even, so the sign does not change Dh.
         XPette = yPoteau(iTravee + 1, MyTypeDeDimensions, MyEpLongpan, MyLargeur) - (Poteaux(iTravee + 1).Section.H / 2)
-        YPette = yPoteau(iTravee + 1, MyTypeDeDimensions, MyEpLongpan, MyLargeur) - pFaitage(iTravee) * (yPoteau(iTravee + 1, MyTypeDeDimensions, MyEpLongpan, MyLargeur) - yPoteau(iTravee, MyTypeDeDimensions, MyEpLongpan, MyLargeur))
+        YPette = yPoteau(iTravee + 1, MyTypeDeDimensions, MyEpLongpan, MyLargeur) - (1 - pFaitage(iTravee)) * (yPoteau(iTravee + 1, MyTypeDeDimensions, MyEpLongpan, MyLargeur) - yPoteau(iTravee, MyTypeDeDimensions, MyEpLongpan, MyLargeur))
         MyAngle = -Math.Atan((HFaitage(iTravee) - MyHPoteaux) / (YPette - XPette))
         Jarrets(iTravee * 2 + 1).Dh = Constants.DHAUNCH * Poutres(iTravee * 2 + 1).Section.H / Math.Cos(MyAngle)
         Jarrets(iTravee * 2 + 1).Lh = Constants.LHAUNCH * L
