@@ -163,6 +163,8 @@ Public Class Cls_Rapport
             BrushTitre(2).Dispose()
             PenTitre(0).Dispose()
         End If
+        LogoAM.Dispose()
+        LogoCTICM.Dispose()
 
     End Sub
     ''' <summary>
@@ -252,9 +254,25 @@ Public Class Cls_Rapport
     Public Sub InitialisationAffichage(ByVal MyGr As Graphics, ByVal sWi As Single)
         ' 16/01/2018
 
+        ' Libère les objets d'un affichage précédent
+        If lInitEdition = True Then
+            MyPenCadre.Dispose()
+            MyPenTrait.Dispose()
+            PoliceEnTete.Dispose()
+            PoliceVersion.Dispose()
+            PoliceLegende.Dispose()
+            For i As Integer = 0 To 2
+                PoliceTitre(i).Dispose()
+                BrushTitre(i).Dispose()
+            Next
+            PenTitre(0).Dispose()
+        End If
+
         ' Detrministaion du facteur d'homothetie
-        kFont = MyGr.MeasureString("in principio creavit Deus caelum et terram", New Font(MyPolice, 9)).Width / sWi
-        hTextRef = MyGr.MeasureString("H", New Font(MyPolice, 9)).Height
+        Using FontRef As New Font(MyPolice, 9)
+            kFont = MyGr.MeasureString("in principio creavit Deus caelum et terram", FontRef).Width / sWi
+            hTextRef = MyGr.MeasureString("H", FontRef).Height
+        End Using
 
         kFont = 0.2721898 / kFont
 
@@ -422,7 +440,7 @@ Public Class Cls_Rapport
                 Dim Pos As Integer = MyPages(iPageEnCours)(iLigne).Trim.IndexOf(":")
                 [cStr] = MyPages(iPageEnCours)(iLigne).Trim.Substring(Pos + 1).Trim
 
-                Dim HLong As Single = [cStr].Length
+                Dim HLong As Single = CleanCellule([cStr]).Length
                 Dim x, y, H As Single
                 ' Gestion des marges interne
                 Select Case DecoupeChx(4)
@@ -769,14 +787,15 @@ Public Class Cls_Rapport
             If File.Exists(FilePORTAL.Logo) Then
                 ' Image.FromStream needs its stream open while the image is used, so the stream is
                 ' closed only after drawing.
-                Dim fStream = New FileStream(FilePORTAL.Logo, FileMode.Open)
-                Dim MyImage As Image = Image.FromStream(fStream)
-                hImC = Math.Min(TailleEntete - 2 * DemiHauteur, (MyImage.Height / MyImage.Width) * (TailleLogo.Width - 2 * DemiHauteur))
-                wImC = Math.Min((MyImage.Width / MyImage.Height) * (TailleEntete - 2 * DemiHauteur), TailleLogo.Width - 2 * DemiHauteur)
-                LeftImC = kECH * (sWi - BORDURE - (TailleLogo.Width + wImC) / 2 - DemiHauteur)
-                TopImC = kECH * (BORDURE + YTop + (TailleEntete - hImC) / 2)
-                MyGr.DrawImage(MyImage, LeftImC, TopImC, kECH * wImC, kECH * hImC)
-                fStream.Close()
+                Using fStream = New FileStream(FilePORTAL.Logo, FileMode.Open, FileAccess.Read)
+                    Using MyImage As Image = Image.FromStream(fStream)
+                        hImC = Math.Min(TailleEntete - 2 * DemiHauteur, (MyImage.Height / MyImage.Width) * (TailleLogo.Width - 2 * DemiHauteur))
+                        wImC = Math.Min((MyImage.Width / MyImage.Height) * (TailleEntete - 2 * DemiHauteur), TailleLogo.Width - 2 * DemiHauteur)
+                        LeftImC = kECH * (sWi - BORDURE - (TailleLogo.Width + wImC) / 2 - DemiHauteur)
+                        TopImC = kECH * (BORDURE + YTop + (TailleEntete - hImC) / 2)
+                        MyGr.DrawImage(MyImage, LeftImC, TopImC, kECH * wImC, kECH * hImC)
+                    End Using
+                End Using
             End If
 
         Else   'page de garde
@@ -803,14 +822,15 @@ Public Class Cls_Rapport
             ' Chargement du logo s'il existe
 
             If File.Exists(FilePORTAL.Logo) Then
-                Dim fStream = New FileStream(FilePORTAL.Logo, FileMode.Open)
-                Dim MyImage As Image = Image.FromStream(fStream)
-                hImC = Math.Min(TailleEntete - 2 * DemiHauteur, (MyImage.Height / MyImage.Width) * (TailleLogo.Width - 2 * DemiHauteur))
-                wImC = Math.Min((MyImage.Width / MyImage.Height) * (TailleEntete - 2 * DemiHauteur), TailleLogo.Width - 2 * DemiHauteur)
-                LeftImC = kECH * (sWi - BORDURE - (TailleLogo.Width + wImC) / 2 - DemiHauteur)
-                TopImC = kECH * (BORDURE + YTop + (TailleEntete - hImC) / 2)
-                MyGr.DrawImage(MyImage, LeftImC, TopImC, kECH * wImC, kECH * hImC)
-                fStream.Close()
+                Using fStream = New FileStream(FilePORTAL.Logo, FileMode.Open, FileAccess.Read)
+                    Using MyImage As Image = Image.FromStream(fStream)
+                        hImC = Math.Min(TailleEntete - 2 * DemiHauteur, (MyImage.Height / MyImage.Width) * (TailleLogo.Width - 2 * DemiHauteur))
+                        wImC = Math.Min((MyImage.Width / MyImage.Height) * (TailleEntete - 2 * DemiHauteur), TailleLogo.Width - 2 * DemiHauteur)
+                        LeftImC = kECH * (sWi - BORDURE - (TailleLogo.Width + wImC) / 2 - DemiHauteur)
+                        TopImC = kECH * (BORDURE + YTop + (TailleEntete - hImC) / 2)
+                        MyGr.DrawImage(MyImage, LeftImC, TopImC, kECH * wImC, kECH * hImC)
+                    End Using
+                End Using
             End If
         End If
 
@@ -889,6 +909,7 @@ Public Class Cls_Rapport
                 TailleExp = 0
         End Select
 
+        If PoliceEnCours IsNot Nothing Then PoliceEnCours.Dispose()
         PoliceEnCours = New Font(PoliceEnCoursName, kFont * kECH * (TaillePolice - TailleExp), StyleEnCours)
 
         HLigne = Math.Max(HLigne, PoliceEnCours.GetHeight)
@@ -994,6 +1015,8 @@ Public Class Cls_Rapport
         Dim Brsh As SolidBrush = New SolidBrush(PurpleAM)
         Select Case iTitre
             Case 1
+                Fnt.Dispose()
+                Brsh.Dispose()
                 Fnt = New Font(MyPolice, kFont * 16, FontStyle.Bold)
                 Brsh = New SolidBrush(BlueAM)
         End Select
@@ -1328,7 +1351,9 @@ Public Class Cls_Rapport
                             For jCellule As Integer = 6 To ip
                                 Select Case DecoupeChxTableau(jCellule).ToUpper.Substring(0, 4)
                                     Case "FOND"
-                                        MyGr.FillRectangle(New SolidBrush(ColorCellFond), XP, YPen, largeurCellule, hLigneTab)
+                                        Using BrshFond As New SolidBrush(ColorCellFond)
+                                            MyGr.FillRectangle(BrshFond, XP, YPen, largeurCellule, hLigneTab)
+                                        End Using
                                     Case "BSUP"
                                         MyGr.DrawLine(Pens.Black, XP, YPen, XP + largeurCellule, YPen)
                                     Case "BINF"
@@ -1378,7 +1403,9 @@ Public Class Cls_Rapport
 
             If DecoupeChx(1).ToUpper = "CELF" Then
                 ' couleur de ligne
-                MyGr.FillRectangle(New SolidBrush(ColorCellFond), XPen, YPen, XP, hLigneCellule)
+                Using BrshFond As New SolidBrush(ColorCellFond)
+                    MyGr.FillRectangle(BrshFond, XPen, YPen, XP, hLigneCellule)
+                End Using
             End If
 
             ' Attributs graphiques de la cellule
@@ -1799,7 +1826,7 @@ Public Class Cls_Rapport
                         PageTitre(nbTitres - 1) = iPage
                     End If
 
-                    If (MyPages.Item(iPage)(i).Trim.Substring(0, 3) = "\W0") Then
+                    If (MyPages.Item(iPage)(i).Trim.StartsWith("\W0", StringComparison.Ordinal)) Then
                         ' Gestion de la numerotation
 
                     End If
@@ -1821,9 +1848,9 @@ Public Class Cls_Rapport
         Dim i As Integer
 
         i = -1
-        If Ligne.Trim.Substring(0, 3) = "\W0" Then i = 4
+        If CStr(Ligne).Trim.StartsWith("\W0", StringComparison.Ordinal) Then i = 4
         If CStr(Ligne).Length >= 7 Then
-            If Ligne.Trim.Substring(0, 7) = "\NOS\W0" Then i = 8
+            If CStr(Ligne).Trim.StartsWith("\NOS\W0", StringComparison.Ordinal) Then i = 8
         End If
 
         Return i
@@ -1843,7 +1870,7 @@ Public Class Cls_Rapport
                     Case 1
                         GetNumerotationTitre = GetNumerotationTitre(Cpt)
                     Case Else
-                        GetNumerotationTitre = GetNumerotationTitre & "." & GetNumerotationTitre(Cpt)
+                        GetNumerotationTitre = GetNumerotationTitre(Cpt)
                 End Select
             Next
             Select Case Niveau
