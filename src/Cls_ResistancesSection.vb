@@ -294,7 +294,7 @@ Public Class Cls_ResistancesSection
             If Mod_Outils.IsGreater(Math.Abs(VEd), 0) Then
                 ' Web slenderness hw / (86.4·tw·ε).
                 .lambdaw = MySection.Hw / (86.4 * MySection.Tw * Epsilon)
-                If Mod_Outils.IsSmaller(.lambdaw, 0.83) Then
+                If Mod_Outils.IsSmaller(.lambdaw, 0.83 / MyParameters.Eta) Then
                     .khiw = MyParameters.Eta
                 Else
                     .khiw = 0.83 / .lambdaw
@@ -322,7 +322,7 @@ Public Class Cls_ResistancesSection
                         .MfRd = fy * (MySectionEq.Bf * MySection.Tf) * (MySection.H - MySection.Tf) / MyParameters.GammaM0 * (1 - Math.Abs(NEd) / (2 * MySectionEq.Bf * MySection.Tf * fy / MyParameters.GammaM0))
 
                         If MyJarret.lJarret Then
-                            .MplbwRd = MySectionEq.HWply(fy, MyJarret) * fy
+                            .MplbwRd = MySectionEq.HWply(fy, MyJarret) * fy / MyParameters.GammaM0
 
                         ElseIf Mod_Outils.IsSmallerOrEqual(Math.Abs(NEd), 1 / 4 * MySectionEq.A * fy / MyParameters.GammaM0) AndAlso Mod_Outils.IsSmallerOrEqual(Math.Abs(NEd), 0.5 * MySectionEq.Hw * MySectionEq.Tw * fy / MyParameters.GammaM0) Then
                             .MplbwRd = MySectionEq.Wply() * fy / MyParameters.GammaM0
