@@ -354,8 +354,8 @@ Public Class Cls_ResultatsEF
         i = 0
         alpha = MyModeleEF.AngleBarre(iBarreEF)
 
-        ' With lQSeul the loop starts at load case 1, so case 0 is skipped without advancing
-        ' iCasEF.
+        ' With lQSeul, load cases below debI are skipped after iCasEF has been advanced, so
+        ' later cases keep their numbers.
         iCasEF = 0 : debI = 0 : If lQSeul = True Then debI = 1
         'phase 1 : On compte le nombre de séismes dans la combinaison
         nbSEISME = 0
@@ -363,7 +363,7 @@ Public Class Cls_ResultatsEF
             If MyCombinaisons(iCb).lActive AndAlso MyCombinaisons(iCb).TypeCombSEISME <> enu_TypeCombSEISME.pasSEIME Then nbSEISME += 1
         Next
         'phase 2 : on récupère les resultats EF
-        For iChCP = debI To MyCasCharges.Count - 1
+        For iChCP = 0 To MyCasCharges.Count - 1
             If Not MyCasCharges(iChCP).lActive Then Continue For
             coef = System.Math.Abs(CoefCombination(MyCombinaisons(iCombinaison), MyCasCharges, iChCP, False))
             ' Each active load case takes one FE case number. A seismic case in a seismic
@@ -378,6 +378,7 @@ Public Class Cls_ResultatsEF
                 If IsSmaller(MyCombinaisons(iCombinaison).AlphaCr, 10.0#) AndAlso IsGreaterOrEqual(MyCombinaisons(iCombinaison).AlphaCr, 5.0#) Then _
                   coef = coef / (1.0# - 1.0# / MyCombinaisons(iCombinaison).AlphaCr)
             End If
+            If iChCP < debI Then Continue For
             ' Not (coef > 0) also skips a NaN factor; since coef is an absolute value, only zero
             ' and NaN land here. iCasEF has already been advanced, so later cases keep their
             ' numbers.
