@@ -80,6 +80,7 @@ Public Class Cls_Seisme
             TCv_USER = .TCv_USER
             TDv_USER = .TDv_USER
             avg_ag_USER = .avg_ag_USER
+            Sv = .Sv
         End With
     End Sub
 
@@ -751,7 +752,7 @@ Public Class Cls_Seisme
             Return 0.4R
         Else
             Select Case ClasseImportance
-                Case enu_ClasseImportance.I, enu_ClasseImportance.II
+                Case enu_ClasseImportance.III, enu_ClasseImportance.IV
                     Return 0.4R
                 Case Else
                     Return 0.5R
