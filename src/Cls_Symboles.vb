@@ -55,7 +55,10 @@ Public Class Cls_Symboles
         Next
 
         ' The margin is 10 % of the width of "x" in Arial 9.
-        Dim sMarge As Single = 0.1 * MyGr.MeasureString("x", New Font("Arial", 9)).Width
+        Dim sMarge As Single
+        Using fMarge As New Font("Arial", 9)
+            sMarge = 0.1 * MyGr.MeasureString("x", fMarge).Width
+        End Using
         Dim sPosX As Single
         Select Case HAlign
             Case HorizontalAlignment.Center : sPosX = sWi / 2.0 - sWText / 2.0
@@ -86,6 +89,9 @@ Public Class Cls_Symboles
             sPosX += MyGr.MeasureString(MySymb.Item(i).Symbole, listMyFont.Item(i)).Width * 0.95
         Next
         MyBrush.Dispose()
+        For Each fSymb As Font In listMyFont
+            fSymb.Dispose()
+        Next
 
     End Sub
 
