@@ -231,6 +231,7 @@ Public Class Cls_Vent
         IsTheSameVent = (lFrenchNA = MyVent.lFrenchNA AndAlso CoefSeason = MyVent.CoefSeason AndAlso _
                          vBasic = MyVent.vBasic AndAlso RegionF = MyVent.RegionF AndAlso ZoneCDir = MyVent.ZoneCDir AndAlso _
                          AngleBat = MyVent.AngleBat AndAlso lRedLackCorrelation = MyVent.lRedLackCorrelation AndAlso lCdir1Imposed = MyVent.lCdir1Imposed _
+                         AndAlso lFrequenceUser = MyVent.lFrequenceUser _
                          AndAlso IsEqual(FrequenceLongitudinal, MyVent.FrequenceLongitudinal) AndAlso IsEqual(FrequenceTransversal, MyVent.FrequenceTransversal))
 
         For i As Integer = 0 To 3
