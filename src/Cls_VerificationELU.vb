@@ -414,7 +414,7 @@ Public Class Cls_VerificationELU
                                     lMax_x1 = (eff_Normal(i) + eff_Normal(i + 1)) / 2
                                 End If
 
-                                If (eff_Normal(i) + eff_Normal(i + 1)) / 2 < 0 AndAlso (eff_Normal(i) + eff_Normal(i + 1)) / 2 > lMax_x2 Then
+                                If (eff_Normal(i) + eff_Normal(i + 1)) / 2 < 0 AndAlso (eff_Normal(i) + eff_Normal(i + 1)) / 2 < lMax_x2 Then
                                     lMax_x2 = (eff_Normal(i) + eff_Normal(i + 1)) / 2
                                 End If
                             Next
@@ -1354,7 +1354,7 @@ Public Class Cls_VerificationELU
                 ' Only loads whose case index equals iCombULS are counted.
                 If .iCasDeCharges = iCombULS Then
 
-                    Verticaux = Verticaux + .Fv_loc / 2
+                    Verticaux = Verticaux + .Fv_loc
 
                     Select Case .PositionVerticale
                         Case Enu_PositionsVerticales.SemelleSup
@@ -1411,6 +1411,8 @@ Public Class Cls_VerificationELU
             ' The resultant height is limited to ±H/2.
             If Math.Abs(zz / Verticaux) > MyElement.Section.H / 2 Then
                 ND = Math.Sign(zz / Verticaux) * MyElement.Section.H / 2
+            Else
+                ND = zz / Verticaux
             End If
 
             ' A positive vertical resultant flips the sign of ND.
