@@ -101,13 +101,13 @@ Public Class Frm_Compatibility
         Remplir_grid_LoadCases_Fixe()
         Remplir_grid_LoadCases()
 
-        ' The fill changed the form height, so the form is centred again on the working area.
-        Me.Top = CInt((SystemInformation.WorkingArea.Height - Me.Height) / 2)
-        Me.Left = CInt((SystemInformation.WorkingArea.Width - Me.Width) / 2)
-
         lBuild = False
 
         Update_Size_grid_LoadCases(grid_LoadCases.ColumnCount, grid_LoadCases.RowCount)
+
+        ' The fill and resize changed the form size, so the form is centred again on the working area.
+        Me.Top = CInt((SystemInformation.WorkingArea.Height - Me.Height) / 2)
+        Me.Left = CInt((SystemInformation.WorkingArea.Width - Me.Width) / 2)
 
     End Sub
 
@@ -366,7 +366,7 @@ Public Class Frm_Compatibility
 
     Private Sub grid_LoadCases_CellContentClick(ByVal sender As System.Object,
                                                 ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_LoadCases.CellContentDoubleClick, grid_LoadCases.CellContentClick
-        If e.ColumnIndex > col_LoadCase.Index AndAlso Not grid_LoadCases.Item(e.ColumnIndex, e.RowIndex).ReadOnly Then
+        If e.ColumnIndex > col_LoadCase.Index AndAlso e.RowIndex >= 0 AndAlso Not grid_LoadCases.Item(e.ColumnIndex, e.RowIndex).ReadOnly Then
             Dim I As Integer
             Dim J As Integer
             Dim IC As Integer
