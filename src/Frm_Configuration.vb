@@ -11,6 +11,9 @@ Public Class Frm_Configuration
     Private OldExpert As Boolean
     Private OldindLangue As Integer
     Private OldindLangueHelp As Integer
+    Private OldindLangueNDC As Integer
+    Private OldLangueNote As String
+    Private OldFileLangueNote As String
     Private lBuild As Boolean
 
 #End Region
@@ -51,6 +54,9 @@ Public Class Frm_Configuration
         ' These snapshots are taken before any handler can change ind_Langue or ind_LangueHelp.
         ' FormClosing restores the languages from them.
         OldindLangueHelp = ind_LangueHelp
+        OldindLangueNDC = ind_LangueNDC
+        OldLangueNote = InfoPORTAL.LangueNote
+        OldFileLangueNote = FilePORTAL.LangueNote
     End Sub
 
 #Region "Gestion de la traduction de la fenêtre"
@@ -279,6 +285,10 @@ Public Class Frm_Configuration
 
         End If
 
+        OldindLangueNDC = ind_LangueNDC
+        OldLangueNote = InfoPORTAL.LangueNote
+        OldFileLangueNote = FilePORTAL.LangueNote
+
         '--- Mise à jour des informations modifiées dans le fichier de config : unités ---
         If InfoUnit.indUnitLongueur <> Me.cmb_LengthUnit.SelectedIndex Or InfoUnit.indUnitDimension <> Me.cmb_DimensionUnit.SelectedIndex Or InfoUnit.indUnitForce <> Me.cmb_ForceUnit.SelectedIndex Then
             lChanged = True
@@ -458,6 +468,9 @@ Public Class Frm_Configuration
             FilePORTAL.Help = String.Empty
         End If
         hlp_Configuration.HelpNamespace = FilePORTAL.Help
+        ind_LangueNDC = OldindLangueNDC
+        InfoPORTAL.LangueNote = OldLangueNote
+        FilePORTAL.LangueNote = OldFileLangueNote
 
         '-- Mise à jour du drapeau de la langue pour l'interface
         Frm_PortalPlus.StatusBar_lbl_Langue.Image = Frm_PortalPlus.ImgLst_Drapeaux.Images(ind_Langue)
