@@ -648,7 +648,7 @@ Public Class Frm_DisplayedCombinations
     ''' does. e.RowIndex is used directly as the array index.
     ''' </summary>
     Private Sub grid_ULS_CellContentClick(ByVal sender As System.Object,ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_ULS.CellContentDoubleClick, grid_ULS.CellContentClick
-        If e.ColumnIndex = col_ULS_Screw.Index Then
+        If e.ColumnIndex = col_ULS_Screw.Index AndAlso e.RowIndex >= 0 Then
             lstLoadCaseULSChecked(e.RowIndex) = Not lstLoadCaseULSChecked(e.RowIndex)
             Update_VisibleColumns()
         End If
@@ -882,7 +882,7 @@ Public Class Frm_DisplayedCombinations
     End Sub
 
     Private Sub grid_SLS_CellContentClick(ByVal sender As System.Object,ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_SLS.CellContentDoubleClick, grid_SLS.CellContentClick
-        If e.ColumnIndex = col_SLS_Screw.Index Then
+        If e.ColumnIndex = col_SLS_Screw.Index AndAlso e.RowIndex >= 0 Then
             lstLoadCaseSLSChecked(e.RowIndex) = Not lstLoadCaseSLSChecked(e.RowIndex)
             Update_VisibleColumns()
         End If
@@ -1004,7 +1004,7 @@ Public Class Frm_DisplayedCombinations
         End If
 
         If lIsModified Then
-            If Me.Tag = "ULS" Then
+            If Me.Tag <> "SLS" Then
                 For i = 0 To MyPortique.CombinaisonsELU.Count - 1
                     MyBatiment.Portiques(iPortiqueEnCours).CombinaisonsELU(i).lDisplayResults = MyPortique.CombinaisonsELU(i).lDisplayResults
                 Next
