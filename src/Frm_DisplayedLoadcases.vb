@@ -215,7 +215,7 @@ Public Class Frm_DisplayedLoadCases
     Private Sub grid_LoadCases_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_LoadCases.CellContentDoubleClick, grid_LoadCases.CellContentClick
         ' Le double clic doit être compris
         Dim gridIdx As Integer
-        If e.ColumnIndex = col_Displayed.Index Then
+        If e.ColumnIndex = col_Displayed.Index AndAlso e.RowIndex >= 0 Then
             ' col_CaseNumber holds the index into CasCharges, not the row number.
             gridIdx = grid_LoadCases.Item(col_CaseNumber.Index, e.RowIndex).Value
             MyPortique.CasCharges(gridIdx).lDisplayResults = Not MyPortique.CasCharges(gridIdx).lDisplayResults
