@@ -511,6 +511,8 @@ Partial Public Class Frm_Earthquake
                 .CoefAmortissement = MySeisme.CoefAmortissement
                 'beta factor
                 .beta(lANF) = MySeisme.beta(lANF)
+                'nu factor
+                .nu(lANF) = MySeisme.nu(lANF)
                 'q factor
                 .q = MySeisme.q
                 'Number of modes
