@@ -144,9 +144,9 @@ Public Class Frm_ExportPEP
                 'Rien
         End Select
         oPortique = Nothing
-        ' Needs at least one active entry: setting index 0 on an empty ComboBox raises
+        ' Index 0 is set only when there is an active entry: on an empty ComboBox it raises
         ' ArgumentOutOfRangeException.
-        Me.cmb_LoadCase.SelectedIndex = 0
+        If Me.cmb_LoadCase.Items.Count > 0 Then Me.cmb_LoadCase.SelectedIndex = 0
     End Sub
 
     ''' <summary>
