@@ -243,9 +243,9 @@ Public Class Frm_FloorBeam
 
 
         If MyPortique.Jarrets(2 * iTravee + 1).lJarret Then
-            MaxFloorLevel = MyPortique.Jarrets(2 * iTravee + 1).Dh
+            MaxFloorLevel = Math.Max(CDbl(MaxFloorLevel), CDbl(MyPortique.Jarrets(2 * iTravee + 1).Dh))
         Else
-            MaxFloorLevel = MyPortique.Poutres(2 * iTravee + 1).Section.H
+            MaxFloorLevel = Math.Max(CDbl(MaxFloorLevel), CDbl(MyPortique.Poutres(2 * iTravee + 1).Section.H))
         End If
 
     End Function
