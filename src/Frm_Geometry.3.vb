@@ -253,7 +253,7 @@ Partial Public Class Frm_Geometry
                 End If
 
                 ' Check the geometrical data of the frames
-                UpdateGeom = ((.TypeDeDimensions = MyBatiment.TypeDeDimensions) AndAlso (.EpLongpan = MyBatiment.EpLongpan) AndAlso (.nbTravees = MyBatiment.nbTravees) AndAlso (.HPoteaux = MyBatiment.HPoteaux))
+                UpdateGeom = ((.TypeDeDimensions = MyBatiment.TypeDeDimensions) AndAlso (.EpLongpan = MyBatiment.EpLongpan) AndAlso (.nbTravees = MyBatiment.nbTravees) AndAlso (.HPoteaux = MyBatiment.HPoteaux) AndAlso (.nbPortiques = MyBatiment.nbPortiques))
                 If UpdateGeom Then
                     For iPort = 0 To .nbPortiques - 1
                         UpdateGeom = (UpdateGeom AndAlso (.Portiques(iPort).Position = MyBatiment.Portiques(iPort).Position))
@@ -299,7 +299,7 @@ Partial Public Class Frm_Geometry
 
                     For iPort = 0 To .nbPortiques - 1
                         'Repositionnement des jarrets
-                        If UpdateGeom Then
+                        If Not UpdateGeom Then
                             For iTrav = 0 To .nbTravees - 1
                                 If .Portiques(iPort).ElementEnTravee(iTrav) <> enu_ElementEnTravee.PoutrePlancher Then
                                     .Portiques(iPort).PoutresPlancher(iTrav).Position = (.HPoteaux / 2)
