@@ -40,8 +40,7 @@ Partial Public Class Frm_Geometry
             Case txt_ThicknessLongpan.Name : txt_ThicknessLongpan.Text = GetStringWithUnit(MyBuilding.EpLongpan, enu_TypeVariable.Dimension, False)
             Case txt_MassLongpan.Name : txt_MassLongpan.Text = GetStringWithUnit(MyBuilding.MSurfLongpan, enu_TypeVariable.MasseSurfacique, False)
                 ' Acrotère
-            Case txt_ParapetHeight.Name
-                ' Vide
+            Case txt_ParapetHeight.Name : txt_ParapetHeight.Text = GetStringWithUnit(MyBuilding.HAcrotere, enu_TypeVariable.Longueur, False)
                 ' Poteau
             Case txt_ColumnHeight.Name : txt_ColumnHeight.Text = GetStringWithUnit(MyBuilding.HPoteaux, enu_TypeVariable.Longueur, False)
 
@@ -152,7 +151,7 @@ Partial Public Class Frm_Geometry
 
             Case txt_nbSpans.Name
                 ' calcul du nombre max de travées
-                iMaxNbSpans = Math.Min(MyBuilding.Largeur / Limits.WIDTHMIN, Limits.NBSPANSMAX)
+                iMaxNbSpans = Math.Min(Math.Floor(MyBuilding.Largeur / Limits.WIDTHMIN), Limits.NBSPANSMAX)
                 If ValideSaisieTextBox(sender.Text, _
                                          True, True, Limits.NBSPANSMIN, _
                                          True, True, iMaxNbSpans, _
@@ -241,8 +240,7 @@ Partial Public Class Frm_Geometry
 
             Case txt_ParapetHeight.Name
                 ' The height is only checked and stored when the parapet box is ticked. Otherwise
-                ' the typed text stays as entered, because Show_txt has nothing to write for this
-                ' field.
+                ' the field is rewritten from the stored height by Show_txt.
                 If chk_Parapet.Checked Then
                     If ValideSaisieTextBox(sender.Text, True, True, Limits.PARAPETHEIGHTMIN, True, True, _
                                                Limits.PARAPETHEIGHTMAX, kUnitLongueur(InfoUnit.indUnitLongueur), False, vRetour) = 0 Then
