@@ -202,7 +202,7 @@ Partial Public Class Frm_Geometry
                 '--------------------------------------------------------------
                 If rCellEdit = 0 Then
                     '1er portique
-                    MinValue = Max(WIDTHMIN, MyBuilding.Portiques(rCellEdit + 1).Position - WIDTHMAX)
+                    MinValue = Max(WIDTHMIN, MyBuilding.Portiques(rCellEdit + 2).Position - WIDTHMAX)
                     ' The maximum keeps the following gap at least WIDTHMIN. For example, with
                     ' frame 2 at 12, WIDTHMIN 3 and WIDTHMAX 9, the maximum is Min(9, 12-3) = 9.
                     MaxValue = Min(WIDTHMAX, MyBuilding.Portiques(rCellEdit + 2).Position - WIDTHMIN)
@@ -211,7 +211,7 @@ Partial Public Class Frm_Geometry
 
                     If rCellEdit < MyBuilding.nbPortiques - 2 Then
 
-                        MinValue = Max(WIDTHMIN, MyBuilding.Portiques(rCellEdit + 1).Position - MyBuilding.Portiques(rCellEdit).Position - WIDTHMAX)
+                        MinValue = Max(WIDTHMIN, MyBuilding.Portiques(rCellEdit + 2).Position - MyBuilding.Portiques(rCellEdit).Position - WIDTHMAX)
                         MaxValue = Min(WIDTHMAX, MyBuilding.Portiques(rCellEdit + 2).Position - MyBuilding.Portiques(rCellEdit).Position - WIDTHMIN)
                     End If
                 End If
@@ -347,10 +347,10 @@ Partial Public Class Frm_Geometry
         If grid_PortalFrames.RowCount > 0 Then
 
             ' Rows are walked by nbPortiques, so the grid must have been filled by
-            ' Remplir_gridPortalFrames for the current MyBuilding. Only columns 1 and 2 are
-            ' scanned, and the first non-empty ErrorText ends both loops.
+            ' Remplir_gridPortalFrames for the current MyBuilding. Columns 1 through the
+            ' continuity factor column are scanned, and the first non-empty ErrorText ends both loops.
             For r = 0 To MyBuilding.nbPortiques - 1
-                For c = 1 To 2
+                For c = 1 To col_ContinuityFactor.Index
 
                     If grid_PortalFrames.Item(c, r).ErrorText <> String.Empty Then
 
