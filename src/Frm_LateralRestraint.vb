@@ -66,8 +66,13 @@ Public Class Frm_LateralRestraint
             Me.grp_Restraints.Text = Dico("GRPRESTRAINTS")
             Me.col_No.HeaderText = Dico("NO")
             Me.col_Position.HeaderText = "x (" & tabUnitLongueur(InfoUnit.indUnitLongueur) & ")"
-            Me.col_SuperiorFlange.HeaderText = Dico("SUPERIOR")
-            Me.col_InferiorFlange.HeaderText = Dico("INFERIOR")
+            If Math.Abs(MyElement.Angle - Math.PI / 2) <= Constants.ZERO Then
+                Me.col_SuperiorFlange.HeaderText = Dico("LEFT")
+                Me.col_InferiorFlange.HeaderText = Dico("RIGHT")
+            Else
+                Me.col_SuperiorFlange.HeaderText = Dico("SUPERIOR")
+                Me.col_InferiorFlange.HeaderText = Dico("INFERIOR")
+            End If
             Me.btn_Add.Text = Dico("BTNADD")
             Me.btn_Copy.Text = Dico("BTNCOPY")
             Me.btn_Remove.Text = Dico("BTNREMOVE")
@@ -728,8 +733,8 @@ Public Class Frm_LateralRestraint
                 Me.grid_Restraints.Item(3, i).ReadOnly = True
                 Me.grid_Restraints.Item(3, i).Style.BackColor = System.Drawing.SystemColors.Control
             Else
-                Me.grid_Restraints.Item(2, i).ReadOnly = False
-                Me.grid_Restraints.Item(2, i).Style.BackColor = System.Drawing.SystemColors.Window
+                Me.grid_Restraints.Item(3, i).ReadOnly = False
+                Me.grid_Restraints.Item(3, i).Style.BackColor = System.Drawing.SystemColors.Window
             End If
         Next i
 
@@ -897,6 +902,7 @@ Public Class Frm_LateralRestraint
     Private Sub grid_Restraints_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_Restraints.CellContentClick, grid_Restraints.CellContentDoubleClick
 
         Dim Type As enu_TypeMaintien
+        If e.RowIndex < 0 Then Exit Sub
         iMaintien = e.RowIndex
         Type = MyElement.Maintiens(iMaintien).Type
         ' tester si la cellule est checkée
@@ -1089,8 +1095,8 @@ Public Class Frm_LateralRestraint
                             Me.grid_Restraints.Item(3, i).ReadOnly = True
                             Me.grid_Restraints.Item(3, i).Style.BackColor = System.Drawing.SystemColors.Control
                         Else
-                            Me.grid_Restraints.Item(2, i).ReadOnly = False
-                            Me.grid_Restraints.Item(2, i).Style.BackColor = System.Drawing.SystemColors.Window
+                            Me.grid_Restraints.Item(3, i).ReadOnly = False
+                            Me.grid_Restraints.Item(3, i).Style.BackColor = System.Drawing.SystemColors.Window
                         End If
                     Next i
 
