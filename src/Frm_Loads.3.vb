@@ -249,8 +249,10 @@ Partial Public Class Frm_Loads
         Return New Cls_ChargesConcentrees
     End Function
     Private Sub RemoveLine_grid_ConLoads(ByVal iLine As Integer)
-        grid_ConLoads.Controls.RemoveByKey("cmb_ConLoad_" & iLine)
-        grid_ConLoads.Controls.RemoveByKey("cmb_ConLoad_VerticalPos_" & iLine)
+        Dim cmbSystem As Control = grid_ConLoads.Controls("cmb_ConLoad_" & iLine)
+        If cmbSystem IsNot Nothing Then cmbSystem.Dispose()
+        Dim cmbVerticalPos As Control = grid_ConLoads.Controls("cmb_ConLoad_VerticalPos_" & iLine)
+        If cmbVerticalPos IsNot Nothing Then cmbVerticalPos.Dispose()
     End Sub
     Private Sub grid_ConLoads_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles grid_ConLoads.Scroll
         ShowComboBox(grid_ConLoads, e.NewValue)
@@ -264,8 +266,9 @@ Partial Public Class Frm_Loads
         UpdateSize_grid_ConLoads()
     End Sub
     Private Sub ComboBox_ConLoad_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        ' The load is resolved through iSelectedConLoad, which the DropDown handler sets from the
-        ' combo name before a choice can be made.
+        ' The load is resolved through iSelectedConLoad, which is set here from the combo name.
+        Dim Name As String = sender.Name
+        iSelectedConLoad = CInt(Name.Substring(Name.LastIndexOf("_") + 1))
         SelectedConLoad.Repere = sender.SelectedIndex
         pic_Element.Invalidate()
         pic_Span.Invalidate()
@@ -438,7 +441,7 @@ Partial Public Class Frm_Loads
     ''' Handles both single and double content clicks, so each click toggles the flag once.
     ''' </summary>
     Private Sub grid_ConLoads_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_ConLoads.CellContentDoubleClick, grid_ConLoads.CellContentClick
-        If e.ColumnIndex = col_ConLoads_Active.Index Then
+        If e.ColumnIndex = col_ConLoads_Active.Index AndAlso e.RowIndex >= 0 Then
             ' The second "=" is a comparison, so this stores the inverse of lActive.
             SelectedConLoad.lActive = SelectedConLoad.lActive = False
             iSelectedConLoad = e.RowIndex
