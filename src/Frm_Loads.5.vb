@@ -251,7 +251,7 @@ Partial Public Class Frm_Loads
 
         ' This handles both click and double-click on the Active column. A read-only cell does not
         ' toggle, but the row still becomes the selected distributed load.
-        If e.ColumnIndex = col_DisLoads_Active.Index Then
+        If e.ColumnIndex = col_DisLoads_Active.Index AndAlso e.RowIndex >= 0 Then
             If Not grid_DisLoads.Item(e.ColumnIndex, e.RowIndex).ReadOnly Then
                 SelectedDisLoad.lActive = Not SelectedDisLoad.lActive
             End If
@@ -550,6 +550,8 @@ Partial Public Class Frm_Loads
 
             ' A different number of load cases also makes the stored combinations out of date.
             MyPortique.lCombinaisonsGenerees = False
+
+            lChange = True
 
         End If
 
