@@ -177,8 +177,12 @@ Partial Public Class Frm_Loads
         ' The deleted row's combo boxes are removed first. The renaming below moves index
         ' iDeletedLine + 1 onto this name, and the old controls would otherwise still be found
         ' under it.
+        Dim cmbDeleted As Control = grid.Controls("cmb_" & sControlName & "_" & iDeletedLine)
+        Dim cmbDeletedPos As Control = grid.Controls("cmb_" & sControlName & "_VerticalPos_" & iDeletedLine)
         grid.Controls.RemoveByKey("cmb_" & sControlName & "_" & iDeletedLine)
         grid.Controls.RemoveByKey("cmb_" & sControlName & "_VerticalPos_" & iDeletedLine)
+        If cmbDeleted IsNot Nothing Then cmbDeleted.Dispose()
+        If cmbDeletedPos IsNot Nothing Then cmbDeletedPos.Dispose()
 
         isVisible = True
         ' Shifts each later combo box down by one so that name index and row index match again.
