@@ -740,9 +740,14 @@ Public Class Frm_MeteoVentGeneral
         ValideSaisie = If(ValideSaisie = False OrElse lOK = False, 0, 1)
         '
         If lFrenchNA Then
-            GestionErreurTextBox(txt_Orientation, Err_Orientation, 0, True, True, CORIENTMAX, True, True, 1, False, lOK, "C0-180°", BlocMessage("ERRVALEUR"), BlocMessage("ERRVALNUM"), BlocMessage("ERRVALHLIM"), BlocMessage("ERRVALINT"), "")
+            GestionErreurTextBox(txt_Orientation, Err_Orientation, 0, True, True, CORIENTMAX, True, True, 1, False, lOK, "Orientation", BlocMessage("ERRVALEUR"), BlocMessage("ERRVALNUM"), BlocMessage("ERRVALHLIM"), BlocMessage("ERRVALINT"), "")
             ValideSaisie = If(ValideSaisie = False OrElse lOK = False, 0, 1)
         Else
+            Dim VitesseBase As Double
+            If ValideSaisieTextBox(txt_BaseVitesseVent.Text, True, True, 0, True, True, 100, 1, False, VitesseBase) <> 0 Then
+                txt_BaseVitesseVent.ForeColor = ColorError
+                ValideSaisie = False
+            End If
             GestionErreurTextBox(txt_CDirLongpan1, Err_CDirLongPan1, 0, True, True, CDIRMAX, True, True, 1, False, lOK, "CDir-270°", BlocMessage("ERRVALEUR"), BlocMessage("ERRVALNUM"), BlocMessage("ERRVALHLIM"), BlocMessage("ERRVALINT"), "")
             ValideSaisie = If(ValideSaisie = False OrElse lOK = False, 0, 1)
             GestionErreurTextBox(txt_CDirLongpanN, Err_CDirLongPanN, 0, True, True, CDIRMAX, True, True, 1, False, lOK, "CDir-90°", BlocMessage("ERRVALEUR"), BlocMessage("ERRVALNUM"), BlocMessage("ERRVALHLIM"), BlocMessage("ERRVALINT"), "")
