@@ -309,13 +309,14 @@ Partial Public Class Frm_MeteoVentNewGeneral
     If e.Index > -1 Then
       Using brush As New SolidBrush(e.ForeColor)
         'sender est une combobox, les items sont des string
-        Dim MyFormat As New StringFormat
-        MyFormat.Alignment = StringAlignment.Center
-        e.Graphics.DrawString(sender.GetItemText(sender.Items(e.Index)), _
-          e.Font, _
-          brush, _
-          e.Bounds, _
-          MyFormat)
+        Using MyFormat As New StringFormat
+          MyFormat.Alignment = StringAlignment.Center
+          e.Graphics.DrawString(sender.GetItemText(sender.Items(e.Index)), _
+            e.Font, _
+            brush, _
+            e.Bounds, _
+            MyFormat)
+        End Using
       End Using
 
     End If
