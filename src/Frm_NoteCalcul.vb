@@ -457,8 +457,8 @@ Partial Public Class Frm_NoteCalcul
 
                 'Impression
                 Page = CInt(Me.iPageEncours)
-                ' iBoucle counts copies; each copy prints the whole range again in PrintPage.
-                Me.iBoucle = 1
+                ' iBoucle counts copies; the printer driver already applies the copy count, so the range is printed once.
+                Me.iBoucle = Me.PrintDocument.PrinterSettings.Copies
                 ' PrintPage reads and advances iPageEncours, which is why the on-screen page is
                 ' saved in Page just before and restored after Print.
                 Me.iPageEncours = CInt(Me.PrintDialog.PrinterSettings.FromPage - 1)
@@ -478,6 +478,10 @@ Partial Public Class Frm_NoteCalcul
             End If
 
         Catch ex As Exception
+
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Me.Text)
+            MyNote.InitialisationAffichage(Me.img_Note.CreateGraphics, Me.img_Note.Width)
+            GestionScroll()
 
         End Try
 
@@ -506,8 +510,7 @@ Partial Public Class Frm_NoteCalcul
         End With
         lFirst = False
 
-        ' Copies are produced here by repeating the page range. Example: pages 3 to 4 with 2
-        ' copies print 3, 4, 3, 4.
+        ' The page range is printed once here; the printer driver produces the copies.
         If Me.iPageEncours < Me.PrintDocument.PrinterSettings.ToPage - 1 Then
             Me.iPageEncours += 1
             e.HasMorePages = True
@@ -602,6 +605,7 @@ Partial Public Class Frm_NoteCalcul
     ''' </summary>
     Private Sub VScrollBar1_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles VScrollBar1.Scroll
         If lBuild Then Exit Sub
+        Me.VScrollBar1.Value = e.NewValue
         GestionScroll()
     End Sub
 
@@ -804,6 +808,8 @@ Partial Public Class Frm_NoteCalcul
 
                         MyBatiment.Portiques(iPortiqueEnCours).NoteCalculPerso = PersoSheet
 
+                        If OptionClique = Me.Btn_Personalized.Name Then
+
                         For i As Integer = 0 To MyBatiment.Portiques(iPortiqueEnCours).CasCharges.Count - 1
                             MyBatiment.Portiques(iPortiqueEnCours).CasCharges(i).lDisplayResults = DisplayLoadCases(i)
                         Next
@@ -819,6 +825,8 @@ Partial Public Class Frm_NoteCalcul
                         For i As Integer = 0 To MyBatiment.Portiques(iPortiqueEnCours).nbElements(MyBatiment.lAcrotere) - 1
                             MyBatiment.Portiques(iPortiqueEnCours).ElementsSelectionnes(i).lSelected = ElementStatus(i).lSelected
                         Next
+
+                        End If
 
                     End If
 
