@@ -302,7 +302,7 @@ Public Class Frm_NoteCalculPerso
     ''' <summary>
     ''' The parent becomes the OR of its three children, so clearing the last child unchecks it, and
     ''' that in turn recomputes the analysis results box. Each list button serves all three result
-    ''' rows, so it is recomputed across all of them. Unlike at load, the combination counts are not
+    ''' rows, so it is recomputed across all of them. As at load, the combination counts are also
     ''' consulted here.
     ''' </summary>
     Private Sub chk_Reactions_LoadCases_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_Reactions_LoadCases.CheckedChanged, chk_Reactions_ULS.CheckedChanged, chk_Reactions_SLS.CheckedChanged
@@ -310,8 +310,8 @@ Public Class Frm_NoteCalculPerso
         chk_Reactions.Checked = (chk_Reactions_LoadCases.Checked OrElse chk_Reactions_ULS.Checked OrElse chk_Reactions_SLS.Checked)
         'Si une option est affichéle, on affiche la combinaison correspondante
         btn_ListLoadCases.Enabled = (chk_Reactions_LoadCases.Checked OrElse chk_Displacements_LoadCases.Checked OrElse chk_InternalForces_LoadCases.Checked)
-        btn_ListULSComb.Enabled = (chk_Reactions_ULS.Checked OrElse chk_Displacements_ULS.Checked OrElse chk_InternalForces_ULS.Checked)
-        btn_ListSLSComb.Enabled = (chk_Reactions_SLS.Checked OrElse chk_Displacements_SLS.Checked OrElse chk_InternalForces_SLS.Checked)
+        btn_ListULSComb.Enabled = (chk_Reactions_ULS.Checked OrElse chk_Displacements_ULS.Checked OrElse chk_InternalForces_ULS.Checked) AndAlso (MyBatiment.Portiques(iPortiqueEnCours).nbCombinaisonsELU > 0)
+        btn_ListSLSComb.Enabled = (chk_Reactions_SLS.Checked OrElse chk_Displacements_SLS.Checked OrElse chk_InternalForces_SLS.Checked) AndAlso (MyBatiment.Portiques(iPortiqueEnCours).nbCombinaisonsELS > 0)
 
     End Sub
 
@@ -320,8 +320,8 @@ Public Class Frm_NoteCalculPerso
         chk_Displacements.Checked = (chk_Displacements_LoadCases.Checked OrElse chk_Displacements_ULS.Checked OrElse chk_Displacements_SLS.Checked)
         'Si une option est affichéle, on affiche la combinaison correspondante
         btn_ListLoadCases.Enabled = (chk_Reactions_LoadCases.Checked OrElse chk_Displacements_LoadCases.Checked OrElse chk_InternalForces_LoadCases.Checked)
-        btn_ListULSComb.Enabled = (chk_Reactions_ULS.Checked OrElse chk_Displacements_ULS.Checked OrElse chk_InternalForces_ULS.Checked)
-        btn_ListSLSComb.Enabled = (chk_Reactions_SLS.Checked OrElse chk_Displacements_SLS.Checked OrElse chk_InternalForces_SLS.Checked)
+        btn_ListULSComb.Enabled = (chk_Reactions_ULS.Checked OrElse chk_Displacements_ULS.Checked OrElse chk_InternalForces_ULS.Checked) AndAlso (MyBatiment.Portiques(iPortiqueEnCours).nbCombinaisonsELU > 0)
+        btn_ListSLSComb.Enabled = (chk_Reactions_SLS.Checked OrElse chk_Displacements_SLS.Checked OrElse chk_InternalForces_SLS.Checked) AndAlso (MyBatiment.Portiques(iPortiqueEnCours).nbCombinaisonsELS > 0)
     End Sub
 
     Private Sub chk_InternalForces_LoadCases_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chk_InternalForces_LoadCases.CheckedChanged, chk_InternalForces_ULS.CheckedChanged, chk_InternalForces_SLS.CheckedChanged
@@ -329,8 +329,8 @@ Public Class Frm_NoteCalculPerso
         chk_InternalForces.Checked = (chk_InternalForces_LoadCases.Checked OrElse chk_InternalForces_ULS.Checked OrElse chk_InternalForces_SLS.Checked)
         'Si une option est affichéle, on affiche la combinaison correspondante
         btn_ListLoadCases.Enabled = (chk_Reactions_LoadCases.Checked OrElse chk_Displacements_LoadCases.Checked OrElse chk_InternalForces_LoadCases.Checked)
-        btn_ListULSComb.Enabled = (chk_Reactions_ULS.Checked OrElse chk_Displacements_ULS.Checked OrElse chk_InternalForces_ULS.Checked)
-        btn_ListSLSComb.Enabled = (chk_Reactions_SLS.Checked OrElse chk_Displacements_SLS.Checked OrElse chk_InternalForces_SLS.Checked)
+        btn_ListULSComb.Enabled = (chk_Reactions_ULS.Checked OrElse chk_Displacements_ULS.Checked OrElse chk_InternalForces_ULS.Checked) AndAlso (MyBatiment.Portiques(iPortiqueEnCours).nbCombinaisonsELU > 0)
+        btn_ListSLSComb.Enabled = (chk_Reactions_SLS.Checked OrElse chk_Displacements_SLS.Checked OrElse chk_InternalForces_SLS.Checked) AndAlso (MyBatiment.Portiques(iPortiqueEnCours).nbCombinaisonsELS > 0)
     End Sub
 
     ''' <summary>
