@@ -123,6 +123,7 @@ Public Class Frm_Ouvertures
         ' Récupération des données enregistrées
         For i As Integer = 0 To 3
             MyOpenParoi(i) = MyBatiment.Ouvertures(i)
+            MyOpenParoi(i).Ouvertures = New List(Of struc_Ouverture)(MyBatiment.Ouvertures(i).Ouvertures)
         Next
         ' Initialisation de la fenêtre
         txt_AireTotale.ReadOnly = True
@@ -689,10 +690,14 @@ Public Class Frm_Ouvertures
         End If
         ' The arrow starts at xRef and points along kSigne, half its own length below ground
         ' level.
-        AddFleche(MyGr, New Drawing.Pen(MyColor), xRef, -dCar / 2, xRef + kSigne * dCar, -dCar / 2, MyParAff, False, True)
+        Using MyPen As New Drawing.Pen(MyColor)
+            AddFleche(MyGr, MyPen, xRef, -dCar / 2, xRef + kSigne * dCar, -dCar / 2, MyParAff, False, True)
+        End Using
         '
-        AddTexte(MyGr, New Drawing.SolidBrush(MyColor), MyexTxt, _
-            New System.Drawing.Font("arial", 6), xRef + kSigne * dCar, -dCar / 2, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+        Using MyBrush As New Drawing.SolidBrush(MyColor), MyFont As New System.Drawing.Font("arial", 6)
+            AddTexte(MyGr, MyBrush, MyexTxt, _
+                MyFont, xRef + kSigne * dCar, -dCar / 2, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+        End Using
 
     End Sub
 
@@ -721,5 +726,8 @@ Public Class Frm_Ouvertures
                 AddRectanglePlein(MyGr, MyBrushNonFixe, MyPen, x1, z1, x2, z2, MyParAff, True, True)
             End If
         Next
+        MyBrushNonFixe.Dispose()
+        MyBrushSel.Dispose()
+        MyPen.Dispose()
     End Sub
 End Class
