@@ -10,7 +10,7 @@ Public Class Frm_OuverturesNew
     ''' </summary>
     Private lBuild As Boolean
 
-    Private lFermetureOK As Boolean
+    Private lFermetureOK As Boolean = True
     Private lBtnTouched As Dictionary(Of String, Boolean)
     Private lBtnSelected As Dictionary(Of String, Boolean)
     Private ClrBtnActif As Color = Color.DarkOrange
@@ -422,7 +422,9 @@ Public Class Frm_OuverturesNew
         ' origin is reset to 0.
         Limites.X = 0
         Limites.Y = 0
-        MyGr.FillRectangle(New SolidBrush(ClrFond), Limites)
+        Using brFond As New SolidBrush(ClrFond)
+            MyGr.FillRectangle(brFond, Limites)
+        End Using
         xLeft = 0
         Dim TextSize As Single
         Dim MyPen As Pen
@@ -450,7 +452,9 @@ Public Class Frm_OuverturesNew
         MyPtsFill(0).X = xLeft
         MyPtsFill(0).Y = Limites.Height
         If lSelected Then
-            MyGr.FillPolygon(New SolidBrush(ClrBackG), MyPtsFill)
+            Using brBackG As New SolidBrush(ClrBackG)
+                MyGr.FillPolygon(brBackG, MyPtsFill)
+            End Using
         Else
             ' The gradient runs from the form colour at the top to the panel colour at the bottom.
             Dim MyGradient As New Drawing2D.LinearGradientBrush(New PointF(Limites.Width / 2, PdccUp), New PointF(Limites.Width / 2, Limites.Height), Me.BackColor, ClrBackG)
@@ -500,7 +504,9 @@ Public Class Frm_OuverturesNew
         TextSize = MyGr.MeasureString(Text, MyFont).Height
         wFleche = MyGr.MeasureString(Text, MyFont).Width
         HFleche = TextSize
-        MyGr.DrawString(Text, MyFont, New SolidBrush(ClrTexte), (Limites.Width - wFleche) / 2, PdccUp + (Limites.Height - PdccUp - TextSize) / 2)
+        Using brTexte As New SolidBrush(ClrTexte)
+            MyGr.DrawString(Text, MyFont, brTexte, (Limites.Width - wFleche) / 2, PdccUp + (Limites.Height - PdccUp - TextSize) / 2)
+        End Using
     End Sub
     Private Sub GestionButtons_MouseEnter(ByVal sender As Object, ByVal e As EventArgs) _
     Handles Btn_PignonA.MouseEnter, Btn_PignonX.MouseEnter, Btn_LongPan1.MouseEnter, Btn_LongPanN.MouseEnter
@@ -641,8 +647,10 @@ Public Class Frm_OuverturesNew
         ' CInt(True) is -1. Any nonzero value reads as True here, so gables label the axis "x" and
         ' long walls "y".
         If lPignon Then sNomAxe = "x" Else sNomAxe = "y"
-        AddFleche(MyGr, New Pen(ClrRep), xRef, -dCar / 2, xRef + kSigne * dCar, -dCar / 2, MyParAff, False, True)
-        AddTexte(MyGr, New SolidBrush(ClrRep), sNomAxe, New Font("arial", 6), xRef + kSigne * dCar, -dCar / 2, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+        Using penRep As New Pen(ClrRep), brRep As New SolidBrush(ClrRep), fntRep As New Font("arial", 6)
+            AddFleche(MyGr, penRep, xRef, -dCar / 2, xRef + kSigne * dCar, -dCar / 2, MyParAff, False, True)
+            AddTexte(MyGr, brRep, sNomAxe, fntRep, xRef + kSigne * dCar, -dCar / 2, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+        End Using
     End Sub
     ''' <summary>
     ''' Dessine les ouvertures détaillées
@@ -696,10 +704,12 @@ Public Class Frm_OuverturesNew
             cBegin = Color.LightGray
             cEnd = Color.OrangeRed
             MyPen = New Pen(Color.Red, 2)
-            AddRectanglePlein(MyGr, New Drawing2D.LinearGradientBrush(New PointF(xEcran(MyParAff, xd), yEcran(MyParAff, yh)),
+            Dim brSelected As New Drawing2D.LinearGradientBrush(New PointF(xEcran(MyParAff, xd), yEcran(MyParAff, yh)),
                                                                          New PointF(xEcran(MyParAff, xg), yEcran(MyParAff, yb)),
-                                                                         cBegin, cEnd),
-                                                                         MyPen, xg, yb, xd, yh, MyParAff, True, True)
+                                                                         cBegin, cEnd)
+            AddRectanglePlein(MyGr, brSelected, MyPen, xg, yb, xd, yh, MyParAff, True, True)
+            brSelected.Dispose()
+            MyPen.Dispose()
             'Affichage des carrés permettant de changer de taille.
             '----------------------
             Dim brGris = New SolidBrush(Color.DarkOrange)
@@ -731,6 +741,7 @@ Public Class Frm_OuverturesNew
             End If
             AddRectanglePlein(MyGr, buffBrush, System.Drawing.Pens.Black, xg - dCar / 2, yh - dCar / 2, xg + dCar / 2, yh + dCar / 2, MyParAff, True, True)
             brGris.Dispose()
+            brRed.Dispose()
             AddTexte(MyGr, Brushes.DarkRed, iOuv, MyFontCotation, (xd + xg) / 2, (yh + yb) / 2, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
         ElseIf lTouched Then
             cBegin = Color.LightGray
@@ -741,6 +752,7 @@ Public Class Frm_OuverturesNew
                                                                          cBegin, cEnd)
             AddRectanglePlein(MyGr, brTouched, MyPen, xg, yb, xd, yh, MyParAff, True, True)
             brTouched.Dispose()
+            MyPen.Dispose()
             AddTexte(MyGr, Brushes.DarkRed, iOuv, MyFontCotation, (xd + xg) / 2, (yh + yb) / 2, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
         Else
             MyPen = New Pen(Color.Black)
@@ -751,10 +763,12 @@ Public Class Frm_OuverturesNew
                                                                          cBegin, cEnd)
             AddRectanglePlein(MyGr, brStandard, MyPen, xg, yb, xd, yh, MyParAff, True, True)
             brStandard.Dispose()
+            MyPen.Dispose()
         End If
         If lTouched OrElse lSelected Then
             If lCotation Then
                 Dim pCot = New Pen(Color.DarkRed)
+                Dim brCot As New SolidBrush(pCot.Color)
                 Dim ySec As Double
                 Dim dCarCotExt As Double : dCarCotExt = dCarCot / 4
                 Dim MyFont As Font = New Font("Arial", 7)
@@ -772,20 +786,21 @@ Public Class Frm_OuverturesNew
                     AddFleche(MyGr, pCot, xg, yb, xd, yh, MyParAff, True, True)
                     AddLigne(MyGr, pCot, xd, yh, xd, MyOuv.PosZ - dCarCotExt, MyParAff)
                     txt = GetStringInUnit(MyOuv.PosXY, enu_TypeVariable.Dimension, 4, 2, False)
-                    AddTexte(MyGr, New SolidBrush(pCot.Color), txt, MyFont, (xg + xd) / 2, ySec, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+                    AddTexte(MyGr, brCot, txt, MyFont, (xg + xd) / 2, ySec, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
                 End If
                 xg = xd + kSigne * MyOuv.Largeur
                 AddLigne(MyGr, pCot, xg, yb, xg, MyOuv.PosZ - dCarCotExt, MyParAff)
                 AddFleche(MyGr, pCot, xg, yb, xd, yh, MyParAff, True, True)
                 txt = GetStringInUnit(MyOuv.Largeur, enu_TypeVariable.Dimension, 4, 2, False)
-                AddTexte(MyGr, New SolidBrush(pCot.Color), txt, MyFont, (xg + xd) / 2, ySec, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+                AddTexte(MyGr, brCot, txt, MyFont, (xg + xd) / 2, ySec, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
                 Dim xld As Double = wParoi
                 xd = xRef + kSigne * xld
                 AddLigne(MyGr, pCot, xd, yh - dCarCotExt, xd, yh + dCarCotExt, MyParAff)
                 AddFleche(MyGr, pCot, xg, yb, xd, yh, MyParAff, True, True)
                 txt = GetStringInUnit(xld - MyOuv.PosXY - MyOuv.Largeur, enu_TypeVariable.Dimension, 4, 2, False)
-                AddTexte(MyGr, New SolidBrush(pCot.Color), txt, MyFont, (xg + xd) / 2, ySec, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+                AddTexte(MyGr, brCot, txt, MyFont, (xg + xd) / 2, ySec, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
                 pCot.Dispose()
+                brCot.Dispose()
                 MyFont.Dispose()
             End If
 
