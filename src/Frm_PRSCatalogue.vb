@@ -42,7 +42,22 @@ Public Class Frm_PRSCatalogue
     ''' </summary>
     Private MySection As cls_Section
     Private MyParAff As struc_Affichage
-    Private DecalLabel As Double = Me.CreateGraphics.MeasureString("1000", New Font("Arial", 8)).Width
+    Private DecalLabel As Double = MeasureDecalLabel()
+
+    Private Function MeasureDecalLabel() As Double
+        Using g As Graphics = Me.CreateGraphics(), f As New Font("Arial", 8)
+            Return g.MeasureString("1000", f).Width
+        End Using
+    End Function
+
+    Private Sub RemoveRowByKey(ByVal grid As DataGridView, ByVal col As Integer, ByVal key As String)
+        For i As Integer = 0 To grid.RowCount - 1
+            If CStr(grid(col, i).Value) = key Then
+                grid.Rows.RemoveAt(i)
+                Exit Sub
+            End If
+        Next
+    End Sub
 
 #Region "Language Management"
     Private Sub GestionLangue()
@@ -202,8 +217,8 @@ Public Class Frm_PRSCatalogue
         Dim i As Integer = 0
 
         grid_Series.Rows.Clear()
-        ' Row order is the dictionary enumeration order, and btn_Series_RemoveAll relies on grid
-        ' row i matching the i-th entry. Column 0 is a 1-based number; column 1 is the series key
+        ' Row order is the dictionary enumeration order at fill time; later adds and removals
+        ' can make them differ. Column 0 is a 1-based number; column 1 is the series key
         ' used for every lookup.
         For Each myKVP In CataloguePRS
 
@@ -502,9 +517,8 @@ Public Class Frm_PRSCatalogue
             SerieNoRemoveList = New List(Of String)
             NoRemove = False
 
-            ' Num_Serie tracks the grid row of the current entry. When a row is removed, the next
-            ' one moves up, so the index steps back. With rows A, B, C and only A used: A stays at
-            ' row 0, B is removed from row 1, and C, now at row 1, is removed there too.
+            ' Each series removed has its grid row found by key, since the grid order can differ
+            ' from the dictionary order once series have been removed and added.
             Num_Serie = 0
             For Each myKVP In CataloguePRS
                 Num_Serie += 1
@@ -517,7 +531,7 @@ Public Class Frm_PRSCatalogue
                     ' Keys to delete are collected and removed after the loop, because removing
                     ' from CataloguePRS while enumerating it would throw.
                     SerieNoRemoveList.Add(myKVP.Key)
-                    grid_Series.Rows.RemoveAt(Num_Serie - 1)
+                    RemoveRowByKey(grid_Series, 1, myKVP.Key)
                     Num_Serie -= 1
                 End If
             Next
@@ -799,9 +813,7 @@ Public Class Frm_PRSCatalogue
             NoRemove = False
 
             NomSerie = grid_Series(1, grid_Series.SelectedRows(0).Index).Value
-            ' Same row tracking as in btn_Series_RemoveAll, against the profile grid. It relies on
-            ' the grid rows being in the enumeration order of the series' PRS, as
-            ' Fill_grid_Profiles writes them.
+            ' As in btn_Series_RemoveAll, each profile removed has its grid row found by key.
             Num_Profil = 0
             For Each myKVP In CataloguePRS(NomSerie).PRS
                 Num_Profil += 1
@@ -814,7 +826,7 @@ Public Class Frm_PRSCatalogue
                     ' series this way leaves it with no profile, which blocks adding a new series
                     ' and lets OK remove it.
                     ProfileNoRemoveList.Add(myKVP.Key)
-                    grid_Profiles.Rows.RemoveAt(Num_Profil - 1)
+                    RemoveRowByKey(grid_Profiles, 0, myKVP.Key)
                     Num_Profil -= 1
                 End If
             Next
@@ -933,6 +945,7 @@ Public Class Frm_PRSCatalogue
             ' The removal happens before the comparison, so dropping an empty series counts as a
             ' change.
             CataloguePRS.Remove(SerieVide)
+            RemoveRowByKey(grid_Series, 1, SerieVide)
         End If
 
         'test si l'utilisateur a fait une/des modifications
