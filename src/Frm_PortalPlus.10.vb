@@ -85,7 +85,7 @@ Partial Public Class Frm_PortalPlus
                 For iHyp As Integer = 0 To .CasCharges.Count - 1
                     If .CasCharges(iHyp).lActive Then
                         If .CasCharges(iHyp).Type = Enu_TypeCasCharges.Seisme Then
-                            For iCombi = 1 To .CombinaisonsELU.Count - 1
+                            For iCombi = 0 To .CombinaisonsELU.Count - 1
                                 If .CombinaisonsELU(iCombi).lActive Then
                                     If .CombinaisonsELU(iCombi).TypeCombSEISME <> enu_TypeCombSEISME.pasSEIME Then
                                         iNbSeisme = iNbSeisme + 1
@@ -108,8 +108,10 @@ Partial Public Class Frm_PortalPlus
 
             End With
 
-            ' Index 0 is selected without checking the item count.
-            cmb_panelResults_Case.SelectedIndex = 0
+            ' Index 0 is selected only when the list has at least one item.
+            If cmb_panelResults_Case.Items.Count > 0 Then
+                cmb_panelResults_Case.SelectedIndex = 0
+            End If
 
         Else
 
