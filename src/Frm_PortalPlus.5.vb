@@ -145,11 +145,11 @@ Partial Public Class Frm_PortalPlus
         MyGr.DrawString(sProjet, ftGras_Italique, Brushes.Black, xTexte, yTexte)
 
         'logo societe
-        yTexte = M + h_Framecartouche + YTop
+        yTexte = M + h_Framecartouche
         MyGr.DrawLine(penTraitFin, M, yTexte, sWi - M, yTexte)
         xTexte = sWi - M - l_Logo.Width - 2 * Marge
         'ligne verticale 
-        MyGr.DrawLine(penTraitFin, xTexte, M + YTop, xTexte, M + YTop + h_Framecartouche)
+        MyGr.DrawLine(penTraitFin, xTexte, M, xTexte, M + h_Framecartouche)
         ' File.ReadAllBytes throws if either file is absent from the installation folder. Both files
         ' are loaded even though only one is drawn.
         Dim LogoAM As Image = Bitmap.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(RepPORTAL.Installation & "\LogoAM.bmp")))
@@ -158,13 +158,15 @@ Partial Public Class Frm_PortalPlus
             xTexte = sWi - M - l_Logo.Width - Marge
             ' The logo is scaled to the box width with its aspect ratio kept, and centred
             ' vertically on the middle of the title block.
-            yTexte = M + YTop + h_Framecartouche / 2 - (LogoAM.Height / LogoAM.Width) * l_Logo.Width / 2
+            yTexte = M + h_Framecartouche / 2 - (LogoAM.Height / LogoAM.Width) * l_Logo.Width / 2
             MyGr.DrawImage(LogoAM, xTexte, yTexte, l_Logo.Width, CSng(LogoAM.Height / LogoAM.Width * l_Logo.Width))
         Else
             xTexte = sWi - M - l_Logo.Width - Marge
-            yTexte = M + YTop + h_Framecartouche / 2 - (LogoELNEVIK.Height / LogoELNEVIK.Width) * l_Logo.Width / 2
+            yTexte = M + h_Framecartouche / 2 - (LogoELNEVIK.Height / LogoELNEVIK.Width) * l_Logo.Width / 2
             MyGr.DrawImage(LogoELNEVIK, xTexte, yTexte, l_Logo.Width, CSng(LogoELNEVIK.Height / LogoELNEVIK.Width * l_Logo.Width))
         End If
+        LogoAM.Dispose()
+        LogoELNEVIK.Dispose()
         If mnu_View_Display_Results.Checked AndAlso (mnu_Results_N.Checked OrElse mnu_Results_V.Checked OrElse mnu_Results_M.Checked OrElse mnu_Results_DeformedShape.Checked) Then
             Dim ftCasElem As New Font("Arial", 12.0, FontStyle.Bold)
             Dim brCasElem As New SolidBrush(Color.Black)
@@ -182,6 +184,8 @@ Partial Public Class Frm_PortalPlus
             xTexte = (xTexte - MyGr.MeasureString(sCasElem, ftCasElem).Width) / 2
             yTexte = (M + h_Framecartouche + M + h_Text)
             MyGr.DrawString(sCasElem, ftCasElem, brCasElem, xTexte, yTexte)
+            brCasElem.Dispose()
+            ftCasElem.Dispose()
 
             Dim iCpt As Integer = 0
             h_Text = MyGr.MeasureString("A", MyFontNormal).Height
@@ -242,6 +246,8 @@ Partial Public Class Frm_PortalPlus
 
         penTrait.Dispose()
         penTraitFin.Dispose()
+        ftGras_Italique.Dispose()
+        ft.Dispose()
 
     End Sub
 
@@ -300,11 +306,14 @@ Partial Public Class Frm_PortalPlus
                 MyGr.DrawString(Mots(48), ft, brBleu, sWI - 40 - w_Text + w_Fond / 2, 50)
             End If
             penSymbole.Dispose()
+            brushSymbole.Dispose()
         End If
 
         brBleu.Dispose()
         brVert.Dispose()
         brRouge.Dispose()
+        ft.Dispose()
+        ftGras.Dispose()
 
     End Sub
 
