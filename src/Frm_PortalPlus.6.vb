@@ -137,7 +137,7 @@ Partial Public Class Frm_PortalPlus
         oOpenFileDialog.InitialDirectory = MyBatiment.DirectoryName
         Dim _DirInfo As New System.IO.DirectoryInfo(RepPORTAL.WorkData)
         Dim _FileInfoArray() As FileInfo = _DirInfo.GetFiles("*." & FileExtensions(0))
-        If _FileInfoArray.GetUpperBound(0) > 0 Then
+        If _FileInfoArray.GetUpperBound(0) >= 0 Then
             oOpenFileDialog.FileName = _FileInfoArray(0).Name
         End If
         If oOpenFileDialog.ShowDialog = Windows.Forms.DialogResult.OK AndAlso oOpenFileDialog.FileName <> String.Empty Then
@@ -472,7 +472,7 @@ fin:
 
         ' The previous selection is kept while it still fits the rebuilt list. Otherwise the first
         ' item is selected.
-        If cmb_LoadCase.Items.Count - 1 < _SelectedIndex Then _SelectedIndex = 0
+        If cmb_LoadCase.Items.Count - 1 < _SelectedIndex Then _SelectedIndex = If(cmb_LoadCase.Items.Count > 0, 0, -1)
         cmb_LoadCase.SelectedIndex = _SelectedIndex
 
         ShowPortalTitle()
