@@ -312,8 +312,10 @@ Partial Public Class Frm_PortalPlus
         ' The three view items are mutually exclusive, so each handler sets all three checks
         ' explicitly.
         mnu_View_View_View3D.Checked = True
+        Toolbar_Zoom_View3D.Checked = True
         mnu_View_View_ViewX.Checked = False
-        mnu_View_View_ViewY.Checked = False
+        Toolbar_Zoom_ViewX.Checked = False
+        UpdateChecked_ViewY(False)
         ' Button visibility depends on the view only on tab 0. Other tabs keep the layout set by
         ' BoutonsPourPortiques.
         If tab_PortalPlus.SelectedIndex = 0 Then
@@ -329,8 +331,10 @@ Partial Public Class Frm_PortalPlus
     ''' ================================================================================
     Private Sub Toolbar_Graphique_ViewX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Toolbar_Zoom_ViewX.Click, mnu_View_View_ViewX.Click
         mnu_View_View_View3D.Checked = False
+        Toolbar_Zoom_View3D.Checked = False
         mnu_View_View_ViewX.Checked = True
-        mnu_View_View_ViewY.Checked = False
+        Toolbar_Zoom_ViewX.Checked = True
+        UpdateChecked_ViewY(False)
         If tab_PortalPlus.SelectedIndex = 0 Then
             BoutonsPourGraphique()
         End If
@@ -344,8 +348,10 @@ Partial Public Class Frm_PortalPlus
     ''' ================================================================================
     Private Sub Toolbar_Graphique_ViewY_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Toolbar_Zoom_ViewY.Click, mnu_View_View_ViewY.Click
         mnu_View_View_View3D.Checked = False
+        Toolbar_Zoom_View3D.Checked = False
         mnu_View_View_ViewX.Checked = False
-        mnu_View_View_ViewY.Checked = True
+        Toolbar_Zoom_ViewX.Checked = False
+        UpdateChecked_ViewY(True)
         If tab_PortalPlus.SelectedIndex = 0 Then
             BoutonsPourGraphique()
         End If
