@@ -49,11 +49,15 @@ Public Class Frm_References
         Me.btn_RemoveLogo.Enabled = System.IO.File.Exists(FilePORTAL.Logo)
 
         If (System.IO.File.Exists(FilePORTAL.Logo)) Then
-            Dim ReadLogo As New System.IO.FileStream(FilePORTAL.Logo, IO.FileMode.Open)
+            Dim ReadLogo As New System.IO.FileStream(FilePORTAL.Logo, IO.FileMode.Open, IO.FileAccess.Read)
 
-            Me.pic_logo.Image = System.Drawing.Image.FromStream(ReadLogo)
-
-            ReadLogo.Close()
+            Try
+                Me.pic_logo.Image = System.Drawing.Image.FromStream(ReadLogo)
+            Catch ex As Exception
+                Me.pic_logo.Image = Nothing
+            Finally
+                ReadLogo.Close()
+            End Try
         Else
             Me.pic_logo.Image = Nothing
         End If
@@ -137,11 +141,13 @@ Public Class Frm_References
                 ' new selection.
                 System.IO.File.Copy(myDialog.FileName, FilePORTAL.Logo, True)
 
-                Dim ReadLogo As New System.IO.FileStream(FilePORTAL.Logo, IO.FileMode.Open)
+                Dim ReadLogo As New System.IO.FileStream(FilePORTAL.Logo, IO.FileMode.Open, IO.FileAccess.Read)
 
-                Me.pic_logo.Image = System.Drawing.Image.FromStream(ReadLogo)
-
-                ReadLogo.Close()
+                Try
+                    Me.pic_logo.Image = System.Drawing.Image.FromStream(ReadLogo)
+                Finally
+                    ReadLogo.Close()
+                End Try
                 Me.pic_logo.Invalidate()
 
                 Me.btn_RemoveLogo.Enabled = True
