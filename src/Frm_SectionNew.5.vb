@@ -83,6 +83,9 @@ Partial Public Class Frm_SectionNew
             ' The length unit has to be restored before leaving early too; otherwise the rest of
             ' the program would keep working in millimetres.
             InfoUnit.indUnitLongueur = indUnitLongueur
+            MyFontTitre.Dispose()
+            MyPen.Dispose()
+            MyStrokeBrush.Dispose()
             Exit Sub
         End If
 
@@ -223,6 +226,7 @@ Partial Public Class Frm_SectionNew
 
         Dim MyPen As Pen
         Dim MyPenBlack As Pen
+        Dim MyBrush As SolidBrush
 
         'On établit le nombre de plages à tracer
         nb_plages = Plages.Count
@@ -231,6 +235,7 @@ Partial Public Class Frm_SectionNew
         '----------------------
         MyPen = New Pen(MyColor, iEp)
         MyPenBlack = New Pen(Color.Black, 0.75)
+        MyBrush = New SolidBrush(MyColor)
 
         If lSelect Then
             ' Each plage holds its Fy from its own Ep up to the next plage's Ep, and the last one
@@ -283,7 +288,7 @@ Partial Public Class Frm_SectionNew
             For i = 0 To nb_plages - 2
                 zCaption = Format(Plages.Item(i).Fy, "0")
                 Call AddTexte(MyGr,
-                              New SolidBrush(MyColor),
+                              MyBrush,
                               zCaption, MyFontCotation,
                               (Plages.Item(i).Ep + Plages.Item(i + 1).Ep) / 2, kFact * Plages.Item(i).Fy,
                               0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
@@ -291,7 +296,7 @@ Partial Public Class Frm_SectionNew
 
             zCaption = Format(Plages(nb_plages - 1).Fy, "0")
             Call AddTexte(MyGr,
-                          New SolidBrush(MyColor),
+                          MyBrush,
                           zCaption,
                           MyFontCotation,
                           (EpMax + Plages(nb_plages - 1).Ep) / 2,
@@ -305,7 +310,7 @@ Partial Public Class Frm_SectionNew
                 ' millimetres, like the t (mm) axis.
                 zCaption = GetStringWithUnit(Plages(j).Ep / kUnitLongueur(enu_UnitLongueur.mm), enu_TypeVariable.SansDimension, False)
                 Call AddTexte(MyGr,
-                              New SolidBrush(Color.Black),
+                              Brushes.Black,
                               zCaption, MyFontCotation,
                               Plages(j).Ep,
                               0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
@@ -313,12 +318,16 @@ Partial Public Class Frm_SectionNew
 
             zCaption = GetStringWithUnit(EpMax / kUnitLongueur(enu_UnitLongueur.mm), enu_TypeVariable.SansDimension, False)
             Call AddTexte(MyGr,
-                          New SolidBrush(Color.Black),
+                          Brushes.Black,
                           zCaption,
                           MyFontCotation, EpMax,
                           0, 0, RcParAff, HorizontalAlignment.Left, VerticalAlignement.Bottom)
 
         End If
+
+        MyPen.Dispose()
+        MyPenBlack.Dispose()
+        MyBrush.Dispose()
     End Sub
 
     Private Sub DrawEpEtFyCalcul(ByVal MyGr As Graphics,
@@ -336,6 +345,7 @@ Partial Public Class Frm_SectionNew
         Dim MyCol As Color
         Dim MyPen1 As Pen
         Dim MyPen2 As Pen
+        Dim MyBrush As SolidBrush
 
         'On trace ensuite l'épaisseur du profil et la limite élastique calculée associée
         '-------------------------------------------------------------------------------
@@ -345,6 +355,7 @@ Partial Public Class Frm_SectionNew
 
         MyPen1 = New Pen(MyCol, 2)
         MyPen2 = New Pen(MyCol, 2)
+        MyBrush = New SolidBrush(MyCol)
 
         ' A profile thicker than the table's last thickness is drawn dashed. Its yield strength is
         ' then carried horizontally from the end of the table out to the profile thickness.
@@ -354,7 +365,7 @@ Partial Public Class Frm_SectionNew
 
         eLabel = GetStringWithUnit(EpProf / kUnitLongueur(enu_UnitLongueur.mm), enu_TypeVariable.SansDimension, False)
 
-        Call AddTexte(MyGr, New SolidBrush(MyCol), eLabel, MyFont, EpProf, 0, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
+        Call AddTexte(MyGr, MyBrush, eLabel, MyFont, EpProf, 0, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Top)
 
         Call AddLigne(MyGr, MyPen2, EpProf, 0, EpProf, kFact * FyCalcul, RcParAff)
 
@@ -363,10 +374,11 @@ Partial Public Class Frm_SectionNew
         eLabel = "t = " & GetStringWithUnit(EpProf / kUnitLongueur(enu_UnitLongueur.mm), enu_TypeVariable.SansDimension, False) &
                  " mm   -  fy = " & Format(FyCalcul, "0") & " MPa"
 
-        Call AddTexte(MyGr, New SolidBrush(MyCol), eLabel, MyFont, xBoni, zBoni, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Bottom)
+        Call AddTexte(MyGr, MyBrush, eLabel, MyFont, xBoni, zBoni, 0, RcParAff, HorizontalAlignment.Center, VerticalAlignement.Bottom)
 
         MyPen1.Dispose()
         MyPen2.Dispose()
+        MyBrush.Dispose()
 
     End Sub
     Private Sub ExtraitValeursEnveloppeAciers(ByVal Nuance As String,
@@ -379,16 +391,18 @@ Partial Public Class Frm_SectionNew
         EpMax = 0
         VMax = 0
 
+        Dim lEpMinSet As Boolean = False
+
         ' The envelope covers every quality and curve of the grade, not only the selected one, so
         ' the axes stay the same when the user switches quality or curve.
         For Each kvp As KeyValuePair(Of String, strucQualite) In NewSteelBase.Grades.Item(Nuance).Qualites
             Dim MyQualIndex As strucQualite = kvp.Value
             For Each kvp2 As KeyValuePair(Of String, strucReduction) In MyQualIndex.ReductionCurv
 
-                ' An EpMin of 0 counts as "not yet set", so the first curve's starting thickness
-                ' seeds the minimum.
-                If EpMin = 0 Then
+                ' The first curve's starting thickness seeds the minimum.
+                If Not lEpMinSet Then
                     EpMin = kvp2.Value.Plages.Item(0).Ep
+                    lEpMinSet = True
                 Else
                     EpMin = Math.Min(EpMin, kvp2.Value.Plages.Item(0).Ep)
                 End If
