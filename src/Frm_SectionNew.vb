@@ -75,7 +75,13 @@ Partial Public Class Frm_SectionNew
     'Paramètres d'affichage
     Dim MyParAff As struc_Affichage
     'Ecart entre le début de la page et le premier label
-    Dim DecalLabel As Double = CreateGraphics.MeasureString("1000", New Font("Arial", 8)).Width
+    Dim DecalLabel As Double = MeasureDecalLabel()
+
+    Private Function MeasureDecalLabel() As Double
+        Using g As Graphics = CreateGraphics(), f As New Font("Arial", 8)
+            Return g.MeasureString("1000", f).Width
+        End Using
+    End Function
     'Couleur grade des grid steel
     Dim ColorGrade As Color = Color.Crimson
     'Couleur des cellule High Impact
