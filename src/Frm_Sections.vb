@@ -460,6 +460,7 @@ Public Class Frm_Sections
                     iRow = ind - 1
                 End If
                 ' Raffraichissement tableau
+                grid_Sections(col_Type.Index, iRow).Value = grid_Sections(col_Type.Index, ind).Value
                 grid_Sections(col_Section.Index, iRow).Value = grid_Sections(col_Section.Index, ind).Value
                 grid_Sections(col_SteelGrade.Index, iRow).Value = grid_Sections(col_SteelGrade.Index, ind).Value
                 grid_Sections(col_Quality.Index, iRow).Value = grid_Sections(col_Quality.Index, ind).Value
