@@ -102,5 +102,6 @@ Public Class Frm_SplashScreen
         MyBrushCopyright.Dispose()
         MyBrushTitle2.Dispose()
         MyBrushTitle1.Dispose()
+        MyBrushBandeau.Dispose()
     End Sub
 End Class
