@@ -369,6 +369,9 @@ Public Class Frm_Supports
     ''' one floor beam and one ridge column, this gives 6 + 2 + 1 + 2 = 11 rows.
     ''' </summary>
     Private Sub Remplir_gridConnections()
+        For Each cmb As ComboBox In grid_Connections.Controls.OfType(Of ComboBox)().ToList()
+            grid_Connections.Controls.Remove(cmb)
+        Next
         grid_Connections.Rows.Clear()
         Dim RowIndex As Integer = (-1)
         Dim i As Integer
