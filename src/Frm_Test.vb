@@ -452,20 +452,24 @@ Public Class Frm_Test
         '------------------------------------------------------------------------------------------------
         'Ajout de l'Id
         Texte = Departements(iDep).Id & " - " & Departements(iDep).Label
-        Call AddTexte(MyGr, New SolidBrush(Pen.Color), Texte, Font, _
-                      Departements(iDep).Centre.X, Departements(iDep).Centre.Y, 0, MyParAff, _
-                        HorizontalAlignment.Center, VerticalAlignement.Middle)
+        Using Brosse As New SolidBrush(Pen.Color)
+            Call AddTexte(MyGr, Brosse, Texte, Font, _
+                          Departements(iDep).Centre.X, Departements(iDep).Centre.Y, 0, MyParAff, _
+                            HorizontalAlignment.Center, VerticalAlignement.Middle)
+        End Using
         '--------------------------------------------------------------------------------------------------------
         MyPen = New Pen(Color.DarkRed, 1)
         With Departements(iDep)
-            For i = 0 To .Contour.Count - 1
-                ' The circle radius is a fifth of the division's RayonG.
-                Call AddCercle(MyGr, MyPen, .Contour(i).X, .Contour(i).Y, .RayonG / 5, MyParAff)
-                'Ajout du label de chaque point
-                Call AddTexte(MyGr, New SolidBrush(MyPen.Color), CType(i + 1, String), Font, _
-                              .Contour(i).X + .RayonG / 5, .Contour(i).Y, 0, MyParAff, _
-                                HorizontalAlignment.Left, VerticalAlignement.Middle)
-            Next
+            Using BrossePoint As New SolidBrush(MyPen.Color)
+                For i = 0 To .Contour.Count - 1
+                    ' The circle radius is a fifth of the division's RayonG.
+                    Call AddCercle(MyGr, MyPen, .Contour(i).X, .Contour(i).Y, .RayonG / 5, MyParAff)
+                    'Ajout du label de chaque point
+                    Call AddTexte(MyGr, BrossePoint, CType(i + 1, String), Font, _
+                                  .Contour(i).X + .RayonG / 5, .Contour(i).Y, 0, MyParAff, _
+                                    HorizontalAlignment.Left, VerticalAlignement.Middle)
+                Next
+            End Using
         End With
         '-------------------------------------------------------------------------------------------------
         Pen.Dispose()
@@ -601,7 +605,7 @@ Public Class Frm_Test
         End If
         'Si click on affiche en rouge
         If iClick <> -1 Then
-            Departements(iClick).Draw(MyGr, MyParAff, New Pen(Color.Red, 2), iMeth)
+            Departements(iClick).Draw(MyGr, MyParAff, PenClick, iMeth)
         End If
         '----------------------------------------------------------------------------------------------
         For iDep = 0 To Departements.Count - 1
@@ -623,6 +627,8 @@ Public Class Frm_Test
         Next
         'Fin de la boucle Affichage : Liberation objet
         PenClick.Dispose()
+        MyPen.Dispose()
+        PenSelect.Dispose()
         Select Case Remplissage
             Case Enu_Remplissage.Vent
                 DrawLegende(MyGr, sWI, sHI, DicoColorVent)
@@ -654,7 +660,9 @@ Public Class Frm_Test
         rMarge = rRectangle / 2
         rKey = sHI - rRectangle - rRectangle / 2
         For Each kv As Generic.KeyValuePair(Of String, Color) In MyDico
-            MyGr.FillRectangle(New SolidBrush(kv.Value), rMarge, rKey, rRectangle, rRectangle)
+            Using BrosseLegende As New SolidBrush(kv.Value)
+                MyGr.FillRectangle(BrosseLegende, rMarge, rKey, rRectangle, rRectangle)
+            End Using
             MyGr.DrawRectangle(Pens.Black, rMarge, rKey, rRectangle, rRectangle)
             MyGr.DrawString(kv.Key, MyFont, Brushes.Black, CType(rMarge + rRectangle * 1.2, Single), rKey + rRectangle / 2)
             rKey = rKey - rRectangle
