@@ -48,7 +48,7 @@ Module Mod_AccesFichiers
     'Subroutine qui écrit le fichier de nom FileName à partir des lignes de Lines
     '=====================================================================================
     Public Sub EcrireFile(ByVal FileName As String, ByRef Lines As List(Of String))
-        Dim MyStreamWriter As System.IO.StreamWriter
+        Dim MyStreamWriter As System.IO.StreamWriter = Nothing
         Dim i As Integer
         Try
             ' False overwrites an existing file instead of appending to it.
@@ -60,6 +60,11 @@ Module Mod_AccesFichiers
         Catch
             MessageBox.Show("Erreur Lecture Fichier " & FileName)
         Finally
+            ' Close flushes, so after a failed write it can fail again; the error is already shown.
+            Try
+                If MyStreamWriter IsNot Nothing Then MyStreamWriter.Close()
+            Catch
+            End Try
         End Try
     End Sub
     '=====================================================================================
