@@ -583,12 +583,12 @@ Module Mod_CalculNeige
                             ChargeL.Pos1 = 0
                             ChargeL.Pos2 = xs - Longueurs(0)
                             ChargeL.q1 = (QAcro_Av1 / LD1) * (LD1 - Longueurs(0))
-                            ChargeL.q2 = sLoad * MuAVp2
+                            ChargeL.q2 = ((sLoad * MuAVp2) / (Longueurs(0) + Longueurs(1))) * xs
                             ChargeVL.Charges.Add(ChargeL)
                             If MuAVp2 > Constants.ZERO Then
                                 ChargeL.Pos1 = xs - Longueurs(0)
                                 ChargeL.Pos2 = Longueurs(1)
-                                ChargeL.q1 = sLoad * MuAVp2
+                                ChargeL.q1 = ((sLoad * MuAVp2) / (Longueurs(0) + Longueurs(1))) * xs
                                 ChargeL.q2 = sLoad * MuAVp2
                                 ChargeVL.Charges.Add(ChargeL)
                             End If
@@ -603,8 +603,8 @@ Module Mod_CalculNeige
                         ChargeVL.Charges.Clear()
                         ChargeL.Pos1 = 0
                         ChargeL.Pos2 = Longueurs(iV(2))
-                        ChargeL.q1 = QAcro_Av1
-                        ChargeL.q2 = (QAcro_Av1 / (Longueurs(iV(2)) + Longueurs(iV(3)))) * Longueurs(iV(3))
+                        ChargeL.q1 = sLoad * MuAVp2
+                        ChargeL.q2 = (sLoad * MuAVp2 / (Longueurs(iV(2)) + Longueurs(iV(3)))) * Longueurs(iV(3))
                         ChargeVL.Charges.Add(ChargeL)
                         AjouteChargeVersant(Charges, ChargeVL)
 
@@ -612,7 +612,7 @@ Module Mod_CalculNeige
                         ChargeVL.Charges.Clear()
                         ChargeL.Pos1 = 0
                         ChargeL.Pos2 = Longueurs(iV(3))
-                        ChargeL.q1 = (QAcro_Av1 / (Longueurs(iV(2)) + Longueurs(iV(3)))) * Longueurs(iV(3))
+                        ChargeL.q1 = (sLoad * MuAVp2 / (Longueurs(iV(2)) + Longueurs(iV(3)))) * Longueurs(iV(3))
                         ChargeL.q2 = 0
                         ChargeVL.Charges.Add(ChargeL)
                         AjouteChargeVersant(Charges, ChargeVL)
@@ -639,11 +639,11 @@ Module Mod_CalculNeige
                                 ChargeL.Pos1 = 0
                                 ChargeL.q1 = (sLoad * MuAVp2 / (Longueurs(iV(2)) + Longueurs(iV(3)))) * Longueurs(iV(3))
                                 ChargeL.Pos2 = Longueurs(iV(3)) - xs
-                                ChargeL.q2 = sLoad * MuAVp2
+                                ChargeL.q2 = (sLoad * MuAVp2 / (Longueurs(iV(2)) + Longueurs(iV(3)))) * xs
                                 ChargeVL.Charges.Add(ChargeL)
                             End If
                             ChargeL.Pos1 = Longueurs(iV(3)) - xs
-                            ChargeL.q1 = sLoad * MuAVp2
+                            ChargeL.q1 = (sLoad * MuAVp2 / (Longueurs(iV(2)) + Longueurs(iV(3)))) * xs
                             ChargeL.Pos2 = Longueurs(iV(3))
                             ChargeL.q2 = QAcro_Av2
                             ChargeVL.Charges.Add(ChargeL)
@@ -655,11 +655,11 @@ Module Mod_CalculNeige
                                 ChargeL.Pos1 = 0
                                 ChargeL.q1 = sLoad * MuAVp2
                                 ChargeL.Pos2 = Longueurs(iV(2)) + Longueurs(iV(3)) - xs
-                                ChargeL.q2 = sLoad * MuAVp2
+                                ChargeL.q2 = (sLoad * MuAVp2 / (Longueurs(iV(2)) + Longueurs(iV(3)))) * xs
                                 ChargeVL.Charges.Add(ChargeL)
                             End If
                             ChargeL.Pos1 = Longueurs(iV(2)) + Longueurs(iV(3)) - xs
-                            ChargeL.q1 = sLoad * MuAVp2
+                            ChargeL.q1 = (sLoad * MuAVp2 / (Longueurs(iV(2)) + Longueurs(iV(3)))) * xs
                             ChargeL.Pos2 = Longueurs(iV(2))
                             ChargeL.q2 = QAcro_Av2 / LD2 * (LD2 - Longueurs(iV(3)))
                             ChargeVL.Charges.Add(ChargeL)
@@ -892,12 +892,12 @@ Module Mod_CalculNeige
                     ChargeL.Pos1 = 0
                     ChargeL.Pos2 = LD1 - xs
                     ChargeL.q1 = MuAcg * sLoad
-                    ChargeL.q2 = MuAcg * sLoad * (LD1 - xs) / LD1
+                    ChargeL.q2 = MuAcg * sLoad * xs / LD1
                     ChargeVL.Charges.Add(ChargeL)
                     If LD1 - xs < Longueurs(0) Then
                         ChargeL.Pos1 = LD1 - xs
                         ChargeL.Pos2 = Longueurs(0)
-                        ChargeL.q1 = MuAcg * sLoad * (LD1 - xs) / LD1
+                        ChargeL.q1 = MuAcg * sLoad * xs / LD1
                         ChargeL.q2 = MuAcd * sLoad * (LD2 - Longueurs(1)) / LD2
                         ChargeVL.Charges.Add(ChargeL)
                     End If
@@ -1195,7 +1195,7 @@ Module Mod_CalculNeige
                     ChargeL.Pos1 = Longueurs(ChargeVL.iVersant) - LongueurD
                     ChargeL.Pos2 = Longueurs(ChargeVL.iVersant)
                     ChargeL.q1 = sLoadKD - sLoadK
-                    ChargeL.q2 = mu1 - sLoadK
+                    ChargeL.q2 = 0
                     ChargeVL.Charges.Add(ChargeL)
                 End If
             Else
