@@ -3383,7 +3383,7 @@ Module Mod_CalculVent
             MyZone.IndVersant = IndVersant
             MyZone.AlphaVersant = Alpha
             GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, True, MyZone.Cpe10)
-            GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, True, MyZone.Cpe1)
+            GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, False, MyZone.Cpe1)
             ZonesToit.Add(MyZone)
 
             MyZone.Label = "F"
@@ -3394,7 +3394,7 @@ Module Mod_CalculVent
             MyZone.IndVersant = IndVersant
             MyZone.AlphaVersant = Alpha
             GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, True, MyZone.Cpe10)
-            GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, True, MyZone.Cpe1)
+            GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, False, MyZone.Cpe1)
             ZonesToit.Add(MyZone)
 
             MyZone.Cpe1 = New List(Of Double)()
@@ -3407,7 +3407,7 @@ Module Mod_CalculVent
             MyZone.IndVersant = IndVersant
             MyZone.AlphaVersant = Alpha
             GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, True, MyZone.Cpe10)
-            GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, True, MyZone.Cpe1)
+            GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, False, MyZone.Cpe1)
             ZonesToit.Add(MyZone)
         End If
 
@@ -3426,7 +3426,7 @@ Module Mod_CalculVent
         MyZone.IndVersant = IndVersant
         MyZone.AlphaVersant = Alpha
         GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, True, MyZone.Cpe10)
-        GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, True, MyZone.Cpe1)
+        GetCpeToitureMonoPente(Alpha, MyZone.Label, lVentRiveBasse, kPond, False, MyZone.Cpe1)
         ZonesToit.Add(MyZone)
 
     End Sub
@@ -3513,11 +3513,8 @@ Module Mod_CalculVent
                             Cpe.Add(0.7)
                         End If
                     Case "H"
-                        If lCpe10 Then
-                            Cpe.Add(-0.2)
-                        Else
-                            Cpe.Add(0.4)
-                        End If
+                        Cpe.Add(-0.2)
+                        Cpe.Add(0.4)
 
                 End Select
             ElseIf Math.Abs(Alpha - 45.0) < 0.0001 Then
@@ -3919,8 +3916,8 @@ Module Mod_CalculVent
                 AlphaFaitageM = AngleDegre(System.Math.Atan((hFaitage - MyBat.HPoteaux) / dFaitage))
                 AlphaFaitageD = AngleDegre(System.Math.Atan((hFaitage - MyBat.HPoteaux) / (d2 - dFaitage)))
             Else
-                AlphaFaitageD = AngleDegre(System.Math.Atan((hFaitage - MyBat.HPoteaux) / dFaitage))
-                AlphaFaitageM = AngleDegre(System.Math.Atan((hFaitage - MyBat.HPoteaux) / (d2 - dFaitage)))
+                AlphaFaitageM = AngleDegre(System.Math.Atan((hFaitage - MyBat.HPoteaux) / dFaitage))
+                AlphaFaitageD = AngleDegre(System.Math.Atan((hFaitage - MyBat.HPoteaux) / (d2 - dFaitage)))
             End If
 
             InitialiseZonesVentParalleleToitureBiPente(MyBat, AlphaFaitageM, AlphaFaitageD, iVerA, iVerR, _
@@ -4075,7 +4072,7 @@ Module Mod_CalculVent
     End Sub
     ''' <summary>
     ''' Coefficients for wind along the ridge, with the same clamping at the row ends as the
-    ''' duopitch case and no kPond. The bracketing row is searched by absolute pitch.
+    ''' duopitch case and no kPond. The bracketing row is searched by signed pitch.
     ''' </summary>
     Public Sub GetCpeToitureBiPenteParallele(ByVal Alpha As Double, _
                                              ByVal Zone As String, _
@@ -4114,8 +4111,8 @@ Module Mod_CalculVent
             Cpe2 = New List(Of Double)()
             lIntKCoin = False
             iA = 0
-            While iA < iAlpha - 1 And lIntKCoin = False
-                If Math.Abs(Alpha) <= Math.Abs(AlphaRef(iA + 1)) Then
+            While iA <= iAlpha - 1 And lIntKCoin = False
+                If Alpha <= AlphaRef(iA + 1) Then
                     lIntKCoin = True
                 Else
                     iA = iA + 1
