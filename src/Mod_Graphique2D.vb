@@ -379,6 +379,7 @@ Friend Module Mod_Graphique2D
         ' its width and VMini is its height.
         HCote = MyGr.MeasureString("555.5", MyFont).Width
         VMini = MyGr.MeasureString("555.5", MyFont).Height
+        MyFont.Dispose()
 
         MyAffichage.CRed = 1
         ParametresAffichage(MyAffichage, 0, 0, MyBuilding.Largeur, MyPortique.HauteurMax(MyBuilding.HPoteaux, MyBuilding.HAcrotere), sWI, sHI)
@@ -397,7 +398,7 @@ Friend Module Mod_Graphique2D
                 ParametresAffichage(MyAffichage, -(1 + AmplifyDiagrams) * VMini / MyAffichage.CRed, _
                                                         -7 * VMini / MyAffichage.CRed, _
                                                         MyBuilding.Largeur + (2 * AmplifyDiagrams - 1) * VMini / MyAffichage.CRed, _
-                                                        MyBuilding.Portiques(0).HauteurMax(MyBuilding.HPoteaux, MyBuilding.HAcrotere) + (8 + AmplifyDiagrams) * VMini / MyAffichage.CRed, _
+                                                        MyPortique.HauteurMax(MyBuilding.HPoteaux, MyBuilding.HAcrotere) + (8 + AmplifyDiagrams) * VMini / MyAffichage.CRed, _
                                                         sWI, sHI)
             ElseIf FenetreActuelle = Enu_FenetreActuelle.Charges Then
                 ' The loads window reserves the width of a dimension text on the right and 14 text
@@ -405,20 +406,20 @@ Friend Module Mod_Graphique2D
                 ParametresAffichage(MyAffichage, -7 * VMini / MyAffichage.CRed, _
                                                         -7 * VMini / MyAffichage.CRed, _
                                                         MyBuilding.Largeur + (7 * VMini + HCote) / MyAffichage.CRed, _
-                                                        MyBuilding.Portiques(0).HauteurMax(MyBuilding.HPoteaux, MyBuilding.HAcrotere) + 14 * VMini / MyAffichage.CRed, _
+                                                        MyPortique.HauteurMax(MyBuilding.HPoteaux, MyBuilding.HAcrotere) + 14 * VMini / MyAffichage.CRed, _
                                                         sWI, sHI)
             ElseIf lCotation Then
                 ParametresAffichage(MyAffichage, -7 * VMini / MyAffichage.CRed, _
                                                        -7 * VMini / MyAffichage.CRed, _
                                                        MyBuilding.Largeur + (7 * VMini + HCote) / MyAffichage.CRed, _
-                                                       MyBuilding.Portiques(0).HauteurMax(MyBuilding.HPoteaux, MyBuilding.HAcrotere) + 9 * VMini / MyAffichage.CRed, _
+                                                       MyPortique.HauteurMax(MyBuilding.HPoteaux, MyBuilding.HAcrotere) + 9 * VMini / MyAffichage.CRed, _
                                                        sWI, sHI)
             Else
                 ' Without dimensions, only 4 text lines are reserved above and below.
                 ParametresAffichage(MyAffichage, -7 * VMini / MyAffichage.CRed, _
                                                         -4 * VMini / MyAffichage.CRed, _
                                                         MyBuilding.Largeur + 7 * VMini / MyAffichage.CRed, _
-                                                        MyBuilding.Portiques(0).HauteurMax(MyBuilding.HPoteaux, MyBuilding.HAcrotere) + 4 * VMini / MyAffichage.CRed, _
+                                                        MyPortique.HauteurMax(MyBuilding.HPoteaux, MyBuilding.HAcrotere) + 4 * VMini / MyAffichage.CRed, _
                                                         sWI, sHI)
             End If
             If Math.Abs(MyAffichage.CRed - Percent) < 1 Then Exit For
@@ -451,6 +452,7 @@ Friend Module Mod_Graphique2D
 
         HCote = MyGr.MeasureString("555.5", MyFont).Width
         VMini = MyGr.MeasureString("555.5", MyFont).Height
+        MyFont.Dispose()
 
         MyAffichage.CRed = 1
         ParametresAffichage(MyAffichage, 0, 0, MyBuilding.Longueur, MyBuilding.Portiques(0).HauteurMax(MyBuilding.HPoteaux, MyBuilding.HAcrotere), sWI, sHI)
