@@ -309,7 +309,7 @@ Module Mod_Graphique3D
             MyG3D.AddTraitSimple(xPos + .Bf / 2, yPos + .H / 2 - .Tf, zmin, xPos + .Bf / 2, yPos + .H / 2 - .Tf, zmax, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos - .Tw / 2, yPos - .H / 2 + .Tf, zmin, xPos - .Tw / 2, yPos - .H / 2 + .Tf, zmax, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos - .H / 2 + .Tf, zmin, xPos + .Tw / 2, yPos - .H / 2 + .Tf, zmax, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos - .Tw / 2, yPos + .H / 2 + .Tf, zmin, xPos - .Tw / 2, yPos + .H / 2 + .Tf, zmax, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Tw / 2, yPos + .H / 2 - .Tf, zmin, xPos - .Tw / 2, yPos + .H / 2 - .Tf, zmax, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos + .H / 2 - .Tf, zmin, xPos + .Tw / 2, yPos + .H / 2 - .Tf, zmax, EpTrait, ColorPoteau)
 
             ' Outline of the section at zmin.
@@ -318,13 +318,13 @@ Module Mod_Graphique3D
             MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos - .H / 2 + .Tf, zmin, xPos + .Bf / 2, yPos - .H / 2 + .Tf, zmin, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Bf / 2, yPos - .H / 2 + .Tf, zmin, xPos + .Bf / 2, yPos - .H / 2, zmin, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Bf / 2, yPos - .H / 2, zmin, xPos - .Bf / 2, yPos - .H / 2, zmin, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos - .Bf / 2, yPos + .H / 2, zmin, xPos - .Bf / 2, yPos + .H / 2 + .Tf, zmin, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos - .Bf / 2, yPos + .H / 2 + .Tf, zmin, xPos - .Tw / 2, yPos + .H / 2 + .Tf, zmin, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos + .H / 2 + .Tf, zmin, xPos + .Bf / 2, yPos + .H / 2 + .Tf, zmin, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos + .Bf / 2, yPos + .H / 2 + .Tf, zmin, xPos + .Bf / 2, yPos + .H / 2, zmin, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Bf / 2, yPos + .H / 2, zmin, xPos - .Bf / 2, yPos + .H / 2 - .Tf, zmin, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Bf / 2, yPos + .H / 2 - .Tf, zmin, xPos - .Tw / 2, yPos + .H / 2 - .Tf, zmin, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos + .H / 2 - .Tf, zmin, xPos + .Bf / 2, yPos + .H / 2 - .Tf, zmin, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Bf / 2, yPos + .H / 2 - .Tf, zmin, xPos + .Bf / 2, yPos + .H / 2, zmin, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Bf / 2, yPos + .H / 2, zmin, xPos - .Bf / 2, yPos + .H / 2, zmin, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos - .Tw / 2, yPos - .H / 2 + .Tf, zmin, xPos - .Tw / 2, yPos + .H / 2 + .Tf, zmin, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos - .H / 2 + .Tf, zmin, xPos + .Tw / 2, yPos + .H / 2 + .Tf, zmin, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Tw / 2, yPos - .H / 2 + .Tf, zmin, xPos - .Tw / 2, yPos + .H / 2 - .Tf, zmin, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos - .H / 2 + .Tf, zmin, xPos + .Tw / 2, yPos + .H / 2 - .Tf, zmin, EpTrait, ColorPoteau)
 
             ' Same outline at zmax. Keep this block matching the zmin one except for the z value,
             ' or the two ends of the member will differ.
@@ -333,13 +333,13 @@ Module Mod_Graphique3D
             MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos - .H / 2 + .Tf, zmax, xPos + .Bf / 2, yPos - .H / 2 + .Tf, zmax, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Bf / 2, yPos - .H / 2 + .Tf, zmax, xPos + .Bf / 2, yPos - .H / 2, zmax, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Bf / 2, yPos - .H / 2, zmax, xPos - .Bf / 2, yPos - .H / 2, zmax, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos - .Bf / 2, yPos + .H / 2, zmax, xPos - .Bf / 2, yPos + .H / 2 + .Tf, zmax, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos - .Bf / 2, yPos + .H / 2 + .Tf, zmax, xPos - .Tw / 2, yPos + .H / 2 + .Tf, zmax, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos + .H / 2 + .Tf, zmax, xPos + .Bf / 2, yPos + .H / 2 + .Tf, zmax, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos + .Bf / 2, yPos + .H / 2 + .Tf, zmax, xPos + .Bf / 2, yPos + .H / 2, zmax, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Bf / 2, yPos + .H / 2, zmax, xPos - .Bf / 2, yPos + .H / 2 - .Tf, zmax, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Bf / 2, yPos + .H / 2 - .Tf, zmax, xPos - .Tw / 2, yPos + .H / 2 - .Tf, zmax, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos + .H / 2 - .Tf, zmax, xPos + .Bf / 2, yPos + .H / 2 - .Tf, zmax, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Bf / 2, yPos + .H / 2 - .Tf, zmax, xPos + .Bf / 2, yPos + .H / 2, zmax, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Bf / 2, yPos + .H / 2, zmax, xPos - .Bf / 2, yPos + .H / 2, zmax, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos - .Tw / 2, yPos - .H / 2 + .Tf, zmax, xPos - .Tw / 2, yPos + .H / 2 + .Tf, zmax, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos - .H / 2 + .Tf, zmax, xPos + .Tw / 2, yPos + .H / 2 + .Tf, zmax, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Tw / 2, yPos - .H / 2 + .Tf, zmax, xPos - .Tw / 2, yPos + .H / 2 - .Tf, zmax, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Tw / 2, yPos - .H / 2 + .Tf, zmax, xPos + .Tw / 2, yPos + .H / 2 - .Tf, zmax, EpTrait, ColorPoteau)
         End With
     End Sub
     ''' <summary>
@@ -362,7 +362,7 @@ Module Mod_Graphique3D
             MyG3D.AddTraitSimple(xPos + .Bf / 2, ymin, zPos + .H / 2 - .Tf, xPos + .Bf / 2, ymax, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos - .Tw / 2, ymin, zPos - .H / 2 + .Tf, xPos - .Tw / 2, ymax, zPos - .H / 2 + .Tf, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Tw / 2, ymin, zPos - .H / 2 + .Tf, xPos + .Tw / 2, ymax, zPos - .H / 2 + .Tf, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos - .Tw / 2, ymin, zPos + .H / 2 + .Tf, xPos - .Tw / 2, ymax, zPos + .H / 2 + .Tf, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Tw / 2, ymin, zPos + .H / 2 - .Tf, xPos - .Tw / 2, ymax, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Tw / 2, ymin, zPos + .H / 2 - .Tf, xPos + .Tw / 2, ymax, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
 
             ' Outline at the ymin end: lower flange first, then the upper flange, then the two web
@@ -373,15 +373,15 @@ Module Mod_Graphique3D
             MyG3D.AddTraitSimple(xPos + .Bf / 2, ymin, zPos - .H / 2 + .Tf, xPos + .Bf / 2, ymin, zPos - .H / 2, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Bf / 2, ymin, zPos - .H / 2, xPos - .Bf / 2, ymin, zPos - .H / 2, EpTrait, ColorPoteau)
 
-            MyG3D.AddTraitSimple(xPos - .Bf / 2, ymin, zPos + .H / 2, xPos - .Bf / 2, ymin, zPos + .H / 2 + .Tf, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos - .Bf / 2, ymin, zPos + .H / 2 + .Tf, xPos - .Tw / 2, ymin, zPos + .H / 2 + .Tf, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos + .Tw / 2, ymin, zPos + .H / 2 + .Tf, xPos + .Bf / 2, ymin, zPos + .H / 2 + .Tf, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos + .Bf / 2, ymin, zPos + .H / 2 + .Tf, xPos + .Bf / 2, ymin, zPos + .H / 2, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Bf / 2, ymin, zPos + .H / 2, xPos - .Bf / 2, ymin, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Bf / 2, ymin, zPos + .H / 2 - .Tf, xPos - .Tw / 2, ymin, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Tw / 2, ymin, zPos + .H / 2 - .Tf, xPos + .Bf / 2, ymin, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Bf / 2, ymin, zPos + .H / 2 - .Tf, xPos + .Bf / 2, ymin, zPos + .H / 2, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Bf / 2, ymin, zPos + .H / 2, xPos - .Bf / 2, ymin, zPos + .H / 2, EpTrait, ColorPoteau)
 
-            MyG3D.AddTraitSimple(xPos - .Tw / 2, ymin, zPos - .H / 2 + .Tf, xPos - .Tw / 2, ymin, zPos + .H / 2 + .Tf, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Tw / 2, ymin, zPos - .H / 2 + .Tf, xPos - .Tw / 2, ymin, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
 
-            MyG3D.AddTraitSimple(xPos + .Tw / 2, ymin, zPos - .H / 2 + .Tf, xPos + .Tw / 2, ymin, zPos + .H / 2 + .Tf, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Tw / 2, ymin, zPos - .H / 2 + .Tf, xPos + .Tw / 2, ymin, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
 
             ' Same outline at the ymax end. Keep it matching the ymin block except for the Y
             ' value.
@@ -391,15 +391,15 @@ Module Mod_Graphique3D
             MyG3D.AddTraitSimple(xPos + .Bf / 2, ymax, zPos - .H / 2 + .Tf, xPos + .Bf / 2, ymax, zPos - .H / 2, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Bf / 2, ymax, zPos - .H / 2, xPos - .Bf / 2, ymax, zPos - .H / 2, EpTrait, ColorPoteau)
 
-            MyG3D.AddTraitSimple(xPos - .Bf / 2, ymax, zPos + .H / 2, xPos - .Bf / 2, ymax, zPos + .H / 2 + .Tf, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos - .Bf / 2, ymax, zPos + .H / 2 + .Tf, xPos - .Tw / 2, ymax, zPos + .H / 2 + .Tf, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos + .Tw / 2, ymax, zPos + .H / 2 + .Tf, xPos + .Bf / 2, ymax, zPos + .H / 2 + .Tf, EpTrait, ColorPoteau)
-            MyG3D.AddTraitSimple(xPos + .Bf / 2, ymax, zPos + .H / 2 + .Tf, xPos + .Bf / 2, ymax, zPos + .H / 2, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Bf / 2, ymax, zPos + .H / 2, xPos - .Bf / 2, ymax, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Bf / 2, ymax, zPos + .H / 2 - .Tf, xPos - .Tw / 2, ymax, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Tw / 2, ymax, zPos + .H / 2 - .Tf, xPos + .Bf / 2, ymax, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Bf / 2, ymax, zPos + .H / 2 - .Tf, xPos + .Bf / 2, ymax, zPos + .H / 2, EpTrait, ColorPoteau)
             MyG3D.AddTraitSimple(xPos + .Bf / 2, ymax, zPos + .H / 2, xPos - .Bf / 2, ymax, zPos + .H / 2, EpTrait, ColorPoteau)
 
-            MyG3D.AddTraitSimple(xPos - .Tw / 2, ymax, zPos - .H / 2 + .Tf, xPos - .Tw / 2, ymax, zPos + .H / 2 + .Tf, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos - .Tw / 2, ymax, zPos - .H / 2 + .Tf, xPos - .Tw / 2, ymax, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
 
-            MyG3D.AddTraitSimple(xPos + .Tw / 2, ymax, zPos - .H / 2 + .Tf, xPos + .Tw / 2, ymax, zPos + .H / 2 + .Tf, EpTrait, ColorPoteau)
+            MyG3D.AddTraitSimple(xPos + .Tw / 2, ymax, zPos - .H / 2 + .Tf, xPos + .Tw / 2, ymax, zPos + .H / 2 - .Tf, EpTrait, ColorPoteau)
 
         End With
     End Sub
@@ -459,7 +459,7 @@ Module Mod_Graphique3D
             ' adjusted.
             If MyPortique.Poutres(2 * i).Section.H < MyPortique.Poutres(2 * i + 1).Section.H Then
                 'Poutre à redressement
-                alpha = Atan((MyPortique.HFaitage(i) - MyBatiment.HPoteaux) / (-MyPortique.pFaitage(i) * (MyPortique.yPoteau(i + 1, MyBatiment) - MyPortique.yPoteau(i, MyBatiment)) + MyPortique.Poteaux(i + 1).Section.H / 2))
+                alpha = Atan((MyPortique.HFaitage(i) - MyBatiment.HPoteaux) / (-(1 - MyPortique.pFaitage(i)) * (MyPortique.yPoteau(i + 1, MyBatiment) - MyPortique.yPoteau(i, MyBatiment)) + MyPortique.Poteaux(i + 1).Section.H / 2))
                 ' dz1 is the level of the right rafter's mid-depth at the ridge. The new alpha is
                 ' the slope from the eaves top corner to that point, tilted by Asin(half depth /
                 ' distance) so that the rafter's mid-depth, not its top, passes through it. H2
@@ -570,7 +570,7 @@ Module Mod_Graphique3D
                     ' Short cross lines at (dx1, dz1) mark where the haunch flange meets the
                     ' rafter.
                     MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i).Section.Bf / 2, dx1, dz1, xPos - MyPortique.Poutres(2 * i).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
-                    MyG3D.AddTraitSimple(xPos + MyPortique.Poutres(2 * i).Section.Bf / 2, dx1, dz1, xPos - MyPortique.Poutres(2 * i).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
+                    MyG3D.AddTraitSimple(xPos + MyPortique.Poutres(2 * i).Section.Bf / 2, dx1, dz1, xPos + MyPortique.Poutres(2 * i).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
                 Else
                     ' Haunch without a continuous flange: its inner flange line runs from the
                     ' column face to dy1. The outline is closed at dy1 by a flange-thickness tick.
@@ -646,7 +646,7 @@ Module Mod_Graphique3D
                 MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i).Section.Bf / 2, xjr2, zjr2 + MyPortique.Poutres(2 * i).Section.Tf / Cos(alpha), xPos - MyPortique.Poutres(2 * i).Section.Tw / 2, xjr2, zjr2 + MyPortique.Poutres(2 * i).Section.Tf / Cos(alpha), EpTrait, ColorPoteau)
                 MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i).Section.Tw / 2, xjr2, zjr2 + MyPortique.Poutres(2 * i).Section.Tf / Cos(alpha), xPos - MyPortique.Poutres(2 * i).Section.Tw / 2, yratmax, zbot, EpTrait, ColorPoteau)
                 MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i).Section.Bf / 2, dx1, dz1, xPos - MyPortique.Poutres(2 * i).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
-                MyG3D.AddTraitSimple(xPos + MyPortique.Poutres(2 * i).Section.Bf / 2, dx1, dz1, xPos - MyPortique.Poutres(2 * i).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
+                MyG3D.AddTraitSimple(xPos + MyPortique.Poutres(2 * i).Section.Bf / 2, dx1, dz1, xPos + MyPortique.Poutres(2 * i).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
             End If
 
             ' Right rafter of the bay: it starts at the inner face of column i + 1 and runs back
@@ -739,7 +739,7 @@ Module Mod_Graphique3D
                     MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i + 1).Section.Bf / 2, xjr, zjr + MyPortique.Poutres(2 * i + 1).Section.Tf / Cos(alpha), xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, xjr, zjr + MyPortique.Poutres(2 * i + 1).Section.Tf / Cos(alpha), EpTrait, ColorPoteau)
                     MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, xjr, zjr + MyPortique.Poutres(2 * i + 1).Section.Tf / Cos(alpha), xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, yratmin, ztop, EpTrait, ColorPoteau)
                     MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i + 1).Section.Bf / 2, dx1, dz1, xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
-                    MyG3D.AddTraitSimple(xPos + MyPortique.Poutres(2 * i + 1).Section.Bf / 2, dx1, dz1, xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
+                    MyG3D.AddTraitSimple(xPos + MyPortique.Poutres(2 * i + 1).Section.Bf / 2, dx1, dz1, xPos + MyPortique.Poutres(2 * i + 1).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
                 Else
                     MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i + 1).Section.Bf / 2, xjr, zjr + MyPortique.Poutres(2 * i + 1).Section.Tf / Cos(alpha), xPos - MyPortique.Poutres(2 * i + 1).Section.Bf / 2, dy1, yjr + MyPortique.Poutres(2 * i + 1).Section.Tf / Cos(alpha), EpTrait, ColorPoteau)
                     MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, xjr, zjr + MyPortique.Poutres(2 * i + 1).Section.Tf / Cos(alpha), xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, dy1, yjr + MyPortique.Poutres(2 * i + 1).Section.Tf / Cos(alpha), EpTrait, ColorPoteau)
@@ -809,7 +809,7 @@ Module Mod_Graphique3D
                 MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i + 1).Section.Bf / 2, xjr2, zjr2 + MyPortique.Poutres(2 * i + 1).Section.Tf / Cos(alpha), xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, xjr2, zjr2 + MyPortique.Poutres(2 * i + 1).Section.Tf / Cos(alpha), EpTrait, ColorPoteau)
                 MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, xjr2, zjr2 + MyPortique.Poutres(2 * i + 1).Section.Tf / Cos(alpha), xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, yratmax, zbot, EpTrait, ColorPoteau)
                 MyG3D.AddTraitSimple(xPos - MyPortique.Poutres(2 * i + 1).Section.Bf / 2, dx1, dz1, xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
-                MyG3D.AddTraitSimple(xPos + MyPortique.Poutres(2 * i + 1).Section.Bf / 2, dx1, dz1, xPos - MyPortique.Poutres(2 * i + 1).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
+                MyG3D.AddTraitSimple(xPos + MyPortique.Poutres(2 * i + 1).Section.Bf / 2, dx1, dz1, xPos + MyPortique.Poutres(2 * i + 1).Section.Tw / 2, dx1, dz1, EpTrait, ColorPoteau)
             End If
         Next
 
