@@ -664,6 +664,7 @@ Module Mod_NewDatabase
                     GetProfileBlock(nUnit, ASBi, Profile, lOK, Ht, Bf, Tf, Tw, Rc, iStandard)
                 End If
             Catch ex As Exception
+                lOK = False
             Finally
                 FileClose(nUnit)
             End Try
