@@ -130,12 +130,12 @@ Partial Module Mod_NoteCalcul
                     iDeb = iDebut
                     CCEcrite = False
                     ' A load case gets a row only if at least one combination in this table gives
-                    ' it a coefficient greater than zero. Otherwise no cells are written for it.
+                    ' it a nonzero coefficient. Otherwise no cells are written for it.
                     For h = 0 To Math.Min(nbCCActives - ii * 10, 10) - 1
                         Do Until MyBatiment.Portiques(iPortique).CombinaisonsELS(iDeb).lActive
                             iDeb += 1
                         Loop
-                        If IsGreater(MyBatiment.Portiques(iPortique).CombinaisonsELS(iDeb).Coefficients(nMC), 0) Then
+                        If IsGreater(Math.Abs(MyBatiment.Portiques(iPortique).CombinaisonsELS(iDeb).Coefficients(nMC)), 0) Then
                             CCEcrite = True
                             Exit For
                         End If
