@@ -174,13 +174,13 @@ Partial Module Mod_NoteCalcul
                                         Exit For
                                     End If
                                 Next
-                                If iModes = -1 Then Exit For
+                                Exit For
                             End If
                         Next
-                        ' The scan over combinations stops as soon as a sign-equivalent pair is
-                        ' found, leaving iCombiELUV on the first of the two and iModes on the
-                        ' second.
-                        If iModes > -1 Then Exit For
+                        ' The scan over combinations stops at the first seismic combination found,
+                        ' leaving iCombiELUV on it and iModes on its sign-equivalent partner, or
+                        ' -1 if it has none.
+                        Exit For
                     End If
                 Next
                 If iCombiELUV > -1 Then
@@ -289,6 +289,7 @@ Partial Module Mod_NoteCalcul
                     SauteLigneNdC()
 
 
+                    Mode_Prec = 0
                     For Each Mode In .ResultatsModal.lst_ModesPrisEnCompte_H(iCasCharge)
 
                         AddLigneNDC("\TW2\G" & sTITRES(7) & " " & Mode & "\g :")
@@ -298,7 +299,7 @@ Partial Module Mod_NoteCalcul
                         ' which is not always mode number Mode - 1. Example: T1 = 0.500 s gives
                         ' 0.9T1 = 0.450 s, so T2 = 0.300 s prints "0.300s < 0,9T1 = 0.450s".
                         Periode = .ResultatsModal.Period(iCasCharge, Mode)
-                        If Mode > 1 Then
+                        If Mode_Prec > 0 Then
                             ' The equality test comes first, so a period within IsEqual's
                             ' tolerance of 0.9 times the previous one prints as "= 0,9T" and not
                             ' as "<" or ">".
@@ -384,6 +385,7 @@ Partial Module Mod_NoteCalcul
                         ' MasseModale is reused from the horizontal section, so it must be reset
                         ' before the vertical modes are summed.
                         MasseModale = 0.0
+                        Mode_Prec = 0
                         For Each Mode In .ResultatsModal.lst_ModesPrisEnCompte_V(iCasCharge)
                             MasseModale += .ResultatsModal.RESULTATS.V_MAS_MOD(iCasCharge, Mode)
                         Next
@@ -412,7 +414,7 @@ Partial Module Mod_NoteCalcul
                             AddLigneNDC(TABW3 & sTITRES(5) & ": \T60m\-" & Mode & "\= = " & GetStringWithUnit(.ResultatsModal.V_MasseModale(iCasCharge, Mode), enu_TypeVariable.SansDimension) & " kg")
                             AddLigneNDC("\T60m\-" & Mode & "\=/\SS\sm = " & GetStringWithUnit(.ResultatsModal.V_MasseModale(iCasCharge, Mode) / .ResultatsModal.MasseTotale(iCasCharge) * ALPHACRLIM, enu_TypeVariable.SansDimension))
                             Periode = .ResultatsModal.Period(iCasCharge, Mode)
-                            If Mode > 1 Then
+                            If Mode_Prec > 0 Then
                                 If IsEqual(Periode, 0.9 * Periode_Prec) Then
                                     AddLigneNDC(TABW3 & sTITRES(3) & ": \T60T\-" & Mode & "\= = 0,9T\-" & Mode_Prec & "\= = " & Format(0.9 * Periode_Prec, "0.000") & "s")
                                 ElseIf IsSmaller(Periode, 0.9 * Periode_Prec) Then
