@@ -127,7 +127,7 @@ Partial Module Mod_NoteCalcul
 
             lPremierAlphaCr = True 'Flag du premier Alpha Cr au moyen duquel rechercher l'alpha critique minimal
             lImperfection = False 'Détermine si les imperfections globales ont été prises en compte et doivent apparaître en bas de page
-            lAttentionAlphaCrDepasseLimite = False  'Détermine si la valeur de l'alpha cr min n'a pas convergé
+            lAttentionAlphaCrDepasseLimite = False  'Détermine si une valeur de l'alpha cr n'a pas convergé
             For iCombi = 0 To Objet.CombinaisonsELU.Count - 1
                 If Objet.CombinaisonsELU(iCombi).lActive Then
                     'Identification du alphacrmin
@@ -135,9 +135,9 @@ Partial Module Mod_NoteCalcul
                         alphaCrMin = Objet.CombinaisonsELU(iCombi).AlphaCr
                         iCombiMin = iCombi
                         lPremierAlphaCr = False
-                        ' Si la valeur de l'alpha cr n'a pas convergé et est inférieure à la limite, on fait noter que la valeur de alpha cr min n'a pas convergé. 
-                        If Objet.CombinaisonsELU(iCombi).lAlphaCrConverge = False AndAlso IsSmaller(Objet.CombinaisonsELU(iCombi).AlphaCr, ALPHACRLIM) Then lAttentionAlphaCrDepasseLimite = True
                     End If
+                    ' Si la valeur de l'alpha cr n'a pas convergé et est inférieure à la limite, on fait noter que la valeur de alpha cr n'a pas convergé. 
+                    If Objet.CombinaisonsELU(iCombi).lAlphaCrConverge = False AndAlso IsSmaller(Objet.CombinaisonsELU(iCombi).AlphaCr, ALPHACRLIM) Then lAttentionAlphaCrDepasseLimite = True
                     If Objet.CombinaisonsELU(iCombi).lImperfection Then lImperfection = True
                 End If
             Next iCombi
