@@ -485,15 +485,15 @@ LblELS:
             'Déplacements à l'ELS
             '____________________
             If InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Personalisee Then
-                ' This count only marks the last printed SLS combination. Whether the table is
-                ' printed depends on the total count nbCombinaisonsELS.
+                ' This count marks the last printed SLS combination. The table is printed only
+                ' when this count is greater than zero.
                 nbCasElem = .nbCombinaisonsELSAffichees
             Else
                 nbCasElem = .nbCombinaisonsELS
             End If
 
             If InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Detaillee OrElse MyBatiment.Portiques(iPortique).NoteCalculPerso.lDisplacements_SLS Then
-                If .nbCombinaisonsELS > 0 Then
+                If nbCasElem > 0 Then
 
                     Select Case InfoPORTAL.DetailNDC
                         Case Enum_NiveauDetailNDC.Detaillee, Enum_NiveauDetailNDC.Personalisee
