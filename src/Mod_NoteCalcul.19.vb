@@ -157,7 +157,7 @@ Partial Module Mod_NoteCalcul
 					' a further test.
 					AddCellTableauNdC(wTab2(5), 15, PositionTexteInCell.Centre, Format(EffortMax(1) / kUnitForce(0), "0.000") & "*")
 					AddCellTableauNdC(wTab2(6), 15, PositionTexteInCell.Centre, Format(EffortMax(2) / kUnitForce(0), "0.000") & "*")
-					AddCellTableauNdC(wTab2(6), 15, PositionTexteInCell.Centre, Format(EffortMax(3) / kUnitForce(0) / kUnitLongueur(0), "0.000") & "*")
+					AddCellTableauNdC(wTab2(7), 15, PositionTexteInCell.Centre, Format(EffortMax(3) / kUnitForce(0) / kUnitLongueur(0), "0.000") & "*")
 				ElseIf xpoint = ypoint OrElse xpoint = zpoint OrElse ypoint = zpoint Then
 					InitLigneTableauNdC(7, HLIGNETABLE)
 					Affich3 = If((MyNote.nbLignes > 56), True, False)
