@@ -55,6 +55,9 @@ Partial Module Mod_NoteCalcul
         ' internal forces.
         If InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Personalisee AndAlso Not MyElem.NoteCalculPerso.lInternalForces_LoadCases Then Exit Sub
 
+        ' With nothing to count, the section title is skipped too.
+        If nCtrlCC <= 0 Then Exit Sub
+
         ' Only the Detaillee and Personalisee levels print these tables. Any other level leaves
         ' the whole section out.
         Select Case InfoPORTAL.DetailNDC
