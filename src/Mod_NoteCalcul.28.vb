@@ -103,7 +103,7 @@ Partial Module Mod_NoteCalcul
             If IsGreater(gammaMax, 1.0) Then annexe = True
             'Flambement plan
             If IsGreater(LeElement.CriteresELU.FlambementEnPlan.Gammaby, 0) Then
-                If LeElement.CriteresELU.FlambementEnPlan.Gammaby = gammaMax Then
+                If IsEqual(LeElement.CriteresELU.FlambementEnPlan.Gammaby, gammaMax) Then
                     If IsGreater(LeElement.CriteresELU.FlambementEnPlan.Gammaby, 1.0) Then
                         ' The "*" is placed after the bold close, so only the number is bold. A
                         ' column that governs and also exceeds 1 gets both the bold and the star.
@@ -204,6 +204,7 @@ Partial Module Mod_NoteCalcul
                 End If
             Else
                 ' Shows "-" for M+N when the ratio is zero or less.
+                annexe2 = True
                 AddCellTableauNdC(tabLarg(6), 7, PositionTexteInCell.Centre, "-")
             End If
 
