@@ -99,7 +99,7 @@ Partial Module Mod_NoteCalcul
                 If InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Detaillee OrElse _
                    InfoPORTAL.DetailNDC = Enum_NiveauDetailNDC.Personalisee Then
                     AddLigneNDC(TABW3 & Str(50) & " :")
-                    AddLigneNDC("\T50N\-cr,TF\= = " & Format(MaBarre.InteractionMN.NcrT / 1000, "0.000") & " kN")
+                    AddLigneNDC("\T50N\-cr,TF\= = " & Format(MaBarre.InteractionMN.NcrTF / 1000, "0.000") & " kN")
                     AddLigneNDC(TABW3 & Str(51) & " :")
                     AddLigneNDC("\T50N\-cr,y\= = " & Format(MaBarre.InteractionMN.Ncry / 1000, "0.000") & " kN")
                     AddLigneNDC(TABW3 & Str(52) & " :")
