@@ -148,8 +148,8 @@ Partial Module Mod_NoteCalcul
                 Else
                     LinesPOPR.Add("  " & "W3MAX" & " = " & "0")
                 End If
-                ' In this listing, w3max is compared with the same Fv_apex_GQ limit as w_max.
-                If IsSmallerOrEqual(Abs(.Poutres(2 * iTravee).w3max.Valeur), L / MyBatiment.Parameters.Fv_apex_GQ) Then
+                ' In this listing, w3max is compared with L / Fv_apex_Q, as in the report.
+                If IsSmallerOrEqual(Abs(.Poutres(2 * iTravee).w3max.Valeur), L / MyBatiment.Parameters.Fv_apex_Q) Then
                     LinesPOPR.Add("    " & "=> SATISFIED")
                 Else
                     LinesPOPR.Add("    " & "=> NOT SATISFIED")
@@ -181,7 +181,7 @@ Partial Module Mod_NoteCalcul
                         Else
                             LinesPOPR.Add("  " & "WMAX" & " = " & "0")
                         End If
-                        ' The floor beam checks use the same Fv_apex_GQ limit as the rafters.
+                        ' The floor beam w_max check uses the Fv_apex_GQ limit.
                         If IsSmallerOrEqual(Abs(.PoutresPlancher(iTravee).u_wmax.Valeur), L / MyBatiment.Parameters.Fv_apex_GQ) Then
                             LinesPOPR.Add("    " & "=> SATISFIED")
                         Else
@@ -199,7 +199,7 @@ Partial Module Mod_NoteCalcul
                             LinesPOPR.Add("  " & "W3MAX" & " = " & "0")
                         End If
 
-                        If IsSmallerOrEqual(Abs(.PoutresPlancher(iTravee).w3max.Valeur), L / MyBatiment.Parameters.Fv_apex_GQ) Then
+                        If IsSmallerOrEqual(Abs(.PoutresPlancher(iTravee).w3max.Valeur), L / MyBatiment.Parameters.Fv_apex_Q) Then
                             LinesPOPR.Add("    " & "=> SATISFIED")
                         Else
                             LinesPOPR.Add("    " & "=> NOT SATISFIED")
