@@ -535,11 +535,11 @@ Module Mod_NoteCalculGeo
 
 #Region "Initialisation de la zone, et coefficient de rigueur climatique"
     ''' <summary>
-    ''' Only the four labels IA, IB, II and III set the array. Any other label leaves it as it was,
-    ''' so the accelerations of an earlier zone are printed again, or zeros if none was set yet.
+    ''' Only the four labels IA, IB, II and III set the array. Any other label leaves it at zeros.
     ''' Each category step adds 0.5 m/s², e.g. zone II gives 2.5, 3 and 3.5.
     ''' </summary>
     Private Sub InitialiseAccelerationPS92(ByVal Zone As String)
+        Array.Clear(aN_PS92, 0, aN_PS92.Length)
         Select Case Zone
             Case "IA"
                 aN_PS92(0) = 1
@@ -676,7 +676,7 @@ Module Mod_NoteCalculGeo
         ' The zone label is looked up with the dictionary's default, case-sensitive comparer. A
         ' label outside the eight keys set in InitialiseDonnees raises KeyNotFoundException and
         ' stops the report here, after the snow and wind parts are already written.
-        AddLigneNDC(TABW2 & "Coefficient de rigueur climatique : " & TABSY & "k" & "\-RT2005" & "\=" & TABE & GetStringInUnit(kCoefRigueurClim.Item(Departements(iDept).Cantons(iCanton).ZoneRT2005), enu_TypeVariable.SansDimension, 3, 0, False))
+        AddLigneNDC(TABW2 & "Coefficient de rigueur climatique : " & TABSY & "k" & "\-RT2005" & "\=" & TABE & GetStringInUnit(kCoefRigueurClim.Item(Departements(iDept).Cantons(iCanton).ZoneRT2005), enu_TypeVariable.SansDimension, 3, 1, False))
         AddLigneNDC(TABW2 & "\IRéférence : RT2005 à compléter" & "\i")
         SauteLigneNdC()
         'Partie risque sismique
