@@ -191,7 +191,7 @@ Partial Module Mod_NoteCalcul
         AddLigneNDC(TABW2 & ltitre(6) & " :" & "\T50\Sg\s\-Q\=" & "\T60 = " & Format(MyBatiment.Parameters.GammaQ, "0.00"))
         AddTitreNdC(2, ltitre(2))
         AddLigneNDC(TABW2 & ltitre(9) & " " & ltitre(11) & " :" & "\T50\Sg\s\-M,0\=" & "\T60 = " & Format(MyBatiment.Parameters.GammaM0, "0.00"))
-        AddLigneNDC(TABW2 & ltitre(10) & " " & ltitre(11) & " :" & "\T50\Sg\s\-M,1\=" & "\T60 = " & Format(MyBatiment.Parameters.GammaM0, "0.00"))
+        AddLigneNDC(TABW2 & ltitre(10) & " " & ltitre(11) & " :" & "\T50\Sg\s\-M,1\=" & "\T60 = " & Format(MyBatiment.Parameters.GammaM1, "0.00"))
         AddTitreNdC(2, ltitre(3))
         AddLigneNDC(TABW2 & ltitre(12) & " :" & "\T50\Sy\s\-0\=" & "\T60 = " & Format(MyBatiment.Parameters.WindPsi0, "0.00"))
         AddLigneNDC(TABW2 & ltitre(13) & " :" & "\T50\Sy\s\-1\=" & "\T60 = " & Format(MyBatiment.Parameters.WindPsi1, "0.00"))
