@@ -30,8 +30,14 @@ Partial Module Mod_NoteCalcul
                 Exit For
             End If
         Next iJarret
-        ' Only the rafter haunches are checked here, so a frame whose haunches are all at the apex
-        ' gets no section.
+        For iFaitage As Integer = 0 To MyBatiment.Portiques(iPortique).Poteaux.Count - 2
+            If MyBatiment.Portiques(iPortique).JarretsFaitage(iFaitage).lJarret Then
+                bHaunches = True
+                Exit For
+            End If
+        Next iFaitage
+        ' Both the rafter haunches and the apex haunches are checked here, so only a frame with no
+        ' haunch at all gets no section.
         If Not bHaunches Then Exit Sub
 
         Dim idxPoteau As Integer
