@@ -277,7 +277,7 @@ Partial Module Mod_NoteCalcul
     InitLigneTableauNdC(3, HLIGNETABLE)
     AddCellFondTableauNdC(CellDim(1), 13, PositionTexteInCell.Centre, "")
     AddCellFondTableauNdC(CellDim(2), 13, PositionTexteInCell.Centre, "")
-    AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\IkN.m/rad\i")
+    AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\I" & tabUnitForce(InfoUnit.indUnitForce) & "." & tabUnitLongueur(InfoUnit.indUnitLongueur) & "/rad\i") 'kN.m/rad
 
     ' Ajout des données dans le tableau
     For i = 0 To NombreChamp - 1
@@ -330,7 +330,7 @@ Partial Module Mod_NoteCalcul
         InitLigneTableauNdC(3, HLIGNETABLE)
         AddCellFondTableauNdC(CellDim(1), 13, PositionTexteInCell.Centre, "")
         AddCellFondTableauNdC(CellDim(2), 13, PositionTexteInCell.Centre, "")
-        AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\IkN.m/rad" & "\i")
+        AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\I" & tabUnitForce(InfoUnit.indUnitForce) & "." & tabUnitLongueur(InfoUnit.indUnitLongueur) & "/rad\i")
       End If
 
       InitLigneTableauNdC(3, HLIGNETABLE)
@@ -377,7 +377,7 @@ Partial Module Mod_NoteCalcul
         InitLigneTableauNdC(3, HLIGNETABLE)
         AddCellFondTableauNdC(CellDim(1), 13, PositionTexteInCell.Centre, "")
         AddCellFondTableauNdC(CellDim(2), 13, PositionTexteInCell.Centre, "")
-        AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\IkN.m/rad" & "\i")
+        AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\I" & tabUnitForce(InfoUnit.indUnitForce) & "." & tabUnitLongueur(InfoUnit.indUnitLongueur) & "/rad\i")
 
       End If
 
@@ -426,7 +426,7 @@ Partial Module Mod_NoteCalcul
         InitLigneTableauNdC(3, HLIGNETABLE)
         AddCellFondTableauNdC(CellDim(1), 13, PositionTexteInCell.Centre, "")
         AddCellFondTableauNdC(CellDim(2), 13, PositionTexteInCell.Centre, "")
-        AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\IkN.m/rad" & "\i")
+        AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\I" & tabUnitForce(InfoUnit.indUnitForce) & "." & tabUnitLongueur(InfoUnit.indUnitLongueur) & "/rad\i")
       End If
     Next
 
@@ -474,7 +474,7 @@ Partial Module Mod_NoteCalcul
           InitLigneTableauNdC(3, HLIGNETABLE)
           AddCellFondTableauNdC(CellDim(1), 13, PositionTexteInCell.Centre, "")
           AddCellFondTableauNdC(CellDim(2), 13, PositionTexteInCell.Centre, "")
-          AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\IkN.m/rad" & "\i")
+          AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\I" & tabUnitForce(InfoUnit.indUnitForce) & "." & tabUnitLongueur(InfoUnit.indUnitLongueur) & "/rad\i")
         End If
       End If
     Next
@@ -519,7 +519,7 @@ Partial Module Mod_NoteCalcul
           InitLigneTableauNdC(3, HLIGNETABLE)
           AddCellFondTableauNdC(CellDim(1), 13, PositionTexteInCell.Centre, "")
           AddCellFondTableauNdC(CellDim(2), 13, PositionTexteInCell.Centre, "")
-          AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\IkN.m/rad" & "\i")
+          AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\I" & tabUnitForce(InfoUnit.indUnitForce) & "." & tabUnitLongueur(InfoUnit.indUnitLongueur) & "/rad\i")
         End If
       End If
     Next
@@ -538,7 +538,7 @@ Partial Module Mod_NoteCalcul
 
         '--------------------------------
         'Test de saut de page
-        If MyNote.nbLignes > 56 AndAlso i < NombreChamp - 1 Then
+        If MyNote.nbLignes > 56 AndAlso i < 1 Then
           FinTableauNdC()
           SautePageNdC()
 
@@ -564,7 +564,7 @@ Partial Module Mod_NoteCalcul
           InitLigneTableauNdC(3, HLIGNETABLE)
           AddCellFondTableauNdC(CellDim(1), 13, PositionTexteInCell.Centre, "")
           AddCellFondTableauNdC(CellDim(2), 13, PositionTexteInCell.Centre, "")
-          AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\IkN.m/rad" & "\i")
+          AddCellFondTableauNdC(CellDim(3), 13, PositionTexteInCell.Centre, "\I" & tabUnitForce(InfoUnit.indUnitForce) & "." & tabUnitLongueur(InfoUnit.indUnitLongueur) & "/rad\i")
         End If
       Next
     End If
