@@ -14,7 +14,7 @@ Partial Module Mod_NoteCalcul
     ''' </summary>
     Private Sub EditeMaintiens(ByVal iPortique As Integer, ByVal Langue As String)
         Dim LinesOfFileKeys As cls_LinesOfFile, NoteLangue As String
-        Dim izone As Integer, iPos As Integer
+        Dim izone As Integer, iPos As Integer, iDernier As Integer
         Dim EnConstruction As Boolean, Elem As Cls_Element
         Dim Textes() As String
 
@@ -76,16 +76,16 @@ Partial Module Mod_NoteCalcul
             Somme = Somme + Largeurs(j)
         Next j
 
-        ' This first pass only checks whether any member has an intermediate restraint. It stops
-        ' at the first one found.
-        Elem = Nothing : EnConstruction = False
+        ' This first pass checks whether any member has an intermediate restraint, and keeps the
+        ' last member that has one.
+        Elem = Nothing : EnConstruction = False : iDernier = -1
         For izone = 0 To MyBatiment.Portiques(iPortique).nbElements(MyBatiment.lAcrotere) - 1
             MyBatiment.Portiques(iPortique).DetermineElement(izone, Elem, iPos)
             ' Maintiens also holds both end restraints, at index 0 and at Count - 1. So only a
             ' count above 2 means there is an intermediate restraint, and rows are listed from 1
             ' to Count - 2.
             If Elem.Maintiens.Count > 2 Then
-                EnConstruction = True : Exit For
+                EnConstruction = True : iDernier = izone
             End If
         Next izone
 
@@ -166,10 +166,11 @@ Partial Module Mod_NoteCalcul
                                 End If
                         End Select
 
-                        ' A page break happens only while rows of the same member remain. The
-                        ' table is then closed and reopened with the same caption and three header
-                        ' rows, so any header change must be made both here and above.
-                        If MyNote.nbLignes > 56 AndAlso ipoint < Elem.Maintiens.Count - 2 Then
+                        ' A page break happens only after the last row of a member, when other
+                        ' members with rows follow. The table is then closed and reopened with the
+                        ' same caption and three header rows, so any header change must be made
+                        ' both here and above.
+                        If MyNote.nbLignes > 56 AndAlso ipoint = Elem.Maintiens.Count - 2 AndAlso izone < iDernier Then
                             FinTableauNdC()
                             SautePageNdC()
 
