@@ -232,7 +232,7 @@ Module Mod_NoteCalcul
         AddCellFondTableauNdC(Taillecel(1), 15, PositionTexteInCell.Centre, "\G" & Libelles(1) & "\g")
         AddCellFondTableauNdC(Taillecel(2), 15, PositionTexteInCell.Centre, "\G" & Libelles(7) & "\g")
         AddCellFondTableauNdC(Taillecel(3), 15, PositionTexteInCell.Centre, "\G" & Libelles(8) & "\g")
-        AddCellFondTableauNdC(Taillecel(4), 15, PositionTexteInCell.Centre, "\G\Sy\-0\=\g")
+        AddCellFondTableauNdC(Taillecel(4), 15, PositionTexteInCell.Centre, "\G\Sy\s\-0\=\g")
         AddCellFondTableauNdC(Taillecel(5), 15, PositionTexteInCell.Centre, "\G\Sy\s\-1\=\g")
         AddCellFondTableauNdC(Taillecel(6), 15, PositionTexteInCell.Centre, "\G\Sy\s\-2\=\g")
 
