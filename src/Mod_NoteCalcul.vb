@@ -285,7 +285,7 @@ Partial Friend Module Mod_NoteCalcul
              Note1.lReactions_LoadCases <> Note2.lReactions_LoadCases OrElse
              Note1.lReactions_ULS <> Note2.lReactions_ULS OrElse
              Note1.lReactions_SLS <> Note2.lReactions_SLS OrElse
-             Note1.lReactions <> Note2.lReactions OrElse
+             Note1.lDisplacements <> Note2.lDisplacements OrElse
              Note1.lDisplacements_LoadCases <> Note2.lDisplacements_LoadCases OrElse
              Note1.lDisplacements_ULS <> Note2.lDisplacements_ULS OrElse
              Note1.lDisplacements_SLS <> Note2.lDisplacements_SLS OrElse
