@@ -109,11 +109,9 @@ Module Mod_NoteCalculNeige
         AddTitreNdC(2, Bloc("BASICPARAMETERS"))
 
         If lFrenchNA Then
-            If lFrenchNA Then
-                AddLigneNDC(TABW2 & "\G" & Bloc("FROMFRENCHNA") & "\g")
-            Else
-                AddLigneNDC(TABW2 & "\G" & Bloc("FROMEN") & "\g")
-            End If
+            AddLigneNDC(TABW2 & "\G" & Bloc("FROMFRENCHNA") & "\g")
+        Else
+            AddLigneNDC(TABW2 & "\G" & Bloc("FROMEN") & "\g")
         End If
 
         SauteLigneNdC()
@@ -312,8 +310,8 @@ Module Mod_NoteCalculNeige
                         ' The extra load is interpolated at each segment's ends. A sloping drift
                         ' therefore adds a matching trapezoid to every covered segment.
                         For i As Integer = Ip1 To Ip2
-                            LoadV(i).q1 = LoadV(i).q1 + InterpoleLineaire(ChargesTMaj(ic).q1, ChargesTMaj(ic).q2, ChargesTMaj(ic).Pos1, ChargesTMaj(ic).Pos2, LoadV(i).Pos1)
-                            LoadV(i).q2 = LoadV(i).q2 + InterpoleLineaire(ChargesTMaj(ic).q1, ChargesTMaj(ic).q2, ChargesTMaj(ic).Pos1, ChargesTMaj(ic).Pos2, LoadV(i).Pos2)
+                            LoadV(i).q1 = LoadV(i).q1 + InterpoleLineaire(ChargesTMaj(ic).q1, ChargesTMaj(ic).q2, P1, P2, LoadV(i).Pos1)
+                            LoadV(i).q2 = LoadV(i).q2 + InterpoleLineaire(ChargesTMaj(ic).q1, ChargesTMaj(ic).q2, P1, P2, LoadV(i).Pos2)
                         Next
 
                     End If
@@ -576,7 +574,7 @@ Module Mod_NoteCalculNeige
             ' A drawing takes TailleDir percent of the page, leaving 56 × 0.7 = 39.2 lines for
             ' text.
             If MyNote.nbLignes + 2.5 > 56.0# * (1.0# - TailleDir / 100.0#) Then
-                SauteLigneNdC()
+                SautePageNdC()
             End If
 
             AddTitreNdC(3, Bloc("ACCUMULATION"))
@@ -649,7 +647,7 @@ Module Mod_NoteCalculNeige
             For iCAcc As Integer = 1 To nbCasAcc
                 ' Pagination
                 If MyNote.nbLignes + 1.0# > 56.0# * (1 - TailleDir / 100.0#) Then
-                    SauteLigneNdC()
+                    SautePageNdC()
                 End If
                 ' A single-bay flat roof prints no case heading.
                 If MyBatiment.nbTravees > 1 OrElse Not MyBatiment.HasToiturePlate Then AddLigneNDC("\TW3\G" & Bloc("CASE") & SP & IndCasLabel(iCAcc - 1) & "\g")
@@ -1306,7 +1304,7 @@ Module Mod_NoteCalculNeige
 
             DrawChargesVersant(MyGr, AffParam, PenForce, MyFont, xVersantG, yLoad, ZoomRot, ChargesTMaj(IndexNef))
         Next
-        PenForce.Dispose() : PenLine.Dispose()
+        PenForce.Dispose() : PenLine.Dispose() : MyFont.Dispose()
     End Sub
 
     Private Sub DrawChargesVersant(ByVal MyGr As Drawing.Graphics, ByVal MyParAff As struc_Affichage, ByVal MyPenL As Drawing.Pen, ByVal MyFont As Drawing.Font, ByVal xVersantG As Double, ByVal yLoad As Double, ByVal kAff As Double, ByVal Charge As struc_ChargeRepartie)
@@ -1315,12 +1313,14 @@ Module Mod_NoteCalculNeige
         AddLigne(MyGr, MyPenL, xVersantG + Charge.Pos1, yLoad + kAff * Charge.q1, xVersantG + Charge.Pos2, yLoad + kAff * Charge.q2, MyParAff)
 
         ' A uniform load is labelled once in its middle; a varying load is labelled at both ends.
-        If Charge.q1 = Charge.q2 Then
-            AddTexte(MyGr, New Drawing.SolidBrush(MyPenL.Color), GetStringInUnit(Charge.q1, enu_TypeVariable.SansDimension, 3, 2, False) & " ", MyFont, xVersantG + (Charge.Pos1 + Charge.Pos2) / 2.0#, yLoad + kAff * Charge.q1 / 2.0#, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
-        Else
-            AddTexte(MyGr, New Drawing.SolidBrush(MyPenL.Color), GetStringInUnit(Charge.q1, enu_TypeVariable.SansDimension, 3, 2, False) & " ", MyFont, xVersantG + Charge.Pos1, yLoad + kAff * Charge.q1, 0, MyParAff, HorizontalAlignment.Left, VerticalAlignement.Top)
-            AddTexte(MyGr, New Drawing.SolidBrush(MyPenL.Color), GetStringInUnit(Charge.q2, enu_TypeVariable.SansDimension, 3, 2, False) & " ", MyFont, xVersantG + Charge.Pos2, yLoad + kAff * Charge.q2, 0, MyParAff, HorizontalAlignment.Right, VerticalAlignement.Top)
-        End If
+        Using MyBrush As New Drawing.SolidBrush(MyPenL.Color)
+            If Charge.q1 = Charge.q2 Then
+                AddTexte(MyGr, MyBrush, GetStringInUnit(Charge.q1, enu_TypeVariable.SansDimension, 3, 2, False) & " ", MyFont, xVersantG + (Charge.Pos1 + Charge.Pos2) / 2.0#, yLoad + kAff * Charge.q1 / 2.0#, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            Else
+                AddTexte(MyGr, MyBrush, GetStringInUnit(Charge.q1, enu_TypeVariable.SansDimension, 3, 2, False) & " ", MyFont, xVersantG + Charge.Pos1, yLoad + kAff * Charge.q1, 0, MyParAff, HorizontalAlignment.Left, VerticalAlignement.Top)
+                AddTexte(MyGr, MyBrush, GetStringInUnit(Charge.q2, enu_TypeVariable.SansDimension, 3, 2, False) & " ", MyFont, xVersantG + Charge.Pos2, yLoad + kAff * Charge.q2, 0, MyParAff, HorizontalAlignment.Right, VerticalAlignement.Top)
+            End If
+        End Using
     End Sub
 
     ''' <summary>
@@ -1573,19 +1573,21 @@ Module Mod_NoteCalculNeige
             ' The unit is appended only when no legend gives it.
             If Not lUnitLeg Then SU = " kN/m" Else SU = ""
             Dim xtex As Double, ytex As Double
-            If MyCharge.q1 = MyCharge.q2 Then
-                xtex = (xo + MyCharge.Pos1 * V.X + (xo + MyCharge.Pos2 * V.X + kAff * MyCharge.q2 * Vp.X)) / 2.0#
-                ytex = (yo + MyCharge.Pos1 * V.Y + (yo + MyCharge.Pos2 * V.Y + kAff * MyCharge.q2 * Vp.Y)) / 2.0#
-                ' Loads are stored in N/m and printed in kN/m; for example, 2500 prints as 2.50.
-                AddTexte(MyGr, New Drawing.SolidBrush(MyPenL.Color), GetStringInUnit(CType(MyCharge.q1 / 1000.0#, Double), enu_TypeVariable.SansDimension, 3, 2, False) & SU, MyFontL, xtex, ytex, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
-            Else
-                xtex = xo + MyCharge.Pos1 * V.X
-                ytex = yo + MyCharge.Pos1 * V.Y + kAff * MyCharge.q1 * Vp.Y / 2.0#
-                AddTexte(MyGr, New Drawing.SolidBrush(MyPenL.Color), GetStringInUnit(CType(MyCharge.q1 / 1000.0#, Double), enu_TypeVariable.SansDimension, 3, 2, False) & SU, MyFontL, xtex, ytex, 0, MyParAff, HorizontalAlignment.Left, VerticalAlignement.Middle)
-                xtex = xo + MyCharge.Pos2 * V.X + kAff * MyCharge.q2 * Vp.X
-                ytex = yo + MyCharge.Pos2 * V.Y + kAff * MyCharge.q2 * Vp.Y / 2.0#
-                AddTexte(MyGr, New Drawing.SolidBrush(MyPenL.Color), GetStringInUnit(CType(MyCharge.q2 / 1000.0#, Double), enu_TypeVariable.SansDimension, 3, 2, False) & SU, MyFontL, xtex, ytex, 0, MyParAff, HorizontalAlignment.Right, VerticalAlignement.Middle)
-            End If
+            Using MyBrush As New Drawing.SolidBrush(MyPenL.Color)
+                If MyCharge.q1 = MyCharge.q2 Then
+                    xtex = (xo + MyCharge.Pos1 * V.X + (xo + MyCharge.Pos2 * V.X + kAff * MyCharge.q2 * Vp.X)) / 2.0#
+                    ytex = (yo + MyCharge.Pos1 * V.Y + (yo + MyCharge.Pos2 * V.Y + kAff * MyCharge.q2 * Vp.Y)) / 2.0#
+                    ' Loads are stored in N/m and printed in kN/m; for example, 2500 prints as 2.50.
+                    AddTexte(MyGr, MyBrush, GetStringInUnit(CType(MyCharge.q1 / 1000.0#, Double), enu_TypeVariable.SansDimension, 3, 2, False) & SU, MyFontL, xtex, ytex, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+                Else
+                    xtex = xo + MyCharge.Pos1 * V.X
+                    ytex = yo + MyCharge.Pos1 * V.Y + kAff * MyCharge.q1 * Vp.Y / 2.0#
+                    AddTexte(MyGr, MyBrush, GetStringInUnit(CType(MyCharge.q1 / 1000.0#, Double), enu_TypeVariable.SansDimension, 3, 2, False) & SU, MyFontL, xtex, ytex, 0, MyParAff, HorizontalAlignment.Left, VerticalAlignement.Middle)
+                    xtex = xo + MyCharge.Pos2 * V.X + kAff * MyCharge.q2 * Vp.X
+                    ytex = yo + MyCharge.Pos2 * V.Y + kAff * MyCharge.q2 * Vp.Y / 2.0#
+                    AddTexte(MyGr, MyBrush, GetStringInUnit(CType(MyCharge.q2 / 1000.0#, Double), enu_TypeVariable.SansDimension, 3, 2, False) & SU, MyFontL, xtex, ytex, 0, MyParAff, HorizontalAlignment.Right, VerticalAlignement.Middle)
+                End If
+            End Using
         End If
     End Sub
 End Module
