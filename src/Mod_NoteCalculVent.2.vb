@@ -91,7 +91,7 @@ Partial Module Mod_NoteCalculVent
 
         ' If no heights are returned, only the header row is written.
         For i = 0 To VitALaPression.Count - 1
-            InitLigneTableauNdC(3, HLIGNEENTETETABLE, hLigne, False, False, True)
+            InitLigneTableauNdC(3, HLIGNETABLE, hLigne, False, False, True)
             i_Band = CStr(i + 1)
             AddCellTableauNdC(Larg(0), 5, PositionTexteInCell.Gauche, i_Band)
             ' The band number becomes the subscript of z_e.
