@@ -349,7 +349,7 @@ Partial Module Mod_NoteCalculVent
                 End If
                 zSup = hRef(iTranche)
                 Mod_NoteCalcul.AddCellTableauNdC(CSng(LCum), 5, Mod_Declarations.PositionTexteInCell.Gauche, Mod_Outils.GetStringInUnit(zInf, enu_TypeVariable.Longueur, 3, 2, False) & " <= z <= " & Mod_Outils.GetStringInUnit(zSup, enu_TypeVariable.Longueur, 3, 2, True))
-                Hauteur = zSup - zInf
+                Hauteur = Math.Min(zSup, hMur) - zInf
                 lInclure = zInf <= hMur
             Else
                 ' A single band covers the whole wall. For example, Longueur 40 m and hMur 6 m
