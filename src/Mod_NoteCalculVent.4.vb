@@ -156,7 +156,7 @@ Partial Module Mod_NoteCalculVent
                 h2 = hRef(i)
                 AddCellTableauNdC(LCum, 5, PositionTexteInCell.Gauche, GetStringInUnit(H1, enu_TypeVariable.Longueur, 3, 2, False) & " <= z <= " & GetStringInUnit(h2, enu_TypeVariable.Longueur, 3, 2, True))
                 ' Band height, used to turn a zone width into an area.
-                hj = h2 - H1
+                hj = Min(h2, h) - H1
                 ' Bands that start above the column height are skipped. Ok keeps its last value
                 ' between iterations, so it only changes in the multi-band branch.
                 Ok = H1 <= h
@@ -238,7 +238,7 @@ Partial Module Mod_NoteCalculVent
                 ' The abscissa restarts at the gable edge for every height band, so each band
                 ' walks the same slices.
                 x = 0
-                If lPignonA <> 0 AndAlso Angle = 90 OrElse (Not CLng(lPignonA)) <> 0 AndAlso Angle = 270 Then
+                If Angle = 90 Then
                     x0 = MyBatiment.Largeur
                     xsens = -1
                 Else
@@ -255,13 +255,13 @@ Partial Module Mod_NoteCalculVent
                         EnteteTableauPressionPignon(LCol, LCum)
                     End If
                     InitLigneTableauNdC(5, HLIGNETABLE, LCum, False, False, True)
-                    xA1 = x
-                    xA2 = x + ZonesMur(jk).Largeur
+                    xA1 = x0 + xsens * x
+                    xA2 = x0 + xsens * (x + ZonesMur(jk).Largeur)
                     x += ZonesMur(jk).Largeur
-                    ' Zones sit side by side from x = 0 in list order, so the order of ZonesMur
+                    ' Zones sit side by side from the edge x0 in list order, so the order of ZonesMur
                     ' decides which part of the gable each zone covers. The area comes from the
                     ' gable slice, not from width × band height.
-                    L = MyBatiment.AireTranchePignon(xA1, xA2)
+                    L = MyBatiment.AireTranchePignon(Min(xA1, xA2), Max(xA1, xA2))
                     Cp = CsCd * ZonesMur(jk).Cpe10
                     p = Cp * qP(i)
                     F = L * p
