@@ -356,8 +356,10 @@ Partial Module Mod_NoteCalculVent
                    (xo + MyCharge.Pos2 * uDirec.X + kAff * MyCharge.q2 * uNormal.X)) / 2
             yTxt = (yo + MyCharge.Pos1 * uDirec.Y + _
                    (yo + MyCharge.Pos2 * uDirec.Y + kAff * MyCharge.q2 * uNormal.Y)) / 2
-            AddTexte(MyGr, New SolidBrush(MyPenL.Color), GetStringInUnit(MyCharge.q1 / 1000, enu_TypeVariable.SansDimension, 3, 2, False) & " kN/m", _
-                     MyFontL, xTxt, yTxt, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            Using MyBrushL As New SolidBrush(MyPenL.Color)
+                AddTexte(MyGr, MyBrushL, GetStringInUnit(MyCharge.q1 / 1000, enu_TypeVariable.SansDimension, 3, 2, False) & " kN/m", _
+                         MyFontL, xTxt, yTxt, 0, MyParAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            End Using
         End If
     End Sub
 
@@ -442,8 +444,10 @@ Partial Module Mod_NoteCalculVent
             For IPot = 0 To MyBatiment.nbTravees
                 ' Column labels are numbered from 1.
                 Ind = CStr(IPot + 1)
-                AddTexte(MyGr, New SolidBrush(MyPenC.Color), Ind, MyFont, xt(IPot), 0, 0, MyParAff, _
-                         HorizontalAlignment.Center, VerticalAlignement.Top)
+                Using MyBrushC As New SolidBrush(MyPenC.Color)
+                    AddTexte(MyGr, MyBrushC, Ind, MyFont, xt(IPot), 0, 0, MyParAff, _
+                             HorizontalAlignment.Center, VerticalAlignement.Top)
+                End Using
             Next
         End If
 
