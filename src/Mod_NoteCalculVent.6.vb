@@ -213,8 +213,8 @@ Partial Module Mod_NoteCalculVent
         AddCellTableauNdC(LCol(2), 4, PositionTexteInCell.Centre, GetStringInUnit(fLin, enu_TypeVariable.SansDimension, 3, 2, False))
         AddCellTableauNdC(LCol(3), 4, PositionTexteInCell.Centre, GetStringInUnit(So, enu_TypeVariable.SansDimension, 3, 2, False))
         AddCellTableauNdC(LCol(4), 4, PositionTexteInCell.Centre, GetStringInUnit(Se, enu_TypeVariable.SansDimension, 3, 2, False))
-        AddCellTableauNdC(LCol(3), 4, PositionTexteInCell.Centre, GetStringInUnit(Vertical / 1000, enu_TypeVariable.SansDimension, 3, 2, False))
-        AddCellTableauNdC(LCol(4), 4, PositionTexteInCell.Centre, GetStringInUnit(Perpend / 1000, enu_TypeVariable.SansDimension, 3, 2, False))
+        AddCellTableauNdC(LCol(5), 4, PositionTexteInCell.Centre, GetStringInUnit(Perpend / 1000, enu_TypeVariable.SansDimension, 3, 2, False))
+        AddCellTableauNdC(LCol(6), 4, PositionTexteInCell.Centre, GetStringInUnit(Vertical / 1000, enu_TypeVariable.SansDimension, 3, 2, False))
 
     End Sub
 
@@ -662,6 +662,7 @@ Partial Module Mod_NoteCalculVent
         liColorLabel = Color.OrangeRed
         liPenLabel = New Pen(liColorLabel, 1)
         liFont = New Font("Arial", 8)
+        Dim liBrushLabel As SolidBrush = New SolidBrush(liColorLabel)
 
         longrec = MyBatiment.Longueur
 
@@ -678,11 +679,12 @@ Partial Module Mod_NoteCalculVent
             AddRectangle(MyGr, liPenLabel, newX, newXMin, newY, newXMax, MyAff)
 
             ' The label is centred in the zone rectangle.
-            AddTexte(MyGr, New SolidBrush(liColorLabel), zonesInToiture(i).Label, liFont, (newX) + zonesInToiture(i).Largeur / 2, newXMin - zonesInToiture(i).Longueur / 2, 0, MyAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
+            AddTexte(MyGr, liBrushLabel, zonesInToiture(i).Label, liFont, (newX) + zonesInToiture(i).Largeur / 2, newXMin - zonesInToiture(i).Longueur / 2, 0, MyAff, HorizontalAlignment.Center, VerticalAlignement.Middle)
         Next i
 
         liPenLabel.Dispose()
         liFont.Dispose()
+        liBrushLabel.Dispose()
 
     End Sub
 
