@@ -19,7 +19,7 @@ Partial Module Mod_NoteCalculVent
 
     ''' <summary>
     ''' Draws the roof plan in model units, with X across the spans from 0 to Largeur and Y along
-    ''' the building from 0 to Longueur. Only the brush made here is disposed; the pens belong to
+    ''' the building from 0 to Longueur. Only the brush and font made here are disposed; the pens belong to
     ''' the caller.
     ''' </summary>
     Private Sub DrawToiture(ByVal MyGr As Graphics, ByVal MyParAff As struc_Affichage, ByVal MyPenEnv As System.Drawing.Pen,
@@ -95,6 +95,7 @@ Partial Module Mod_NoteCalculVent
             AddTexte(MyGr, MyBrush, Bloc.Item("VERSANT"), MyPolice, 0, Ya, 0, MyParAff, HorizontalAlignment.Right, VerticalAlignement.Bottom)
             MyBrush.Dispose()
         End If
+        MyPolice.Dispose()
     End Sub
 
 #End Region
@@ -243,6 +244,7 @@ Partial Module Mod_NoteCalculVent
         X2 = x0 + DimTFleche * Math.Sin(Angle * pi) + LargeurFleche / 2 * Math.Cos(Angle * pi)
         Y2 = y0 + DimTFleche * Math.Cos(Angle * pi) - LargeurFleche / 2 * Math.Sin(Angle * pi)
         AddLigne(MyGr, MyPenFleche, X1, Y1, X2, Y2, MyParAff)
+        MyPenFleche.Dispose()
 #End Region
 
     End Sub
@@ -387,6 +389,7 @@ Partial Module Mod_NoteCalculVent
         MyPen.Dispose()
         MySolidBrush.Dispose()
         MySolidBrushNet.Dispose()
+        MyFont.Dispose()
 #End Region
     End Sub
 
@@ -482,7 +485,7 @@ Partial Module Mod_NoteCalculVent
         Largeur = MyBatiment.Largeur
         dHb = MyBatiment.HPoteaux
         dHa = dHb
-        If MyBatiment.Largeur <> 0 Then dHa += MyBatiment.HAcrotere
+        If MyBatiment.lAcrotere Then dHa += MyBatiment.HAcrotere
         tauxEchelleX = dB / dL
         Xaff0 = 0
         Yaff0 = 0
