@@ -45,13 +45,17 @@ Module Mod_Outils
         Dim ImgTemp As Image
 
         For i = 0 To IL.Images.Count - 1
-            If IL.Images(i).ToString.Substring(0, 2).ToUpper = Langue.Substring(0, 2).ToUpper Then
+            If IL.Images.Keys(i).ToUpper.StartsWith(Langue.Substring(0, 2).ToUpper) Then
                 If i = Ordre Then
                     Exit For
                 End If
                 ImgTemp = IL.Images(i)
                 IL.Images.Item(i) = IL.Images.Item(Ordre)
                 IL.Images.Item(Ordre) = ImgTemp
+                ' Les clés suivent les images, sinon un appel suivant retrouve l'ancienne place
+                Dim CleTemp As String = IL.Images.Keys(i)
+                IL.Images.SetKeyName(i, IL.Images.Keys(Ordre))
+                IL.Images.SetKeyName(Ordre, CleTemp)
                 Exit For
             End If
         Next
@@ -998,8 +1002,8 @@ Module Mod_Outils
         Dim ErrStr As String
         Dim valdNum, VMinPE, VMaxPE As Double
 
-        VMinPE = VMin * kUnit
-        VMaxPE = VMax * kUnit
+        VMinPE = VMin / kUnit
+        VMaxPE = VMax / kUnit
         ErreurSaisie = ValideSaisieTextBox(MyComboBox.Text, lMin, lEgalMin, VMin, lMax, lEgalMax, VMax, kUnit, lInteger, valdNum)
 
         Index = ErreurSaisie
@@ -1054,8 +1058,8 @@ Module Mod_Outils
         Dim ErrStr As String
         Dim valdNum, VMinPE, VMaxPE As Double
 
-        VMinPE = VMin * kUnit
-        VMaxPE = VMax * kUnit
+        VMinPE = VMin / kUnit
+        VMaxPE = VMax / kUnit
         ErreurSaisie = ValideSaisieTextBox(MyCell.Value, lMin, lEgalMin, VMin, lMax, lEgalMax, VMax, kUnit, lInteger, valdNum)
 
         If ErreurSaisie <> 0 Then
