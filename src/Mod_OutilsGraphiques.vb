@@ -343,7 +343,12 @@ Module Mod_OutilsGraphiques
         x4 = xC - Prx - Pry
         y4 = yC + Pry - Prx
 
-        AddQuadrilaterePlein(MyGr, MyBrush, x1, y1, x2, y2, x3, y3, x4, y4, ParAff, lContour)
+        If lRemplissage Then
+            AddQuadrilaterePlein(MyGr, MyBrush, x1, y1, x2, y2, x3, y3, x4, y4, ParAff, False)
+        End If
+        If lContour Then
+            AddQuadrilatere(MyGr, MyPen, x1, y1, x2, y2, x3, y3, x4, y4, ParAff)
+        End If
 
     End Sub
 
@@ -1311,7 +1316,7 @@ Module Mod_OutilsGraphiques
         Dim xb(nb - 1), yb(nb - 1) As Single
 
         ly = (ypdroite + htdroite - ypgauche - htgauche) / (xpdroite - xpgauche)
-        ty = ypdroite + htdroite - ly * xpgauche
+        ty = ypgauche + htgauche - ly * xpgauche
 
         For j = 1 To nbr
             ib = (j - 1) * 7
@@ -1806,6 +1811,7 @@ Module Mod_OutilsGraphiques
         End Select
 
         MyGr.DrawString(Chaine, MyFont, MyPenBrush, Xxo - AdjVert, Yyo - AdjHor, strFormat)
+        strFormat.Dispose()
 
     End Sub
 
@@ -2013,6 +2019,8 @@ Module Mod_OutilsGraphiques
         MyBrush.Dispose()
         MyBrushA.Dispose()
         Fonce.Dispose()
+        MyLogicielBig.Dispose()
+        MyVersion.Dispose()
 
     End Sub
 
