@@ -1180,7 +1180,7 @@ Public Class cls_Section
 
     ' La partie Web Inf
 
-    Me.EffectiveWeb(ClassWebInf, fyw, beta, Me.c_twr(MyJarret), b1, b2)
+    Me.EffectiveWeb(ClassWebInf, fyw, beta, Me.Cwr(MyJarret), b1, b2)
     A = A - (Me.Hwr(MyJarret) - (b1 + b2)) * Me.Tw
     myFlexion = myFlexion - (Me.Hwr(MyJarret) - (b1 + b2)) * Me.Tw * (Me.Hr(MyJarret) - Me.Hwr(MyJarret) / 2)
 
@@ -1340,8 +1340,8 @@ Public Class cls_Section
       ' Calcul de la flexion
 
       ' Flexion de la semelle 
-      Flexion = Aire * Me.Tf ^ 3 / 12                  ' La semelle
-      Flexion = Flexion + Aire * Me.Tf * (MyJarret.Dh - Me.Tf / 2 - MyZGM) ^ 2
+      Flexion = Me.Bf * Me.Tf ^ 3 / 12                  ' La semelle
+      Flexion = Flexion + Me.Bf * Me.Tf * (MyJarret.Dh - Me.Tf / 2 - MyZGM) ^ 2
       Flexion = Flexion + 2 * Me.Ic * Temp0
       Flexion = Flexion + 2 * Me.Ac * (MyJarret.Dh - Me.Tf - Me.zGc - MyZGM) ^ 2 * Temp0
 
@@ -2966,7 +2966,7 @@ Public Class cls_Section
       eN = eN + (MyJarret.Dh - yANP) * Me.Bf * fyf * (MyJarret.Dh + yANP) / 2
       eN = eN - (yANP - Me.Hr(MyJarret) - (Me.H - Me.Tf)) * Me.Bf * fyf * _
            (yANP + Me.Hr(MyJarret) + (Me.H - Me.Tf)) / 2
-      eN = eN - Me.Aw * Me.Tw * fyw * (Me.Hr(MyJarret) + Me.H / 2)
+      eN = eN - Me.Aw * fyw * (Me.Hr(MyJarret) + Me.H / 2)
       eN = eN - 2 * Me.Ac * fyw * (MyJarret.Dh - Me.Tf - Me.zGc) * Myw
       eN = eN - 2 * Me.Ac * fyw * (Me.Hr(MyJarret) + Me.Tf + Me.zGc) * Myw
       eN = eN - Me.Af * fyf * (Me.Hr(MyJarret) + Me.Tf / 2)
@@ -4407,7 +4407,7 @@ Public Class cls_Section
       eN = eN - 2 * myA * fyw * (Me.H - Me.Tf - Myrc + Myzz1)
       eN = eN - (yANP - Tf2) * Me.Tw * fyw * (yANP + Tf2) / 2
       eN = eN - 0.42920367320510344 * Myrc ^ 2 * fyw * (Tf2 + 0.2233 * Myrc)
-      eN = eN - Me.Bf * Tf2 * fyf * (Tf / 2)
+      eN = eN - Me.Bf * Tf2 * fyf * (Tf2 / 2)
 
     ElseIf yANP > Tf2 + Myrc Then
       ' ANP S2
