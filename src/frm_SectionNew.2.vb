@@ -348,6 +348,7 @@ Partial Public Class Frm_SectionNew
 
             MsgBox(str_NotCompatible & ". " _
                    & str_Default & ".", MsgBoxStyle.Critical, Me.Text)
+            MyOldSection.TypeOfProfile = enu_TypeOfProfile.Rolled
         End If
 
         hlp_Calculation.HelpNamespace = FilePORTAL.Help
@@ -406,7 +407,7 @@ Partial Public Class Frm_SectionNew
 
         End While
 
-        If MyNewCatalogue.Series.Count > 0 Then
+        If lst_Rolled_Serie.Items.Count > 0 Then
             lst_Rolled_Serie.SelectedIndex = 0
         End If
     End Sub
