@@ -74,7 +74,7 @@ Public Class ClimatTests
             End Sub)
         P.mnu_Building_Wind.PerformClick()
         Assert.DoesNotContain("qb (Pa)", Sans)
-        Assert.Contains("qb (Pa)| 303 ", Avec)
+        Assert.Contains("|qb (Pa)   | 303 ", Avec)
         Assert.Contains("n1,x   =   2.50 Hz", Avec)
         Assert.Contains("n1,x   =   7.87 Hz", Sans)
     End Sub
