@@ -273,7 +273,8 @@ Public Class Cls_ModeleEF
             ElseIf Not lLeftEnd AndAlso Math.Abs(DistanceBarre + LongueurBarre(Elt) - x) < Constants.ZERO Then
                 iBarreEF = Elt
                 Exit For
-            ElseIf DistanceBarre <= x AndAlso x <= DistanceBarre + LongueurBarre(Elt) Then
+            ElseIf DistanceBarre <= x AndAlso x <= DistanceBarre + LongueurBarre(Elt) AndAlso _
+                   Not (lLeftEnd AndAlso Math.Abs(DistanceBarre + LongueurBarre(Elt) - x) < Constants.ZERO AndAlso Elt <> IndElt(IndElt.Count - 1)) Then
                 iBarreEF = Elt
                 Exit For
             Else
