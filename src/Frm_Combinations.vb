@@ -644,7 +644,7 @@ Public Class Frm_Combinations
     ''' </summary>
     Private Sub grid_ULS_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_ULS.CellContentClick, grid_ULS.CellContentDoubleClick
 
-        If e.ColumnIndex = col_ULS_Screw.Index Then
+        If e.ColumnIndex = col_ULS_Screw.Index AndAlso e.RowIndex >= 0 Then
             lstLoadCaseULSChecked(e.RowIndex) = Not (lstLoadCaseULSChecked(e.RowIndex))
             Update_VisibleColumns()
         End If
@@ -1008,7 +1008,7 @@ Public Class Frm_Combinations
     End Sub
 
     Private Sub grid_SLS_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_SLS.CellContentClick, grid_SLS.CellContentDoubleClick
-        If e.ColumnIndex = col_SLS_Screw.Index Then
+        If e.ColumnIndex = col_SLS_Screw.Index AndAlso e.RowIndex >= 0 Then
             lstLoadCaseSLSChecked(e.RowIndex) = Not (lstLoadCaseSLSChecked(e.RowIndex))
             Update_VisibleColumns()
         End If
