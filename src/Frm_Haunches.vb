@@ -452,7 +452,7 @@ Public Class Frm_Haunches
     ''' Both click and double click are handled, so each event toggles the haunch once.
     ''' </summary>
     Private Sub grid_Haunches_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_Haunches.CellContentDoubleClick, grid_Haunches.CellContentClick
-        If e.ColumnIndex = 1 Then
+        If e.ColumnIndex = 1 AndAlso e.RowIndex >= 0 Then
             ' Toggles the model instead of reading the check box, whose new value is not committed
             ' yet when this event fires. Remplir_Jarret then writes the model value back into the
             ' cell.
@@ -464,7 +464,7 @@ Public Class Frm_Haunches
     End Sub
 
     Private Sub grid_ApexHaunches_CellContentClick(sender As Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grid_ApexHaunches.CellContentClick, grid_ApexHaunches.CellContentDoubleClick
-        If e.ColumnIndex = 1 Then
+        If e.ColumnIndex = 1 AndAlso e.RowIndex >= 0 Then
             MyPortique.JarretsFaitage(e.RowIndex).lJarret = Not (MyPortique.JarretsFaitage(e.RowIndex).lJarret)
             Remplir_JarretFaitage(e.RowIndex)
             UpdateSize()
