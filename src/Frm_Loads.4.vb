@@ -245,8 +245,10 @@ Partial Public Class Frm_Loads
     End Function
 
     Private Sub RemoveLine_grid_DisLoads(ByVal iLine As Integer)
-        grid_DisLoads.Controls.RemoveByKey("cmb_DisLoad_" & iLine)
-        grid_DisLoads.Controls.RemoveByKey("cmb_DisLoad_VerticalPos_" & iLine)
+        Dim cmbSystem As Control = grid_DisLoads.Controls("cmb_DisLoad_" & iLine)
+        If cmbSystem IsNot Nothing Then cmbSystem.Dispose()
+        Dim cmbVerticalPos As Control = grid_DisLoads.Controls("cmb_DisLoad_VerticalPos_" & iLine)
+        If cmbVerticalPos IsNot Nothing Then cmbVerticalPos.Dispose()
     End Sub
 
     Private Sub grid_DisLoads_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles grid_DisLoads.Scroll
@@ -266,8 +268,10 @@ Partial Public Class Frm_Loads
     End Sub
 
     Private Sub ComboBox_DisLoad_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
-        ' Edits the load at iSelectedDisLoad, which the DropDown handler sets from this combo's
-        ' name when its list opens. sender is late-bound, so Option Strict must stay off.
+        ' Edits the load at iSelectedDisLoad, which is set here from this combo's name. sender is
+        ' late-bound, so Option Strict must stay off.
+        Dim sText As String = sender.Name
+        iSelectedDisLoad = sText.Substring(sText.LastIndexOf("_") + 1)
         SelectedDisLoad.Repere = CType(sender.SelectedIndex, Enu_Reperes)
         pic_Element.Invalidate()
         pic_Span.Invalidate()
