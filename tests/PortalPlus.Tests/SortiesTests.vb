@@ -268,6 +268,7 @@ Public Class SortiesTests
         Dim Pages As Integer, Dessinee As Boolean
         Programme.QuandOuvert(Of PrintPreviewDialog)(
             Sub(D)
+                D.PrintPreviewControl.Refresh()
                 Dim Apercu As PreviewPageInfo() = GetType(PrintPreviewControl).GetField("page_infos", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(D.PrintPreviewControl)
                 Pages = Apercu.Length
                 Dessinee = Not Blanche(Apercu(0).Image)
