@@ -174,6 +174,12 @@ Partial Public Class Frm_MeteoVentNewGeneral
             l_valide = l_valide And lSuccess
 			If Not lSuccess Then AffichageSaison = Enu_Affichage.General
 		Else
+            ' The base speed box shows the error colour when its text was refused and MyVent
+            ' kept the previous speed.
+            If txt_BaseVitesseVent.ForeColor = ColorError Then
+                l_valide = False
+                AffichageSaison = Enu_Affichage.General
+            End If
             ' Direction coefficients must lie between 0.5 and 1 inclusive for each of the four
             ' sides.
             Call GestionErreurTextBoxLoc(Me.txt_CDirLongPan1, Err_CDirLongPan1, 0.5, True, True, 1, True, True, 1, False, lSuccess, _
