@@ -31,7 +31,9 @@ Partial Public Class Frm_MeteoVentNewGeneral
         Limites.X = 0
         Limites.Y = 0
 
-        MyGr.FillRectangle(New SolidBrush(ClrFond), Limites)
+        Using brFond As New SolidBrush(ClrFond)
+            MyGr.FillRectangle(brFond, Limites)
+        End Using
 
         TmpX = 0
         TmpY = 0
@@ -58,7 +60,9 @@ Partial Public Class Frm_MeteoVentNewGeneral
         MyPolyg(5).Y = CSng(Limites.Height)
         MyPolyg(0).X = TmpX
         MyPolyg(0).Y = CSng(Limites.Height)
-        MyGr.FillPolygon(New SolidBrush(ClrBackG), MyPolyg)
+        Using brBackG As New SolidBrush(ClrBackG)
+            MyGr.FillPolygon(brBackG, MyPolyg)
+        End Using
 
         ' Only points 1 to 4 are copied, so the highlight colour fills the top band between the
         ' chamfers, not the whole tab.
@@ -111,7 +115,9 @@ Partial Public Class Frm_MeteoVentNewGeneral
         wstring = MyGr.MeasureString(Text, MyFont).Width
         ' Text is centred in the area below TmpDecal. For example, height 29 after the shrink,
         ' TmpDecal 5 and text height 14 gives y = 5 + (29 - 5 - 14) / 2 = 10.
-        MyGr.DrawString(Text, MyFont, New SolidBrush(ClrText), (Limites.Width - wstring) / 2, TmpDecal + (Limites.Height - TmpDecal - hstring) / 2)
+        Using brText As New SolidBrush(ClrText)
+            MyGr.DrawString(Text, MyFont, brText, (Limites.Width - wstring) / 2, TmpDecal + (Limites.Height - TmpDecal - hstring) / 2)
+        End Using
 
     End Sub
 
