@@ -61,6 +61,7 @@ Public Class BatimentTests
             .Portiques(1).lDisplayed = True
             MyBatiment(1) = True
             .InfoProjet = "Hall 3"
+            .InfoCommentaire = "Essai"
         End With
         Dim Fichier As String = Path.Combine(Dossier(), "TroisPortiques.pop")
         File.Delete(Fichier)
@@ -82,6 +83,7 @@ Public Class BatimentTests
             Assert.Equal(12345, .Portiques(1).AssPiedsPoteaux(1).Rigidite)
             Assert.True(.Portiques(1).lDisplayed)
             Assert.Equal("Hall 3", .InfoProjet)
+            Assert.Equal("Essai", .InfoCommentaire)
         End With
         Assert.Equal(Fichier, F.mnu_File_RecentFiles.DropDownItems(0).ToolTipText)
         Assert.Equal(4, F.tab_PortalPlus.TabCount)
@@ -234,6 +236,19 @@ Public Class BatimentTests
         Assert.Equal(enu_TypeOfDimensions.Engineer, MyBatiment.TypeDeDimensions)
         Assert.Equal(12, MyBatiment.Portiques(2).Poteaux(1).Position)
         Assert.True(MyBatiment.IsModified)
+        ' A frame added at the end while the others keep their places.
+        Programme.QuandOuvert(Of Frm_Geometry)(
+            Sub(D)
+                D.ActiveControl = D.txt_TotalLength
+                D.txt_TotalLength.Text = GetStringWithUnit(Longueur * 1.5, enu_TypeVariable.Longueur, False)
+                D.ActiveControl = D.txt_nbPortalFrames
+                D.txt_nbPortalFrames.Text = "4"
+                D.ActiveControl = D.txt_ColumnHeight
+                D.btn_OK.PerformClick()
+            End Sub)
+        F.mnu_Building_Geometry.PerformClick()
+        Assert.Equal(4, MyBatiment.nbPortiques)
+        Assert.Equal(Longueur, MyBatiment.Portiques(2).Position, 6)
     End Sub
 
     ' Building > Openings: an opening added on long wall 1 reaches the building; one wider than

@@ -104,14 +104,17 @@ Public Class ClimatTests
         Assert.Equal(1.2, MyBatiment.Neige.CoefCe)
     End Sub
 
-    ' q = 99 is refused and disables OK; q = 1.2 is taken, the spectra are drawn and OK stores it.
+    ' q = 99 is refused and disables OK; q = 1.2 is taken, the spectra are drawn and OK stores it,
+    ' with ν = 0.45 under the Eurocode.
     <Fact>
     Public Sub SeismeOK()
         Dim P = Principale()
+        MyBatiment.Parameters.Standard = enu_Reglements.Eurocode
         Dim Refus As String = Nothing, OKActif As Boolean = True, Traits As Integer
         Programme.QuandOuvert(Of Frm_Earthquake)(
             Sub(F)
                 F.chk_Earthquake.Checked = True
+                F.txt_nu.Text = "0.45"
                 F.txt_q.Text = "99"
                 Refus = F.err_Earthquake.GetError(F.txt_q)
                 OKActif = F.btn_OK.Enabled
@@ -133,5 +136,6 @@ Public Class ClimatTests
         Assert.True(Traits > 100)
         Assert.True(MyBatiment.Seisme.lEarthquakeCalculation)
         Assert.Equal(1.2, MyBatiment.Seisme.q)
+        Assert.Equal(0.45, MyBatiment.Seisme.nu(False))
     End Sub
 End Class
