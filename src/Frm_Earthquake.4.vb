@@ -9,8 +9,8 @@ Partial Public Class Frm_Earthquake
 
         ' Clear the previous state first so that a corrected entry drops its old colour, its
         ' "ERROR" tag and its error message.
-        CType(sender, Object).ForeColor = ColorOK
-        CType(sender, Object).Tag = String.Empty
+        sender.ForeColor = ColorOK
+        sender.Tag = String.Empty
         err_Earthquake.SetError(sender, String.Empty)
 
         ' lOK stays True unless GestionErreurTextBox, which receives it, clears it. Only that call
@@ -19,12 +19,12 @@ Partial Public Class Frm_Earthquake
 
         ' The box is found by its Name, so each Case must keep matching the control names listed
         ' in the Handles clause.
-        Select Case CType(sender, Object).Name()
+        Select Case sender.Name()
             Case txt_agr.Name
                 ' A True result from ValideSaisieTextBox means the text failed the check. The
                 ' limits, flags and step given to both calls must stay the same, or the message
                 ' will disagree with the test.
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.AGRMIN, True, True, Limits.AGRMAX, 1, False, MySeisme.agr(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, True, Limits.AGRMIN, True, True, Limits.AGRMAX, 1, False, MySeisme.agr(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.AGRMIN, True, True, Limits.AGRMAX, True, True, _
                     1, False, _
@@ -33,7 +33,7 @@ Partial Public Class Frm_Earthquake
                     "m/s2")
                 End If
             Case txt_avg_ag.Name
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.AVGMIN, True, True, Limits.AVGMAX, 1, False, MySeisme.avg_ag(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, True, Limits.AVGMIN, True, True, Limits.AVGMAX, 1, False, MySeisme.avg_ag(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.AVGMIN, True, True, Limits.AVGMAX, True, True, _
                     1, False, _
@@ -45,7 +45,7 @@ Partial Public Class Frm_Earthquake
             Case txt_xi.Name
                 ' Damping is entered in %, with the same step of 1 used for the other unit-less
                 ' fields.
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.XIMIN, True, True, Limits.XIMAX, 1, False, MySeisme.CoefAmortissement)) Then
+                If (ValideSaisieTextBox(sender.Text, True, True, Limits.XIMIN, True, True, Limits.XIMAX, 1, False, MySeisme.CoefAmortissement)) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.XIMIN, True, True, Limits.XIMAX, True, True, _
                     1, False, _
@@ -61,7 +61,7 @@ Partial Public Class Frm_Earthquake
 
             Case txt_beta.Name
 
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, False, 0, True, False, 1, 1, False, MySeisme.beta(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, False, 0, True, False, 1, 1, False, MySeisme.beta(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     0, True, False, 1, True, False, _
                     1, False, _
@@ -74,7 +74,7 @@ Partial Public Class Frm_Earthquake
                 ' Under the Eurocode the upper bound is QMAX; under any other standard it is
                 ' QMAX_ANF. Unlike the other values, q is not indexed by lANF.
                 If (MyBatiment.Parameters.Standard = enu_Reglements.Eurocode) Then
-                    If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.QMIN, True, True, Limits.QMAX, 1, False, MySeisme.q)) Then
+                    If (ValideSaisieTextBox(sender.Text, True, True, Limits.QMIN, True, True, Limits.QMAX, 1, False, MySeisme.q)) Then
                         GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                         Limits.QMIN, True, True, Limits.QMAX, True, True, _
                         1, False, _
@@ -85,7 +85,7 @@ Partial Public Class Frm_Earthquake
                         MAJ_q()
                     End If
                 Else
-                    If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.QMIN, True, True, Limits.QMAX_ANF, 1, False, MySeisme.q)) Then
+                    If (ValideSaisieTextBox(sender.Text, True, True, Limits.QMIN, True, True, Limits.QMAX_ANF, 1, False, MySeisme.q)) Then
                         GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                         Limits.QMIN, True, True, Limits.QMAX_ANF, True, True, _
                         1, False, _
@@ -99,7 +99,7 @@ Partial Public Class Frm_Earthquake
 
 
             Case txt_nu.Name
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, False, 0, True, False, 1, 1, False, MySeisme.nu(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, False, 0, True, False, 1, 1, False, MySeisme.nu(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     0, True, False, 1, True, False, _
                     1, False, _
@@ -110,7 +110,7 @@ Partial Public Class Frm_Earthquake
 
             Case txt_nbModes.Name
                 ' This is the only field passing True after the step of 1, the number of modes.
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, True, Limits.NBMODESMIN, True, True, Limits.NBMODESMAX, 1, True, MySeisme.nbModes)) Then
+                If (ValideSaisieTextBox(sender.Text, True, True, Limits.NBMODESMIN, True, True, Limits.NBMODESMAX, 1, True, MySeisme.nbModes)) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.NBMODESMIN, True, True, Limits.NBMODESMAX, True, True, _
                     1, True, _
@@ -120,7 +120,7 @@ Partial Public Class Frm_Earthquake
                 End If
 
             Case txt_Sh.Name
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, False, Limits.SMIN, True, False, Limits.SMAX, 1, False, MySeisme.Sh(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, False, Limits.SMIN, True, False, Limits.SMAX, 1, False, MySeisme.Sh(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.SMIN, True, False, Limits.SMAX, True, False, _
                     1, False, _
@@ -130,7 +130,7 @@ Partial Public Class Frm_Earthquake
                 End If
 
             Case txt_TBh.Name
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TBh(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TBh(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.TMIN, True, False, Limits.TMAX, True, False, _
                     1, False, _
@@ -140,7 +140,7 @@ Partial Public Class Frm_Earthquake
                 End If
 
             Case txt_TCh.Name
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TCh(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TCh(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.TMIN, True, False, Limits.TMAX, True, False, _
                     1, False, _
@@ -150,7 +150,7 @@ Partial Public Class Frm_Earthquake
                 End If
 
             Case txt_TDh.Name
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TDh(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TDh(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.TMIN, True, False, Limits.TMAX, True, False, _
                     1, False, _
@@ -162,7 +162,7 @@ Partial Public Class Frm_Earthquake
             Case txt_TBv.Name
                 ' The vertical periods reuse the labels TB, TC and TD of the horizontal ones, so
                 ' an error message does not say which spectrum is at fault.
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TBv(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TBv(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.TMIN, True, False, Limits.TMAX, True, False, _
                     1, False, _
@@ -172,7 +172,7 @@ Partial Public Class Frm_Earthquake
                 End If
 
             Case txt_TCv.Name
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TCv(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TCv(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.TMIN, True, False, Limits.TMAX, True, False, _
                     1, False, _
@@ -183,7 +183,7 @@ Partial Public Class Frm_Earthquake
 
 
             Case txt_TDv.Name
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TDv(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, False, Limits.TMIN, True, False, Limits.TMAX, 1, False, MySeisme.TDv(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.TMIN, True, False, Limits.TMAX, True, False, _
                     1, False, _
@@ -195,7 +195,7 @@ Partial Public Class Frm_Earthquake
             Case txt_gammaI.Name
                 ' γI's limit flags differ at the two ends (False at GAMMAIMIN, True at GAMMAIMAX),
                 ' and the two calls list them in the same order.
-                If (ValideSaisieTextBox(CType(sender, Object).Text, True, False, Limits.GAMMAIMIN, True, True, Limits.GAMMAIMAX, 1, False, MySeisme.gammaI(lANF))) Then
+                If (ValideSaisieTextBox(sender.Text, True, False, Limits.GAMMAIMIN, True, True, Limits.GAMMAIMAX, 1, False, MySeisme.gammaI(lANF))) Then
                     GestionErreurTextBox(CType(sender, TextBox), err_Earthquake, _
                     Limits.GAMMAIMIN, True, False, Limits.GAMMAIMAX, True, True, _
                     1, False, _
@@ -210,9 +210,9 @@ Partial Public Class Frm_Earthquake
         ' values.
         If Not (lOK) Then
 
-            CType(sender, Object).ForeColor = ColorError
+            sender.ForeColor = ColorError
             ' Check_txt can rely on this tag to find boxes still in error.
-            CType(sender, Object).Tag = "ERROR"
+            sender.Tag = "ERROR"
 
             btn_OK.Enabled = False
 

@@ -372,7 +372,7 @@ Partial Public Class Frm_NoteCalcul
 
         Dim YpositionCourante As Single = Me.VScrollBar1.Value
 
-        Select Case CType(sender, Object).name
+        Select Case sender.name
 
             Case Me.Btn_Fermer.Name
                 Me.Close()
@@ -680,7 +680,7 @@ Partial Public Class Frm_NoteCalcul
     Btn_Complet.Click, _
     Btn_Synthese.Click
 
-        Dim OptionClique As String = CStr(CType(sender, Object).name)
+        Dim OptionClique As String = CStr(sender.name)
         Dim OldDetail As Enum_NiveauDetailNDC = InfoPORTAL.DetailNDC
         ' The custom settings are saved first so that a cancel or a refused page count can put
         ' them back.
@@ -847,7 +847,7 @@ Partial Public Class Frm_NoteCalcul
 
                     Me.StatusPage.Text = CStr(Me.PageAffichee) & "/" & CStr(Me.nbPages)
                     ' The status shows the text of the clicked item.
-                    Me.StatusDetail.Text = CStr(CType(sender, Object).text)
+                    Me.StatusDetail.Text = CStr(sender.text)
 
                     lBuild = False
 
@@ -877,7 +877,7 @@ Partial Public Class Frm_NoteCalcul
     Btn_Criterion.Click
 
 
-        Dim OptionClique As String = CStr(CType(sender, Object).name)
+        Dim OptionClique As String = CStr(sender.name)
         Dim OldAffichageNDC As enu_AffichageNDC = InfoPORTAL.AffichageNDC
 
         'Gestion de l'affichage pour l'utilisateur
@@ -936,7 +936,7 @@ Partial Public Class Frm_NoteCalcul
             Me.img_Note.Invalidate()
 
             Me.StatusPage.Text = CStr(Me.PageAffichee) & "/" & CStr(Me.nbPages)
-            Me.StatusDetail.Text = CStr(CType(sender, Object).text)
+            Me.StatusDetail.Text = CStr(sender.text)
 
             lBuild = False
 
