@@ -302,11 +302,6 @@ Partial Public Class Cls_Batiment
             For iPoteau_Section = 1 To (Portiques(iPortique).Poteaux.Count - 1)
                 If yB > Portiques(iPortique).zPiedsPoteaux(iPoteau_Section) Then yB = Portiques(iPortique).zPiedsPoteaux(iPoteau_Section)
             Next
-            If iPortique = 0 Then
-                MyPosXTraveeZero = Math.Min(yB, MyPosXTraveeZero)
-            Else
-                MyPosXTraveeZero = Math.Min(yB, MyPosXTraveeZero)
-            End If
 
             xD = xG + bF
 
