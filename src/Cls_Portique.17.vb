@@ -60,10 +60,11 @@ Partial Public Class Cls_Portique
                                 If Poteaux.Item(k).ChargesConcentreesELU.Item(m).lActive Then
                                     'poteau
                                     If Poteaux.Item(k).ChargesConcentreesELU.Item(m).iCasDeCharges = j Then
-                                        ' Both bounds are inclusive. A load sitting exactly on the
-                                        ' node shared by two consecutive elements therefore passes
-                                        ' this test for each of them.
-                                        If IsGreaterOrEqual(Poteaux.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) AndAlso IsSmallerOrEqual(Poteaux.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
+                                        ' Only the element starting at the member's origin takes a
+                                        ' load at its node 1, so a load sitting exactly on the node
+                                        ' shared by two consecutive elements goes to the one that
+                                        ' ends there alone.
+                                        If (IsGreater(Poteaux.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) OrElse IsEqual(Distance2NoeudsModal(Poteaux.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1)), 0)) AndAlso IsSmallerOrEqual(Poteaux.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
                                             'Si la charge est comprise entre pied de poteau et nœud milieu 
                                             minc = New Cls_MasseConcentree(Poteaux.Item(k).ChargesConcentreesELU.Item(m).x, Poteaux.Item(k).ChargesConcentreesELU.Item(m).Fv)
                                             ' The position is rescaled to the element, with 0 at
@@ -216,7 +217,7 @@ Partial Public Class Cls_Portique
                                         ' Point loads on rafters are compared along the member
                                         ' without the cosine correction used for distributed loads
                                         ' on the same rafter.
-                                        If IsGreaterOrEqual(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) AndAlso IsSmallerOrEqual(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
+                                        If (IsGreater(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) OrElse IsEqual(Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1)), 0)) AndAlso IsSmallerOrEqual(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poutres.Item(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
                                             'Si la charge est comprise entre pied de poteau et nœud milieu de la poutre ou du poteau de faitage
                                             minc = New Cls_MasseConcentree(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Poutres.Item(k).ChargesConcentreesELU.Item(m).Fv)
 
@@ -338,7 +339,7 @@ Partial Public Class Cls_Portique
                                         ' PoteauxFaitage(k \ 2) is read for every active load of
                                         ' this combination on this rafter, whatever
                                         ' ElementEnTravee says for the span.
-                                        If IsGreaterOrEqual(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) AndAlso IsSmallerOrEqual(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
+                                        If (IsGreater(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) OrElse IsEqual(Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1)), 0)) AndAlso IsSmallerOrEqual(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage(k \ 2).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
                                             'Si la charge est comprise entre pied de poteau et nœud milieu de la poutre ou du poteau de faitage
                                             minc = New Cls_MasseConcentree(Poutres.Item(k).ChargesConcentreesELU.Item(m).x, Poutres.Item(k).ChargesConcentreesELU.Item(m).Fv)
 
@@ -444,7 +445,7 @@ Partial Public Class Cls_Portique
                                         If PoutresPlancher(k).ChargesConcentreesELU.Item(m).iCasDeCharges = j Then
                                             ' For floor beams Repere and Fh are never read, so the
                                             ' frame of the load has no effect.
-                                            If IsGreaterOrEqual(PoutresPlancher(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoutresPlancher(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) AndAlso IsSmallerOrEqual(PoutresPlancher(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoutresPlancher(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
+                                            If (IsGreater(PoutresPlancher(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoutresPlancher(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) OrElse IsEqual(Distance2NoeudsModal(PoutresPlancher(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1)), 0)) AndAlso IsSmallerOrEqual(PoutresPlancher(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoutresPlancher(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
                                                 'Si la charge est comprise entre pied de poteau et nœud milieu de la poutre ou du poteau de faitage
                                                 minc = New Cls_MasseConcentree(PoutresPlancher(k).ChargesConcentreesELU.Item(m).x, PoutresPlancher(k).ChargesConcentreesELU.Item(m).Fv)
                                                 ' As elsewhere, dividing by 9.81 turns a negative
@@ -509,7 +510,7 @@ Partial Public Class Cls_Portique
                                     If PoteauxFaitage(k).ChargesConcentreesELU.Item(m).lActive Then
                                         'Poteau de faitage
                                         If PoteauxFaitage(k).ChargesConcentreesELU.Item(m).iCasDeCharges = j Then
-                                            If IsGreaterOrEqual(PoteauxFaitage(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) AndAlso IsSmallerOrEqual(PoteauxFaitage(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
+                                            If (IsGreater(PoteauxFaitage(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1))) OrElse IsEqual(Distance2NoeudsModal(PoteauxFaitage(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 1)), 0)) AndAlso IsSmallerOrEqual(PoteauxFaitage(k).ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(PoteauxFaitage(k).NoeudsClefModal(0), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
                                                 minc = New Cls_MasseConcentree(PoteauxFaitage(k).ChargesConcentreesELU.Item(m).x, PoteauxFaitage(k).ChargesConcentreesELU.Item(m).Fv)
                                                 ' In any frame other than Globale the mass comes
                                                 ' from Fh, negated here so that the common flip
@@ -612,7 +613,7 @@ Partial Public Class Cls_Portique
                                     'acrotere gauche
                                     If AcrotereGauche.ChargesConcentreesELU.Item(m).iCasDeCharges = j Then
                                         ' Both bounds are inclusive, as for the other members.
-                                        If IsGreaterOrEqual(AcrotereGauche.ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(0).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) AndAlso IsSmallerOrEqual(AcrotereGauche.ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(0).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
+                                        If (IsGreater(AcrotereGauche.ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(0).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) OrElse IsEqual(Distance2NoeudsModal(Poteaux.Item(0).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1)), 0)) AndAlso IsSmallerOrEqual(AcrotereGauche.ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(0).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
                                             minc = New Cls_MasseConcentree(AcrotereGauche.ChargesConcentreesELU.Item(m).x, AcrotereGauche.ChargesConcentreesELU.Item(m).Fv)
                                             If AcrotereGauche.ChargesConcentreesELU.Item(m).Repere <> Enu_Reperes.Globale Then
                                                 minc.M = -(AcrotereGauche.ChargesConcentreesELU.Item(m).Fh)
@@ -700,7 +701,7 @@ Partial Public Class Cls_Portique
                                 If AcrotereDroite.ChargesConcentreesELU.Item(m).lActive Then
                                     'acrotere droite
                                     If AcrotereDroite.ChargesConcentreesELU.Item(m).iCasDeCharges = j Then
-                                        If IsGreaterOrEqual(AcrotereDroite.ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(iDernierPoteau).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) AndAlso IsSmallerOrEqual(AcrotereDroite.ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(iDernierPoteau).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
+                                        If (IsGreater(AcrotereDroite.ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(iDernierPoteau).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1))) OrElse IsEqual(Distance2NoeudsModal(Poteaux.Item(iDernierPoteau).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 1)), 0)) AndAlso IsSmallerOrEqual(AcrotereDroite.ChargesConcentreesELU.Item(m).x, Distance2NoeudsModal(Poteaux.Item(iDernierPoteau).NoeudsClefModal(1), ModeleModal.ConnecElem(NumOrdreElement, 2))) Then
                                             minc = New Cls_MasseConcentree(AcrotereDroite.ChargesConcentreesELU.Item(m).x, AcrotereDroite.ChargesConcentreesELU.Item(m).Fv)
                                             If AcrotereDroite.ChargesConcentreesELU.Item(m).Repere <> Enu_Reperes.Globale Then
                                                 minc.M = -(AcrotereDroite.ChargesConcentreesELU.Item(m).Fh)

@@ -101,15 +101,21 @@ Public Class CalculTests
     ' With an earthquake the modal analysis gives the periods, and the seismic case is built from
     ' the retained mode: its storey forces add up to Sa(T1).M1 (every node of every member loaded).
     ' The total mass is that of the bars' uniform masses, less the half that a bar starting at a
-    ' fixed base carries to it.
+    ' fixed base carries to it, and of a 1000 kg point load on a column, counted once though it
+    ' sits on the node two of its elements share.
     <Fact>
     Public Sub CalculSismique()
         Dim F As Frm_PortalPlus = Principale(True)
-        Assert.Equal("Analysis completed !", Calcule(F))
         Dim P As Cls_Portique = MyBatiment.Portiques(0)
-        Dim Masse As Double
+        Dim Noeud As Double = P.ModeleModal.yNode(P.ModeleModal.ConnecElem(P.Poteaux(0).ElementsModalAll(9), 2))
+        P.Poteaux(0).ChargesConcentrees.Add(New Cls_ChargesConcentrees(Noeud, 0, -9810, 0, Enu_PositionsVerticales.CentreG, Enu_Reperes.Globale, 0))
+        Assert.Equal("Analysis completed !", Calcule(F))
+        Dim Masse, Ponctuelle As Double
         For b As Integer = 1 To P.ModeleModal.nbElem
             With P.ChargesModal.MASSES
+                For r As Integer = 1 To .NMC(1, b)
+                    Ponctuelle += .MC(1, r, b)
+                Next
                 For r As Integer = 1 To .NMR(1, b)
                     Masse += (.MR1(1, r, b) + .MR2(1, r, b)) / 2 * (.XMR2(1, r, b) - .XMR1(1, r, b)) * P.ModeleModal.LongueurBarre(b) / If(P.ModeleModal.NOEUDS.RESN(1, P.ModeleModal.ConnecElem(b, 1)) = -1, 2, 1)
                 Next
@@ -117,7 +123,8 @@ Public Class CalculTests
         Next
         With P.ResultatsModal
             Assert.Equal(0, .CodErr)
-            Assert.Equal(Masse, .MasseTotale(1), 3)
+            Assert.Equal(1000, Ponctuelle, 3)
+            Assert.Equal(Masse + Ponctuelle, .MasseTotale(1), 3)
             Assert.InRange(.Period(1, 1), 0.1, 2.0)
             Dim Mode As Integer = Assert.Single(.lst_ModesPrisEnCompte_H(1))
             Assert.True(.H_MasseModale(1, Mode) >= 0.9 * .MasseTotale(1))
