@@ -151,7 +151,7 @@ Partial Public Class Cls_Portique
                             'Récupère l'indice de la barre pour le calcul
                             ModeleEF.IndexBarreEF(njm, True, .PoutresPlancher(ne).ElementsEF, iBarreEF, njm)
 
-                            Sollicitations(Enu_TypeResultats.ELU, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iVerif, iBarreEF, PolyBarreEF, MxFinal, NyFinal, VzyFinal, VzyFinale_PL, dMxFinal, uyFinal, d2MxFinal, fl3, False)
+                            Sollicitations(Enu_TypeResultats.ELS, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iVerif, iBarreEF, PolyBarreEF, MxFinal, NyFinal, VzyFinal, VzyFinale_PL, dMxFinal, uyFinal, d2MxFinal, fl3, False)
                             SollicitationsEnX(iBarreEF, njm, MxFinal, NyFinal, VzyFinal, VzyFinale_PL, dMxFinal, uyFinal, d2MxFinal)
 
                             ' uyFinal(0) is read only after SollicitationsEnX has run for njm.
@@ -165,7 +165,7 @@ Partial Public Class Cls_Portique
 
                             ' This call differs only in its last argument. It overwrites the same
                             ' arrays, so the first result must be stored before it runs.
-                            Sollicitations(Enu_TypeResultats.ELU, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iVerif, iBarreEF, PolyBarreEF, MxFinal, NyFinal, VzyFinal, VzyFinale_PL, dMxFinal, uyFinal, d2MxFinal, fl3, True)
+                            Sollicitations(Enu_TypeResultats.ELS, Enu_TypeAnalyses.FirstOrder, Enu_TypeImperfections.Sans, iVerif, iBarreEF, PolyBarreEF, MxFinal, NyFinal, VzyFinal, VzyFinale_PL, dMxFinal, uyFinal, d2MxFinal, fl3, True)
                             SollicitationsEnX(iBarreEF, njm, MxFinal, NyFinal, VzyFinal, VzyFinale_PL, dMxFinal, uyFinal, d2MxFinal)
 
                             critere = New Cls_CritereELS(uyFinal(0), iComb)

@@ -51,10 +51,11 @@ Public Class PortiqueTests
     End Sub
 
     ' Floor beam in span 1: the frame gets it and its columns a restraint under it. A level above
-    ' the columns is refused in the grid; the level then typed (2.5) is taken.
+    ' the columns is refused in the grid; the level then typed (2.5) is taken. Its SLS deflection
+    ' under the variable actions alone is less than under the whole combination.
     <Fact>
     Public Sub FloorBeam()
-        OuvrePortique()
+        Programme.OuvrePortiqueA()
         Dim Erreur As String = Nothing
         Programme.QuandOuvert(Of Frm_FloorBeam)(Sub(F)
                                                     CType(F.grid_Spans.Controls("cmb_Element_0"), ComboBox).SelectedIndex = enu_ElementEnTravee.PoutrePlancher
@@ -70,6 +71,10 @@ Public Class PortiqueTests
             Assert.NotEmpty(Erreur)
             Assert.Equal(2.5, .PoutresPlancher(0).Position)
             Assert.Contains(.Poteaux(0).Maintiens, Function(M) Math.Abs(M.Position - (.PoutresPlancher(0).Position - .PoutresPlancher(0).Section.H / 2)) < 0.001)
+            Dim Message As Func(Of String) = Programme.RepondMessage()
+            Formes.Frm_PortalPlus.mnu_Frame_Calculation.PerformClick()
+            Assert.Equal("Analysis completed !", Message())
+            Assert.True(Math.Abs(.PoutresPlancher(0).w3max.Valeur) < Math.Abs(.PoutresPlancher(0).u_wmax.Valeur))
         End With
     End Sub
 
