@@ -1730,7 +1730,7 @@ Public Class Frm_Parameters
                 If IsGreater(MyBatiment.Seisme.q, 1.5) Then
                     MyBatiment.Seisme.q = 1.5
                 End If
-                MyBatiment.Seisme.agr(False) = MyBatiment.Seisme.agr_Default(True)
+                MyBatiment.Seisme.agr(False) = MyBatiment.Seisme.agr_Default(False)
                 MyBatiment.Seisme.Sh(False) = MyBatiment.Seisme.Sh_Default(False)
                 MyBatiment.Seisme.TBh(False) = MyBatiment.Seisme.TBh_Default(False)
                 MyBatiment.Seisme.TCh(False) = MyBatiment.Seisme.TCh_Default(False)

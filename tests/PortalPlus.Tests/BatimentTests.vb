@@ -279,12 +279,15 @@ Public Class BatimentTests
     End Sub
 
     ' Building > Parameters: a new partial factor reaches the building; a non-numeric one is
-    ' refused and OK does not close the dialog.
+    ' refused and OK does not close the dialog. Leaving the French annex gives a_gr its plain
+    ' Eurocode default.
     <Fact>
     Public Sub ParametresChangentLeBatiment()
         Dim F As Frm_PortalPlus = Nouveau()
+        MyBatiment.Parameters.Standard = enu_Reglements.EurocodeANFrance
         Programme.QuandOuvert(Of Frm_Parameters)(
             Sub(D)
+                D.lst_Standards.SelectedIndex = enu_Reglements.Eurocode
                 D.grid_Parameters.CurrentCell = D.grid_Parameters(2, 4)
                 D.grid_Parameters.BeginEdit(True)
                 D.grid_Parameters.EditingControl.Text = "abc"
@@ -298,6 +301,7 @@ Public Class BatimentTests
             End Sub)
         F.mnu_Building_Parameters.PerformClick()
         Assert.Equal(1.4, MyBatiment.Parameters.GammaGSup)
+        Assert.Equal(1.4715, MyBatiment.Seisme.agr(False))
     End Sub
 
     ' Options > Parameters edits the default parameters, written to the INI; answering No keeps
