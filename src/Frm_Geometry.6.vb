@@ -53,7 +53,7 @@ Partial Public Class Frm_Geometry
                 Me.grid_Spans.Item(4, rIndex).Value = GetStringWithUnit(yCommand, enu_TypeVariable.Longueur, False)
 
             Case 5
-                Me.grid_Spans.Item(5, rIndex).Value = GetStringWithUnit(MyBuilding.PortiqueGeneral.pFaitage(rIndex), enu_TypeVariable.Longueur, False)
+                Me.grid_Spans.Item(5, rIndex).Value = GetStringWithUnit(MyBuilding.PortiqueGeneral.pFaitage(rIndex), enu_TypeVariable.SansDimension, False)
 
             Case Else
         End Select

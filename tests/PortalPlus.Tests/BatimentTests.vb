@@ -193,8 +193,8 @@ Public Class BatimentTests
     End Sub
 
     ' Building > Geometry: a column height, three frames, a span, engineer dimensions and a
-    ' length unit chosen from the dialog reach the building; a non-numeric length is refused and
-    ' the stored length comes back.
+    ' length unit chosen from the dialog reach the building (the apex ratio keeps no unit); a
+    ' non-numeric length is refused and the stored length comes back.
     <Fact>
     Public Sub GeometrieChangeLeBatiment()
         Dim F As Frm_PortalPlus = Nouveau()
@@ -223,6 +223,7 @@ Public Class BatimentTests
                     End Sub)
                 D.btn_Units.PerformClick()
                 Assert.Equal("8000", D.txt_ColumnHeight.Text)
+                Assert.Equal("0.5", D.grid_Spans(D.col_ApexRelativePos.Index, 0).Value)
                 D.btn_OK.PerformClick()
             End Sub)
         Try
