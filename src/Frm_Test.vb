@@ -578,9 +578,6 @@ Public Class Frm_Test
             lRemplir = RemplirDepartement(iDep, MyColor)
             lSelect = iDep = iSelect
             lClick = iDep = iClick
-            If iDep = 26 AndAlso Remplissage = Enu_Remplissage.PS92 Then
-                Beep()
-            End If
             If lRemplir Then
                 Departements(iDep).Remplir(MyGr, MyParAff, MyColor, iMeth, lSelect, lClick, Remplissage, MyDico)
             Else
